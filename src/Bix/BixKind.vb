@@ -1,0 +1,8 @@
+Namespace Bix
+''' <summary>
+''' 코드마스터에 정의되어 있음
+''' </summary>
+Enum BixKind
+    검사실 = 1
+End Enum
+End Namespace

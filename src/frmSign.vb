@@ -1,0 +1,6 @@
+''' <summary>
+''' Signature form; its layout comes only from the designer.
+''' </summary>
+Public Class frmSign
+
+End Class
