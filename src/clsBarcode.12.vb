@@ -1,5 +1,5 @@
-Imports cspModels
-Imports cspModCommon
+Imports pelnodexModels
+Imports pelnodexModCommon
 Imports ConvenientLib
 
 Partial Public Class clsBarcode

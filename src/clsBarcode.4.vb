@@ -5,7 +5,7 @@ Imports CD = ConvenientLib.Data
 Imports ConvenientLib
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
-Imports cspModCommon
+Imports pelnodexModCommon
 
 Partial Public Class clsBarcode
     ''' <summary>

@@ -1,14 +1,14 @@
 Option Strict Off
 Option Explicit On
 
-Imports cspVarSetup.modCspVarSetup
-Imports cspModels.clsLabel
-Imports cspModCommon
-Imports cspModCommon.JiwonRecords
-Imports cspModels.clsMed
-Imports cspModels.clsCommon
-Imports cspModels.clsSlip
-Imports cspModels
+Imports pelnodexVarSetup.modCspVarSetup
+Imports pelnodexModels.clsLabel
+Imports pelnodexModCommon
+Imports pelnodexModCommon.JiwonRecords
+Imports pelnodexModels.clsMed
+Imports pelnodexModels.clsCommon
+Imports pelnodexModels.clsSlip
+Imports pelnodexModels
 
 Partial Public Class clsBarcode
 

@@ -13,26 +13,26 @@ Partial Public Class clsBarcode
     ''' position, height, rotation and style as integers.
     ''' </summary>
     Private _barcodeCustomSettings As BarcodeCustomSettings
-    Private Declare Ansi Sub openport Lib "tsclib.dll" Alias "openport" (ByRef PrinterName As String)
+    Private Declare Ansi Sub openport Lib "tsclib.dll" Alias "openport" (<MarshalAs(UnmanagedType.LPStr)> ByVal PrinterName As String)
     Private Declare Ansi Sub closeport Lib "tsclib.dll" Alias "closeport" ()
     Private Declare Ansi Sub sendcommand Lib "tsclib.dll" Alias "sendcommand" (ByRef command As String)
-    Private Declare Ansi Sub setup Lib "tsclib.dll" Alias "setup" (ByRef LabelWidth As String, ByRef LabelHeight As String, ByRef Speed As String, ByRef Density As String, ByRef Sensor As String, ByRef Vertical As String, ByRef Offset As String)
+    Private Declare Ansi Sub setup Lib "tsclib.dll" Alias "setup" (<MarshalAs(UnmanagedType.LPStr)> ByVal LabelWidth As String, <MarshalAs(UnmanagedType.LPStr)> ByVal LabelHeight As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Speed As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Density As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Sensor As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Vertical As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Offset As String)
     Private Declare Ansi Sub downloadpcx Lib "tsclib.dll" Alias "downloadpcx" (ByRef Filename As String, ByRef ImageName As String)
-    Private Declare Ansi Sub barcode Lib "tsclib.dll" Alias "barcode" (ByRef X As String, ByRef Y As String, ByRef CodeType As String, ByRef Height As String, ByRef Readable As String, ByRef Rotation As String, ByRef Narrow As String, ByRef Wide As String, ByRef Code As String)
+    Private Declare Ansi Sub barcode Lib "tsclib.dll" Alias "barcode" (<MarshalAs(UnmanagedType.LPStr)> ByVal X As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Y As String, <MarshalAs(UnmanagedType.LPStr)> ByVal CodeType As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Height As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Readable As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Rotation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Narrow As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Wide As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Code As String)
     Private Declare Ansi Sub printerfont Lib "tsclib.dll" Alias "printerfont" (ByRef X As String, ByRef Y As String, ByRef FontName As String, ByRef Rotation As String, ByRef Xmul As String, ByRef Ymul As String, ByRef Content As String)
     Private Declare Ansi Sub ClearBuffer_tsc Lib "tsclib.dll" Alias "clearbuffer" ()
-    Private Declare Ansi Sub printlabel Lib "tsclib.dll" Alias "printlabel" (ByRef NumberOfSet As String, ByRef NumberOfCopy As String)
+    Private Declare Ansi Sub printlabel Lib "tsclib.dll" Alias "printlabel" (<MarshalAs(UnmanagedType.LPStr)> ByVal NumberOfSet As String, <MarshalAs(UnmanagedType.LPStr)> ByVal NumberOfCopy As String)
     Private Declare Ansi Sub formfeed Lib "tsclib.dll" Alias "formfeed" ()
     Private Declare Ansi Sub nobackfeed Lib "tsclib.dll" Alias "nobackfeed" ()
-    Private Declare Ansi Sub windowsfont Lib "tsclib.dll" Alias "windowsfont" (ByVal X As Integer, ByVal Y As Integer, ByVal FontHeight As Integer, ByVal Rotation As Integer, ByVal fontstyle As Integer, ByVal fontunderline As Integer, ByRef FaceName As String, ByRef TextContent As String)
+    Private Declare Ansi Sub windowsfont Lib "tsclib.dll" Alias "windowsfont" (ByVal X As Integer, ByVal Y As Integer, ByVal FontHeight As Integer, ByVal Rotation As Integer, ByVal fontstyle As Integer, ByVal fontunderline As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal FaceName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal TextContent As String)
 
     Private Declare Function ClosePrinter Lib "winspool.drv" (ByVal hPrinter As Int32) As Int32
     Private Declare Function EndDocPrinter Lib "winspool.drv" (ByVal hPrinter As Int32) As Int32
     Private Declare Function EndPagePrinter Lib "winspool.drv" (ByVal hPrinter As Int32) As Int32
-    Private Declare Function OpenPrinter Lib "winspool.drv" Alias "OpenPrinterA" (ByRef pPrinterName As String, ByRef phPrinter As Int32, ByVal pDefault As Int32) As Int32
+    Private Declare Function OpenPrinter Lib "winspool.drv" Alias "OpenPrinterA" (<MarshalAs(UnmanagedType.LPStr)> ByVal pPrinterName As String, ByRef phPrinter As Int32, ByVal pDefault As Int32) As Int32
     Private Declare Function StartDocPrinter Lib "winspool.drv" Alias "StartDocPrinterA" (ByVal hPrinter As Int32, ByVal Level As Int32, ByRef pDocInfo As DOCINFO) As Int32
     Private Declare Function StartPagePrinter Lib "winspool.drv" (ByVal hPrinter As Int32) As Int32
-    Private Declare Function WritePrinter Lib "winspool.drv" (ByVal hPrinter As Int32, ByRef pBuf As String, ByVal cdBuf As Int32, ByRef pcWritten As Int32) As Int32
+    Private Declare Function WritePrinter Lib "winspool.drv" (ByVal hPrinter As Int32, <MarshalAs(UnmanagedType.LPStr)> ByVal pBuf As String, ByVal cdBuf As Int32, ByRef pcWritten As Int32) As Int32
     Public Sub QcBarcodePrint(pMethod As Integer, pPrinter As String, barNumber As String, midMyung As String)
         'Argument
         ' pMethod : 출력 방식

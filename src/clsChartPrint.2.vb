@@ -2,17 +2,17 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Drawing.Printing
-Imports cspModCommon.modCommon
-Imports cspModCommon.SendKeys
-Imports cspModCommon.basGlobal
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModCommon.SendKeys
+Imports pelnodexModCommon.basGlobal
 Imports System.IO
 
 
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Imports DevExpress.Utils
-Imports cspVarSetup.modVariableSetup
-Imports cspCalculateStructure.clsCalculateStructure
+Imports pelnodexVarSetup.modVariableSetup
+Imports pelnodexCalculateStructure.clsCalculateStructure
 Imports System.Data.SqlClient
 
 Imports System.Data.OleDb
@@ -31,7 +31,7 @@ Partial Public Class clsChartPrint
     ''' each print job stops after one page.
     ''' </summary>
     Public Sub CPrint05(Sender As Object, e As PrintPageEventArgs)
-        Dim g As New cspDrawPrint.clsDrawPrint
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
 
         ' Every sheet here passes the same values, so the row and column numbers below are laid
         ' out against this setting.
@@ -89,7 +89,7 @@ Partial Public Class clsChartPrint
     ''' stripping.
     ''' </summary>
     Public Sub CPrint07(Sender As Object, e As PrintPageEventArgs)
-        Dim g As New cspDrawPrint.clsDrawPrint
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
 
 
         g.Set_Position(e, 53, 74)
@@ -128,7 +128,7 @@ Partial Public Class clsChartPrint
     ''' This sheet draws its own grid, title and logo instead of filling a preprinted form.
     ''' </summary>
     Public Sub CPrint09(Sender As Object, e As PrintPageEventArgs)
-        Dim g As New cspDrawPrint.clsDrawPrint
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
 
         g.Set_Position(e, 53, 74)
 
@@ -269,7 +269,7 @@ Partial Public Class clsChartPrint
     End Sub
 
     Public Sub CPrint10(Sender As Object, e As PrintPageEventArgs)
-        Dim g As New cspDrawPrint.clsDrawPrint
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
         g.Set_Position(e, 53, 74)
 
         g.Font("바탕", 14, 1)
@@ -308,7 +308,7 @@ Partial Public Class clsChartPrint
     End Sub
 
     Public Sub CPrint11(Sender As Object, e As PrintPageEventArgs)
-        Dim g As New cspDrawPrint.clsDrawPrint
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
         ' The time is taken once per page, when printing starts, and not from the visit record.
         Dim VnowTime1 As String = Format(Date.Now, "HH:mm")
         g.Set_Position(e, 53, 74)

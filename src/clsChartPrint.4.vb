@@ -1,7 +1,7 @@
 Option Explicit On
 
-Imports cspDrawPrint
-Imports cspCalculateStructure.clsCalculateStructure
+Imports pelnodexDrawPrint
+Imports pelnodexCalculateStructure.clsCalculateStructure
 
 Partial Public Class clsChartPrint
 

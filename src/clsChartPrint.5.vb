@@ -15,7 +15,7 @@ Partial Public Class clsChartPrint
     Public Sub CPrint36(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         ' The signature matches a PrintPage handler. No layout in this class sets e.HasMorePages,
         ' so each one prints exactly one page.
-        Dim CllD As New cspDrawPrint.clsDrawPrint
+        Dim CllD As New pelnodexDrawPrint.clsDrawPrint
 
         ' All layouts pass the same 53 and 74 here, so their cell numbers share one grid.
         Call CllD.Set_Position(e, 53, 74)
@@ -70,7 +70,7 @@ Partial Public Class clsChartPrint
     '----------------------------------------------------------------------------------------------------------
     '-- 첫 내원 접수증
     Public Sub CPrint39(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim CllD As New cspDrawPrint.clsDrawPrint
+        Dim CllD As New pelnodexDrawPrint.clsDrawPrint
 
         Call CllD.Set_Position(e, 53, 74)
 
@@ -126,7 +126,7 @@ Partial Public Class clsChartPrint
     '----------------------------------------------------------------------------------------------------------
     '-- 파일접수증 B
     Public Sub CPrint41(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim CllD As New cspDrawPrint.clsDrawPrint
+        Dim CllD As New pelnodexDrawPrint.clsDrawPrint
 
         Call CllD.Set_Position(e, 53, 74)
 
@@ -175,7 +175,7 @@ Partial Public Class clsChartPrint
     '----------------------------------------------------------------------------------------------------------
     '-- 상담전표
     Public Sub CPrint42(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim CllD As New cspDrawPrint.clsDrawPrint
+        Dim CllD As New pelnodexDrawPrint.clsDrawPrint
 
         Call CllD.Set_Position(e, 53, 74)
 
@@ -221,7 +221,7 @@ Partial Public Class clsChartPrint
     ''' per digit.
     ''' </summary>
     Public Sub CPrint45(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim CllD As New cspDrawPrint.clsDrawPrint
+        Dim CllD As New pelnodexDrawPrint.clsDrawPrint
         Call CllD.Set_Position(e, 53, 74)
 
         Call CllD.Font("바탕", 13, FontStyle.Bold)
@@ -270,7 +270,7 @@ Partial Public Class clsChartPrint
     '----------------------------------------------------------------------------------------------------------
     '-- 초진진단
     Public Sub CPrint46(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim CllD As New cspDrawPrint.clsDrawPrint
+        Dim CllD As New pelnodexDrawPrint.clsDrawPrint
 
         Call CllD.Set_Position(e, 53, 74)
 

@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
-Imports cspDrawPrint.clsDrawPrint
-Imports cspModCommon
+Imports pelnodexDrawPrint.clsDrawPrint
+Imports pelnodexModCommon
 Partial Public Class clsChartPrint
 
 
@@ -11,7 +11,7 @@ Partial Public Class clsChartPrint
     ''' _chartRecord and _patient, so they must be filled before printing starts.
     ''' </summary>
     Public Sub CPrint55(ByVal Sender As Object, ByVal e As PrintPageEventArgs)
-        Dim f As New cspDrawPrint.clsDrawPrint
+        Dim f As New pelnodexDrawPrint.clsDrawPrint
         Dim xTime As String
 
         xTime = Format(Date.Now, "HH:mm")
@@ -171,7 +171,7 @@ Partial Public Class clsChartPrint
     ''' Draws the second sheet layout on a 53 x 80 grid, with rows reaching 78.
     ''' </summary>
     Public Sub CPrint56(ByVal Sender As Object, ByVal e As PrintPageEventArgs)
-        Dim f As New cspDrawPrint.clsDrawPrint
+        Dim f As New pelnodexDrawPrint.clsDrawPrint
 
         f.Set_Position(e, 53, 80)
         Dim strPath As String

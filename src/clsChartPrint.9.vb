@@ -1,11 +1,11 @@
 Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.Windows.Forms
-Imports cspDrawPrint
-Imports cspModCommon.ModuleMdiEvents
-Imports cspModCommon.ModuleStatement
-Imports cspModels.ModuleDB
-Imports cspVarSetup.ModuleGData
+Imports pelnodexDrawPrint
+Imports pelnodexModCommon.ModuleMdiEvents
+Imports pelnodexModCommon.ModuleStatement
+Imports pelnodexModels.ModuleDB
+Imports pelnodexVarSetup.ModuleGData
 
 
 Partial Public Class clsChartPrint

@@ -1,10 +1,10 @@
 Imports VB = Microsoft.VisualBasic
 Imports System.Linq
-Imports cspModCommon.modCommon
+Imports pelnodexModCommon.modCommon
 Imports MySql.Data.MySqlClient
 Imports System.Windows.Forms
-Imports cspVarSetup.clsVarSetup
-Imports cspModels
+Imports pelnodexVarSetup.clsVarSetup
+Imports pelnodexModels
 
 Public Class clsSelfChart
 #Region "Self 용"
@@ -349,7 +349,7 @@ Public Class clsSelfChart
     End Function
 
     Private Sub cPrt_Printpage(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim DrawPrC As New cspDrawPrint.clsDrawPrint
+        Dim DrawPrC As New pelnodexDrawPrint.clsDrawPrint
         Dim vYear As String = ""
         Dim vMonth As String = ""
         Dim vDay As String = ""

@@ -121,12 +121,6 @@ Partial Public Class frmChPrint
         Call Me.Dispose()
     End Sub
 
-    Private Function SqlText(ByVal pValue As String) As String
-        ' Backslashes are doubled because MySQL string literals treat them as escapes. Quotes are
-        ' doubled to stay inside the literal. & "" turns Nothing into "".
-        Return Replace(Replace(pValue & "", "\", "\\"), "'", "''")
-    End Function
-
     Private Sub Message4Read(ByRef jojeR() As String)
         Dim Query As String
         Dim dTbl As DataTable

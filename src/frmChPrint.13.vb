@@ -1,16 +1,16 @@
 Imports FarPoint.Win
 
-Imports cspModCommon.modCommon
-Imports cspModCommon
-Imports cspModels.modelCherbang
-Imports cspCalculateStructure
-Imports cspCalculateStructure.calCherbang
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModCommon
+Imports pelnodexModels.modelCherbang
+Imports pelnodexCalculateStructure
+Imports pelnodexCalculateStructure.calCherbang
 Imports DevExpress.Utils.CommandLine
 
 Imports DevExpress.Utils.Extension
-Imports cspModComSpread
+Imports pelnodexModComSpread
 
-Imports cspDrawPrint.CreateGragpics
+Imports pelnodexDrawPrint.CreateGragpics
 
 Partial Public Class frmChPrint
     Inherits DevComponents.DotNetBar.OfficeForm

@@ -4,14 +4,14 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports soldaRia.modChDeclare
 Imports soldaRia.modCherbang
-Imports cspModCommon.modCommon
-Imports cspModCommon.modCommon.modCommonConst
-Imports cspModCommon.modCommon.modDbconDeclare
-Imports cspModels.modelChartPrt
-Imports cspModComSpread.modCommonSpd
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModCommon.modCommon.modCommonConst
+Imports pelnodexModCommon.modCommon.modDbconDeclare
+Imports pelnodexModels.modelChartPrt
+Imports pelnodexModComSpread.modCommonSpd
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
-Imports cspDrawPrint.CommonDraw
+Imports pelnodexDrawPrint.CommonDraw
 Imports System.Drawing.Printing
 Imports MySql.Data.MySqlClient
 Partial Public Class frmChPrint

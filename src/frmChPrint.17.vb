@@ -4,17 +4,17 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports System.Runtime.InteropServices
-Imports cspModCommon.modCommon
-Imports cspModComSpread.ModComSpread
-Imports cspModComSpread.ModComSpread.SpreadRecord
-Imports cspVarSetup.clsVarSetup
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModComSpread.ModComSpread
+Imports pelnodexModComSpread.ModComSpread.SpreadRecord
+Imports pelnodexVarSetup.clsVarSetup
 Imports System.Drawing.Printing
 Imports GrapeCity.Spreadsheet
 Imports ConvenientLib
 Imports MySql.Data.MySqlClient
 Imports DevExpress.Utils
-Imports cspModels.Model
-Imports cspDrawPrint.DrawForm
+Imports pelnodexModels.Model
+Imports pelnodexDrawPrint.DrawForm
 Imports GrapeCity.Spreadsheet.Constants
 Imports GrapeCity.Spreadsheet.Data
 
@@ -50,7 +50,7 @@ Module modCherbang
 	Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Long, ByVal lpFileName As String) As Long
 	Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Long, ByVal wMsg As Long, ByVal wParam As Long, ByVal lParam As Long) As Long
 	Public LoadingHwnd As Long
-	Public CurrentUserRecord As cspVarSetup.clsVarSetup.userRecord
+	Public CurrentUserRecord As pelnodexVarSetup.clsVarSetup.userRecord
 
 	''' <summary>
 	''' Quotes and backslashes are escaped for a quoted MySQL literal, and Nothing becomes an empty
@@ -92,7 +92,7 @@ Module modCherbang
 			' below.
 			sql = sql & " ORDER BY kb_gyobu ASC "
 
-			dt = cspModCommon.modCommon.My_SELECT(cspModCommon.modCommon.myCon, sql, cspModCommon.modCommon.WSREC.DBDir)
+			dt = pelnodexModCommon.modCommon.My_SELECT(pelnodexModCommon.modCommon.myCon, sql, pelnodexModCommon.modCommon.WSREC.DBDir)
 			' On no rows the result is False and the combo stays empty, since it was cleared
 			' before the query.
 			If dt.Rows.Count = 0 Then

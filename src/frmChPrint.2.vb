@@ -12,7 +12,7 @@ Partial Public Class frmChPrint
     ''' </summary>
     Private FormLoadChk As Boolean = False
 
-    Dim _drawPrinter As New cspDrawPrint.clsDrawPrint
+    Dim _drawPrinter As New pelnodexDrawPrint.clsDrawPrint
 
     Private Sub frmChPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FormLoadChk = True

@@ -1,9 +1,9 @@
 Imports soldaRia.modCherbang
 Imports soldaRia.modHanbang
-Imports cspCalculateStructure.ModuleOrderCalc
+Imports pelnodexCalculateStructure.ModuleOrderCalc
 Imports soldaRia.modCherbangBill
-Imports cspDrawPrint.clsDrawPrint
-Imports cspModCommon.modCommon
+Imports pelnodexDrawPrint.clsDrawPrint
+Imports pelnodexModCommon.modCommon
 Imports System.Drawing.Printing
 
 Partial Public Class frmChPrint

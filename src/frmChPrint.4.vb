@@ -1,4 +1,4 @@
-Imports cspModCommon
+Imports pelnodexModCommon
 Imports System.IO
 Imports System.Drawing.Printing
 Imports MySql.Data.MySqlClient

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Imports System.Drawing
-Imports cspModCommon.modCommon
+Imports pelnodexModCommon.modCommon
 
 Partial Public Class frmChPrint
     Inherits DevComponents.DotNetBar.OfficeForm

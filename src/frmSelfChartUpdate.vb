@@ -1,5 +1,5 @@
-Imports cspCalculateStructure.clsCal
-Imports cspModCommon.modCommon
+Imports pelnodexCalculateStructure.clsCal
+Imports pelnodexModCommon.modCommon
 
 Public Class frmSelfChartUpdate
     Friend cR As frmSelfChart.CprtRecord

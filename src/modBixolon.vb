@@ -109,9 +109,9 @@ Public Module modBixolon
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     ''' Prototype  ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-    Public Declare Function ConnectPrinter Lib "bxllib.dll" (ByVal szPrinterName As String) As Boolean
+    Public Declare Function ConnectPrinter Lib "bxllib.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal szPrinterName As String) As Boolean
     Public Declare Function DisconnectPrinter Lib "bxllib.dll" () As Boolean
-    Public Declare Function Print1DBarcode Lib "bxllib.dll" (ByVal nHorizontalPos As Integer, ByVal nVerticalPos As Integer, ByVal nBarcodeType As Integer, ByVal nNarrowBarWidth As Integer, ByVal nWideBarWidth As Integer, ByVal nBarcodeHeight As Integer, ByVal nRotation As Integer, ByVal bHRI As Boolean, ByVal pData As String) As Boolean
+    Public Declare Function Print1DBarcode Lib "bxllib.dll" (ByVal nHorizontalPos As Integer, ByVal nVerticalPos As Integer, ByVal nBarcodeType As Integer, ByVal nNarrowBarWidth As Integer, ByVal nWideBarWidth As Integer, ByVal nBarcodeHeight As Integer, ByVal nRotation As Integer, ByVal bHRI As Boolean, <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintDeviceFont Lib "bxllib.dll" (ByVal nHorizontalPos As Integer, ByVal nVerticalPos As Integer, ByVal nFontName As Integer, ByVal nHorizontalMulti As Integer, ByVal nVerticalMulti As Integer, ByVal nRotation As Integer, ByVal bBold As Boolean, ByVal szText As String) As Boolean
     ''' <summary>
     ''' This is the same DLL as bxllib.dll, because Windows file names ignore case. LPWStr sends the
@@ -122,7 +122,7 @@ Public Module modBixolon
     ''' <summary>
     ''' bDataCompression may be omitted, in which case False is passed.
     ''' </summary>
-    Public Declare Function PrintTrueFont Lib "bxllib.dll" (ByVal nXPos As Integer, ByVal nYPos As Integer, ByVal strFontName As String, ByVal nFontSize As Integer, ByVal nRotaion As Integer, ByVal bItalic As Boolean, ByVal bBold As Boolean, ByVal bUnderline As Boolean, ByVal strText As String, Optional ByVal bDataCompression As Boolean = False) As Boolean
+    Public Declare Function PrintTrueFont Lib "bxllib.dll" (ByVal nXPos As Integer, ByVal nYPos As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal strFontName As String, ByVal nFontSize As Integer, ByVal nRotaion As Integer, ByVal bItalic As Boolean, ByVal bBold As Boolean, ByVal bUnderline As Boolean, <MarshalAs(UnmanagedType.LPStr)> ByVal strText As String, Optional ByVal bDataCompression As Boolean = False) As Boolean
     Public Declare Function SetConfigOfPrinter Lib "bxllib.dll" (ByVal nSpeed As Integer, ByVal nDensity As Integer, ByVal nOrientation As Integer, ByVal bAutoCut As Boolean, ByVal nCuttingPeriod As Integer, ByVal bBackFeeding As Boolean) As Boolean
     Public Declare Function Prints Lib "bxllib.dll" (ByVal nLabelSet As Integer, ByVal nCopiesOfEachLabel As Integer) As Boolean
     Public Declare Function SetPaper Lib "bxllib.dll" (ByVal nHorizontalMagin As Integer, ByVal nVerticalMargin As Integer, ByVal nPaperWidth As Integer, ByVal nPaperLength As Integer, ByVal nMediaType As Integer, ByVal nOffSet As Integer, ByVal nGapLengthORThicknessOfBlackLine As Integer) As Boolean

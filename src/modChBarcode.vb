@@ -9,7 +9,7 @@ Module modChBarcode
     ''' </summary>
     ''' <param name="strData">입력문자열</param>
     ''' <param name="strRetData">출력비트맵</param>
-    Public Declare Function EDBInker Lib "EDBmaker.dll" (ByVal strData As String, ByVal strRetData As String) As Long
+    Public Declare Function EDBInker Lib "EDBmaker.dll" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal strData As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal strRetData As String) As Long
 
     ''' <summary>
     ''' 문자열을 input으로 입력받아 2D 이모지를 리턴.

@@ -1,5 +1,5 @@
 Imports cspLibrary
-Imports cspModels
+Imports pelnodexModels
 
 Namespace Bix
 
