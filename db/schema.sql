@@ -56,3 +56,23 @@ CREATE TABLE IF NOT EXISTS `programlog` (
   pl_program VARCHAR(60), pl_form VARCHAR(60), pl_chart VARCHAR(10), pl_suname VARCHAR(40), pl_content VARCHAR(200),
   pl_etc1 VARCHAR(100), pl_etc2 VARCHAR(100), pl_etc3 VARCHAR(100), pl_etc4 VARCHAR(100), pl_etc5 VARCHAR(100)
 );
+
+-- ==== prescription: clsChPrint, frmChPrint ====
+
+-- ---- end of prescription ----
+
+-- ==== chart covers: clsChartPrint ====
+
+-- ---- end of chart covers ----
+
+-- ==== chart-cover designer: clsSelfChart ====
+
+-- ---- end of chart-cover designer ----
+
+-- ==== labels: clsBarcode, Lab ====
+
+-- ---- end of labels ----
+
+-- ==== spread templates: SPrint, ToosukRecord ====
+
+-- ---- end of spread templates ----
