@@ -50,6 +50,12 @@ CREATE TABLE IF NOT EXISTS `codemyung` (
   PRIMARY KEY (cm_gubun, cm_code)
 );
 
+-- 용법 (usage codes of a kind: yb_hang; yb_trans is the patient's wording)
+CREATE TABLE IF NOT EXISTS `yb` (
+  yb_hang VARCHAR(2) NOT NULL, yb_code VARCHAR(10) NOT NULL, yb_myung VARCHAR(100) NOT NULL DEFAULT '', yb_trans VARCHAR(100) NOT NULL DEFAULT '',
+  PRIMARY KEY (yb_hang, yb_code)
+);
+
 -- 프로그램 로그
 CREATE TABLE IF NOT EXISTS `programlog` (
   pl_seq INT AUTO_INCREMENT PRIMARY KEY, pl_time DATETIME NOT NULL, pl_gubun VARCHAR(20), pl_userid VARCHAR(20), pl_username VARCHAR(40),

@@ -39,6 +39,18 @@ Partial Public Module modCommon
     End Function
 
     ''' <summary>
+    ''' The text of a usage (용법) code of a kind (항, e.g. "01" 내복, "03" 주사) from table yb; with Trans the
+    ''' patient's wording (yb_trans) when there is one. pWecode, the drug's external code, is not needed for it.
+    ''' </summary>
+    Public Function YongbupNameSeek(con As MySqlConnection, pHang As String, pYongbup As String, Optional pWecode As String = "", Optional Trans As Boolean = False) As String
+        Using dt = My_SELECT(con, "SELECT yb_myung, yb_trans FROM yb WHERE yb_hang = '" & MySqlHelper.EscapeString(pHang & "") & "' AND yb_code = '" & MySqlHelper.EscapeString(Trim(pYongbup & "")) & "'", WSREC.DBDir)
+            If dt.Rows.Count = 0 Then Return ""
+            Dim transText = Trim(dt.Rows(0)("yb_trans") & "")
+            Return If(Trans AndAlso transText <> "", transText, Trim(dt.Rows(0)("yb_myung") & ""))
+        End Using
+    End Function
+
+    ''' <summary>
     ''' Age on pYmd from a resident number (yyMMdd, then the century/sex digit): three digits of years and
     ''' two of months ("03507" is 35 years 7 months); pSex becomes "M" or "F".
     ''' </summary>
