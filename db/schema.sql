@@ -38,6 +38,7 @@ CREATE TABLE IF NOT EXISTS `bh` (
 CREATE TABLE IF NOT EXISTS `doctor` (
   doctor_code VARCHAR(4) NOT NULL, doctor_ymd VARCHAR(8) NOT NULL, doctor_myung VARCHAR(40) NOT NULL DEFAULT '',
   doctor_kwamok VARCHAR(4) NOT NULL DEFAULT '', doctor_saup VARCHAR(2) NOT NULL DEFAULT '', doctor_jungji VARCHAR(8) NOT NULL DEFAULT '',
+  doctor_jongbl VARCHAR(20) NOT NULL DEFAULT '', doctor_license VARCHAR(20) NOT NULL DEFAULT '', doctor_sign MEDIUMBLOB,
   PRIMARY KEY (doctor_code, doctor_ymd)
 );
 
@@ -64,6 +65,78 @@ CREATE TABLE IF NOT EXISTS `programlog` (
 );
 
 -- ==== prescription: clsChPrint, frmChPrint ====
+-- Monthly tables of a clinic's database (jr1.kb202401, ...) are made from kb, jy, jr, jc and js (TableCreate).
+-- 교부 (issue numbers of a visit's prescriptions)
+CREATE TABLE IF NOT EXISTS `kb` (
+  kb_saup VARCHAR(2) NOT NULL, kb_weibgu VARCHAR(1) NOT NULL DEFAULT '2', kb_chart VARCHAR(10) NOT NULL, kb_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  kb_jinchal VARCHAR(4) NOT NULL DEFAULT '', kb_ymd VARCHAR(8) NOT NULL, kb_gyobu INT NOT NULL, kb_gigan INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (kb_saup, kb_ymd, kb_gyobu)
+);
+-- 처방 (drug and injection lines; jy_etc4 char 3 = '1' once printed)
+CREATE TABLE IF NOT EXISTS `jy` (
+  jy_saup VARCHAR(2) NOT NULL, jy_weibgu VARCHAR(1) NOT NULL DEFAULT '2', jy_chart VARCHAR(10) NOT NULL, jy_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  jy_jinchal VARCHAR(4) NOT NULL DEFAULT '', jy_ymd VARCHAR(8) NOT NULL, jy_gyobu INT NOT NULL DEFAULT 0, jy_dup INT NOT NULL DEFAULT 0,
+  jy_hcode VARCHAR(2) NOT NULL DEFAULT '', jy_mcode VARCHAR(2) NOT NULL DEFAULT '', jy_yscode VARCHAR(20) NOT NULL DEFAULT '', jy_gu VARCHAR(1) NOT NULL DEFAULT '',
+  jy_wecode VARCHAR(20) NOT NULL DEFAULT '', jy_ilto DOUBLE NOT NULL DEFAULT 0, jy_haesu INT NOT NULL DEFAULT 0, jy_chongto INT NOT NULL DEFAULT 0,
+  jy_htoyak DOUBLE NOT NULL DEFAULT 0, jy_yongbup VARCHAR(10) NOT NULL DEFAULT '', jy_chamgo VARCHAR(100) NOT NULL DEFAULT '', jy_giwang VARCHAR(1) NOT NULL DEFAULT '',
+  jy_etc4 VARCHAR(10) NOT NULL DEFAULT '000', jy_etc25 VARCHAR(40) NOT NULL DEFAULT '', jy_notpulv VARCHAR(1) NOT NULL DEFAULT '', jy_jrauto INT NOT NULL DEFAULT 0,
+  jy_dc VARCHAR(1) NOT NULL DEFAULT ''
+);
+-- 진료 (visits)
+CREATE TABLE IF NOT EXISTS `jr` (
+  jr_auto INT AUTO_INCREMENT PRIMARY KEY, jr_saup VARCHAR(2) NOT NULL, jr_weibgu VARCHAR(1) NOT NULL DEFAULT '2', jr_chart VARCHAR(10) NOT NULL,
+  jr_yuhyung VARCHAR(2) NOT NULL DEFAULT '', jr_jinchal VARCHAR(4) NOT NULL DEFAULT '', jr_ymd VARCHAR(8) NOT NULL, jr_chojae VARCHAR(1) NOT NULL DEFAULT '',
+  jr_gongsang VARCHAR(1) NOT NULL DEFAULT '', jr_sjhuhyu VARCHAR(1) NOT NULL DEFAULT '', jr_pulv VARCHAR(1) NOT NULL DEFAULT '', jr_gongje VARCHAR(1) NOT NULL DEFAULT '',
+  jr_etc1 VARCHAR(10) NOT NULL DEFAULT '', jr_etc2 VARCHAR(10) NOT NULL DEFAULT '', jr_etc13 VARCHAR(10) NOT NULL DEFAULT '', jr_dc VARCHAR(1) NOT NULL DEFAULT ''
+);
+-- 참고 (remarks of a visit; jc_chgubun '2' for the pharmacy)
+CREATE TABLE IF NOT EXISTS `jc` (
+  jc_saup VARCHAR(2) NOT NULL, jc_weibgu VARCHAR(1) NOT NULL DEFAULT '2', jc_chart VARCHAR(10) NOT NULL, jc_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  jc_jinchal VARCHAR(4) NOT NULL DEFAULT '', jc_ymd VARCHAR(8) NOT NULL, jc_chgubun VARCHAR(1) NOT NULL DEFAULT '', jc_dup INT NOT NULL DEFAULT 0,
+  jc_chamgo VARCHAR(200) NOT NULL DEFAULT ''
+);
+-- 상병 (diseases of a visit)
+CREATE TABLE IF NOT EXISTS `js` (
+  js_saup VARCHAR(2) NOT NULL, js_weibgu VARCHAR(1) NOT NULL DEFAULT '2', js_chart VARCHAR(10) NOT NULL, js_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  js_jinchal VARCHAR(4) NOT NULL DEFAULT '', js_ymd VARCHAR(8) NOT NULL, js_dd VARCHAR(2) NOT NULL DEFAULT '', js_dup INT NOT NULL DEFAULT 0,
+  js_skcode VARCHAR(10) NOT NULL DEFAULT '', js_specialcode VARCHAR(10) NOT NULL DEFAULT '', js_sanghae VARCHAR(1) NOT NULL DEFAULT ''
+);
+-- 약품 (drug master: ys_hmcode = 항 + 목, ys_yakgu above '2' for drugs, ys_etc2 '1'/'2' for dispensed drugs)
+CREATE TABLE IF NOT EXISTS `ys` (
+  ys_code VARCHAR(20) NOT NULL PRIMARY KEY, ys_hmcode VARCHAR(4) NOT NULL DEFAULT '', ys_yakgu VARCHAR(1) NOT NULL DEFAULT '', ys_etc2 VARCHAR(1) NOT NULL DEFAULT ''
+);
+-- 약품코드 (a drug's claim code and printed name from jk_ymd on; jk_daeche 'Y' = no substitution)
+CREATE TABLE IF NOT EXISTS `jk` (
+  jk_code VARCHAR(20) NOT NULL, jk_ymd VARCHAR(8) NOT NULL, jk_ycode VARCHAR(20) NOT NULL DEFAULT '', jk_engmyung VARCHAR(100) NOT NULL DEFAULT '',
+  jk_daeche VARCHAR(1) NOT NULL DEFAULT '', PRIMARY KEY (jk_code, jk_ymd)
+);
+-- 입원 (admissions; ch_endymd '' while admitted)
+CREATE TABLE IF NOT EXISTS `ich` (
+  ch_saup VARCHAR(2) NOT NULL, ch_chart VARCHAR(10) NOT NULL, ch_yuhyung VARCHAR(2) NOT NULL DEFAULT '', ch_startymd VARCHAR(8) NOT NULL,
+  ch_endymd VARCHAR(8) NOT NULL DEFAULT ''
+);
+-- 본인부담구분 메시지 (inpatient: msg2 by resident number, outpatient: msg4 by chart)
+CREATE TABLE IF NOT EXISTS `nmessage2` (
+  msg2_saup VARCHAR(2) NOT NULL, msg2_ymd VARCHAR(8) NOT NULL, msg2_jumin VARCHAR(64) NOT NULL DEFAULT '', msg2_suname VARCHAR(40) NOT NULL DEFAULT '',
+  msg2_jinchal VARCHAR(4) NOT NULL DEFAULT '', msg2_yuhyung VARCHAR(2) NOT NULL DEFAULT '', msg2_specialcode VARCHAR(10) NOT NULL DEFAULT ''
+);
+CREATE TABLE IF NOT EXISTS `nmessage4` (
+  msg4_saup VARCHAR(2) NOT NULL, msg4_weibgu VARCHAR(1) NOT NULL DEFAULT '2', msg4_chart VARCHAR(10) NOT NULL, msg4_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  msg4_jinchal VARCHAR(4) NOT NULL DEFAULT '', msg4_ymd VARCHAR(8) NOT NULL, msg4_gubun VARCHAR(1) NOT NULL DEFAULT '0', msg4_specialcode VARCHAR(10) NOT NULL DEFAULT ''
+);
+-- DUR 사유 (drug-interaction reasons of a visit)
+CREATE TABLE IF NOT EXISTS `durreason` (
+  durr_saup VARCHAR(2) NOT NULL, durr_weibgu VARCHAR(1) NOT NULL DEFAULT '2', durr_chart VARCHAR(10) NOT NULL, durr_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  durr_jinchal VARCHAR(4) NOT NULL DEFAULT '', durr_ymd VARCHAR(8) NOT NULL, durr_wecode VARCHAR(20) NOT NULL DEFAULT '',
+  durr_reason VARCHAR(200) NOT NULL DEFAULT '', durr_message VARCHAR(400) NOT NULL DEFAULT ''
+);
+-- 전자처방전 (issued electronic prescriptions)
+CREATE TABLE IF NOT EXISTS `electronicpreslist` (
+  ep_saup VARCHAR(2) NOT NULL, ep_chart VARCHAR(10) NOT NULL, ep_ymd VARCHAR(8) NOT NULL, ep_gyobu INT NOT NULL, ep_elecno VARCHAR(40) NOT NULL DEFAULT '',
+  PRIMARY KEY (ep_saup, ep_ymd, ep_gyobu)
+);
+-- 산재 사업장 (industrial-accident workplaces)
+CREATE TABLE IF NOT EXISTS `saupkiho` (saupkiho_code VARCHAR(15) NOT NULL PRIMARY KEY, saupkiho_myung VARCHAR(60) NOT NULL DEFAULT '');
 
 -- ---- end of prescription ----
 

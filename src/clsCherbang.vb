@@ -65,6 +65,7 @@ Public Class clsChPrint
         Optional tLoadingHwnd As Int64 = 0, Optional ShowMessage As Boolean = True, Optional ByVal boType As String = "", Optional ByVal oisKiosk As Boolean = False, Optional ByVal prtImg As Boolean = False,
         Optional ByVal printerName As String = ""
         )
+        myCon = tmyCon : WSREC = wSurec : WKSREC = wKSurec : LoadingHwnd = tLoadingHwnd
         CurrentUserRecord = tUser
 
         ' A blank or whitespace-only path falls back to the executable's folder.

@@ -395,6 +395,23 @@ Partial Public Class frmChPrint
         Call commonDLL.PrintPageSetup("처방전페이지", "3", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), "", "", , , BasePath)
     End Sub
 
+    Private Sub btnBarcode_Click(sender As Object, e As EventArgs) Handles btnBarcode.Click
+        Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
+        Dim LeftMargine As Integer
+        Dim TopMargine As Integer
+        Dim HeightMargine As Integer
+        Dim WidthMargine As Integer
+
+        ' Setup kind "2" is the barcode position and size.
+        Call PageSetupRead("2", LeftMargine, TopMargine, HeightMargine, WidthMargine)
+        Call commonDLL.PrintPageSetup("처방전바코드", "2", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), CStr(HeightMargine), CStr(WidthMargine), , , BasePath)
+    End Sub
+
+    Private Sub btnPageSetup_Click(sender As Object, e As EventArgs) Handles btnPageSetup.Click
+        ' 출력설정 opens its drop-down of 사인, 바코드 and 페이지.
+        btnPageSetup.Expanded = True
+    End Sub
+
     Private Sub btnExit_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles btnExit.Click
         Me.Dispose()
     End Sub

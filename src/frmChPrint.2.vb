@@ -7,7 +7,7 @@ Partial Public Class frmChPrint
     Private WithEvents picSendFax As System.Windows.Forms.PictureBox
 
     ''' <summary>
-    ''' Stays False through the constructor, including the skComboBox binding, and turns True only
+    ''' Stays False through the constructor, including the cmbSK binding, and turns True only
     ''' when Load runs.
     ''' </summary>
     Private FormLoadChk As Boolean = False
@@ -22,14 +22,14 @@ Partial Public Class frmChPrint
 
         ' InitializeComponent() 호출은 Windows Form 디자이너에 필요합니다.
         InitializeComponent()
-        ' Must run after InitializeComponent, which creates skComboBox; called earlier, it would
+        ' Must run after InitializeComponent, which creates cmbSK; called earlier, it would
         ' hit a Nothing reference.
         skComboSet()
 
     End Sub
 
     ''' <summary>
-    ''' Fills skComboBox with three choices whose stored value is the code letter and whose shown
+    ''' Fills cmbSK with three choices whose stored value is the code letter and whose shown
     ''' text is the labelled option.
     ''' </summary>
     Private Sub skComboSet()
@@ -42,9 +42,9 @@ Partial Public Class frmChPrint
 
         ' The bound items are KeyValuePair entries, so SelectedValue returns the code ("Y", "F" or
         ' "N") while the list shows the label.
-        skComboBox.DataSource = New BindingSource(dic, Nothing)
-        skComboBox.ValueMember = "key"
-        skComboBox.DisplayMember = "value"
+        cmbSK.DataSource = New BindingSource(dic, Nothing)
+        cmbSK.ValueMember = "key"
+        cmbSK.DisplayMember = "value"
     End Sub
 
     Private Sub PrintReady(pvForm As String)
