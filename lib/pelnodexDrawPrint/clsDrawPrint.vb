@@ -17,6 +17,10 @@ Public Class clsDrawPrint
 
     Private _area As RectangleF
     Private _cols, _rows As Single
+    ' Text units per page unit. Mono's printer Graphics (the one without visible bounds) places and
+    ' sizes text in device points whatever its page unit, so text goes there in points (0.72 a page
+    ' unit); elsewhere in page units. Text fonts are sized in these units (GraphicsUnit.World).
+    Private _k As Single
     Private _font As New Drawing.Font("굴림", 10)
     Private _pen As New Drawing.Pen(Brushes.Black, 1)
 
@@ -41,6 +45,7 @@ Public Class clsDrawPrint
 
     Private Sub SetGrid(gr As Graphics, area As RectangleF, Cols As Single, Rows As Single)
         g = gr : _area = area : _cols = Cols : _rows = Rows
+        _k = If(gr.VisibleClipBounds.IsEmpty, 0.72F, 1)
     End Sub
 
     ''' <summary>Page position of grid column x.</summary>
@@ -105,16 +110,19 @@ Public Class clsDrawPrint
                                Optional dX As Single = 0, Optional dY As Single = 0, Optional myFont As Drawing.Font = Nothing,
                                Optional PrintMode As Integer = -1, Optional Distribute As Boolean = False, Optional Spacing As Single = 0.45)
         If Text = "" Then Exit Sub
-        Dim f = If(myFont, _font)
+        Dim unit = g.PageUnit
+        If _k <> 1 Then g.PageUnit = GraphicsUnit.Point
+        Dim base = If(myFont, _font)
+        Dim f As New Drawing.Font(base.FontFamily, base.SizeInPoints / 0.72F * _k, base.Style, GraphicsUnit.World)
         Dim sf As New StringFormat(StringFormat.GenericTypographic)
         sf.FormatFlags = sf.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
-        Dim left = PX(Col1 + Spacing) + dX, right = PX(Col2 - Spacing) + dX
+        Dim left = (PX(Col1 + Spacing) + dX) * _k, right = (PX(Col2 - Spacing) + dX) * _k
         Dim w = g.MeasureString(Text, f, PointF.Empty, sf).Width
         If PrintMode <> -1 AndAlso w > right - left AndAlso right > left Then
-            f = New Drawing.Font(f.FontFamily, f.Size * (right - left) / w, f.Style, f.Unit)
+            f = New Drawing.Font(f.FontFamily, f.Size * (right - left) / w, f.Style, GraphicsUnit.World)
             w = right - left
         End If
-        Dim y = (PY(Row1) + PY(Row2) - f.GetHeight(g)) / 2 + dY
+        Dim y = (PY(Row1) + PY(Row2) + 2 * dY) * _k / 2 - f.GetHeight(g) / 2
         If Distribute AndAlso Text.Length > 1 Then
             Dim cw = Text.Select(Function(c) g.MeasureString(c, f, PointF.Empty, sf).Width).ToList()
             Dim gap = (right - left - cw.Sum()) / (Text.Length - 1)
@@ -127,5 +135,6 @@ Public Class clsDrawPrint
             Dim x = If(UCase(Align) = "R", right - w, If(UCase(Align) = "C", (left + right - w) / 2, left))
             g.DrawString(Text, f, Brushes.Black, x, y, sf)
         End If
+        g.PageUnit = unit
     End Sub
 End Class
