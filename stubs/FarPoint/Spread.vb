@@ -12,9 +12,11 @@
 '       draws page `page` (0-based) of the sheet into e.MarginBounds and returns True while further pages of this
 '       sheet follow. The used range is rows 0 to the last row holding data or a chart, columns 0 to the last one
 '       holding data or a chart. 1 pixel prints as 1/96 inch, scaled down when the used width is wider than the
-'       margins; pages are cut between rows. Each non-empty cell's text is drawn in its cell rectangle with its font
-'       (cell, else column, else the default font) and column alignment, not clipped (long text runs on to the right
-'       and down); an Image value is drawn stretched over its cell; each chart is drawn over the rows it covers.
+'       margins; pages are cut between rows. Each non-empty cell's text is drawn in its cell rectangle with its
+'       font (cell, else column, else the default font) and column alignment, not clipped (long text runs on to
+'       the right and down); an Image value is drawn stretched over its cell; each chart is drawn over the rows it
+'       covers. It draws in GraphicsUnit.Point and restores the unit: Mono's printing misplaces text drawn in the
+'       default Display unit.
 '   FpSpread.PrintSheet(sheetIndex As Integer)
 '       prints that sheet (-1: every sheet, one after the other) on the default printer through a PrintDocument.
 
@@ -152,9 +154,7 @@ Namespace FarPoint.Win.Spread
                 Return RowList.Count
             End Get
             Set(value As Integer)
-                While RowList.Count < value : RowList.Add(New Row(Me)) : End While
-                If RowList.Count > value Then RowList.RemoveRange(value, RowList.Count - value)
-                Changed()
+                Fit(RowList, value, Function() New Row(Me))
             End Set
         End Property
 
@@ -163,11 +163,15 @@ Namespace FarPoint.Win.Spread
                 Return ColList.Count
             End Get
             Set(value As Integer)
-                While ColList.Count < value : ColList.Add(New Column(Me)) : End While
-                If ColList.Count > value Then ColList.RemoveRange(value, ColList.Count - value)
-                Changed()
+                Fit(ColList, value, Function() New Column(Me))
             End Set
         End Property
+
+        Private Sub Fit(Of T)(list As List(Of T), count As Integer, make As Func(Of T))
+            While list.Count < count : list.Add(make()) : End While
+            If list.Count > count Then list.RemoveRange(count, list.Count - count)
+            Changed()
+        End Sub
 
         ' Headers grow to the rows and columns their designers address; sheets don't.
         Friend Function RowAt(i As Integer) As Row
@@ -189,7 +193,9 @@ Namespace FarPoint.Win.Spread
         ''' <summary>Sizes, counts or labels changed.</summary>
         Friend MustOverride Sub Changed()
         ''' <summary>Only cell contents changed.</summary>
-        Friend MustOverride Sub Repaint()
+        Friend Overridable Sub Repaint()
+            Changed()
+        End Sub
     End Class
 
     <Serializable>
@@ -208,19 +214,16 @@ Namespace FarPoint.Win.Spread
         Friend Overrides Sub Changed()
             Parent?.Changed()
         End Sub
-
-        Friend Overrides Sub Repaint()
-            Parent?.Changed()
-        End Sub
     End Class
 
     <Serializable>
     Public Class Cell
-        Private ReadOnly R As Row, C As Integer
+        Private ReadOnly C As Integer
         Private V As Object
+        Public ReadOnly Property Row As Row
 
         Friend Sub New(row As Row, column As Integer)
-            R = row
+            Me.Row = row
             C = column
         End Sub
 
@@ -230,7 +233,7 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(value As Object)
                 V = value
-                R.Area.Repaint()
+                Row.Area.Repaint()
             End Set
         End Property
 
@@ -246,15 +249,9 @@ Namespace FarPoint.Win.Spread
         Public Property Tag As Object
         Public Property Font As Font
 
-        Public ReadOnly Property Row As Row
-            Get
-                Return R
-            End Get
-        End Property
-
         Public ReadOnly Property Column As Column
             Get
-                Return R.Area.ColAt(C)
+                Return Row.Area.ColAt(C)
             End Get
         End Property
 
@@ -497,6 +494,12 @@ Namespace FarPoint.Win.Spread
             Return If(c >= 26, Letters(c \ 26 - 1), "") & ChrW(65 + c Mod 26)
         End Function
 
+        Friend Shared Function CellFormat(col As Column, flags As StringFormatFlags) As StringFormat
+            Return New StringFormat(flags) With {
+                .Alignment = {StringAlignment.Near, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(col.HorizontalAlignment),
+                .LineAlignment = {StringAlignment.Center, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(col.VerticalAlignment)}
+        End Function
+
         Friend Overrides Sub Changed()
             If Not Initializing Then Owner?.SyncLayout(Me)
         End Sub
@@ -541,7 +544,9 @@ Namespace FarPoint.Win.Spread
                 While lastR + 1 < RowCount AndAlso rowY(lastR + 1) < ch.Rectangle.Bottom : lastR += 1 : End While
             Next
             If lastR < 0 OrElse usedW <= 0 Then Return False
-            Dim b = e.MarginBounds, g = e.Graphics, scale = Math.Min(100 / 96.0F, b.Width / usedW), pageH = b.Height / scale
+            ' Drawn in points: under Mono's printing (libgdiplus) text lands off its place in the default Display unit.
+            Dim g = e.Graphics, b = RectangleF.FromLTRB(e.MarginBounds.Left * 0.72F, e.MarginBounds.Top * 0.72F, e.MarginBounds.Right * 0.72F, e.MarginBounds.Bottom * 0.72F)
+            Dim scale = Math.Min(0.75F, b.Width / usedW), pageH = b.Height / scale
             Dim i = 0, j = 0
             For p = 0 To page
                 i = j
@@ -549,7 +554,8 @@ Namespace FarPoint.Win.Spread
                 While j <= lastR AndAlso rowY(j + 1) - rowY(i) <= pageH : j += 1 : End While
                 If i > lastR Then Return False
             Next
-            Dim state = g.Save()
+            Dim state = g.Save(), unit = g.PageUnit
+            g.PageUnit = GraphicsUnit.Point
             g.TranslateTransform(b.X, b.Y)
             g.ScaleTransform(scale, scale)
             g.TranslateTransform(0, -rowY(i))
@@ -562,10 +568,11 @@ Namespace FarPoint.Win.Spread
                         g.DrawImage(DirectCast(x.Value.Value, Image), rc)
                         Continue For
                     End If
-                    Using sf As New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip)
-                        sf.Alignment = {StringAlignment.Near, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(col.HorizontalAlignment)
-                        sf.LineAlignment = {StringAlignment.Center, StringAlignment.Near, StringAlignment.Center, StringAlignment.Far}(col.VerticalAlignment)
-                        g.DrawString(x.Value.Text, If(x.Value.Font, If(col.Font, Control.DefaultFont)), Brushes.Black, rc, sf)
+                    Dim f = If(x.Value.Font, If(col.Font, Control.DefaultFont))
+                    Using sf = CellFormat(col, StringFormatFlags.NoWrap Or StringFormatFlags.NoClip)
+                        ' Text taller than its cell runs on downwards from the cell's top.
+                        If Chart.SpreadChart.Meter.MeasureString(x.Value.Text, f).Height > rc.Height Then sf.LineAlignment = StringAlignment.Near
+                        g.DrawString(x.Value.Text, f, Brushes.Black, rc, sf)
                     End Using
                 Next
             Next
@@ -573,6 +580,7 @@ Namespace FarPoint.Win.Spread
                 ch.Draw(g, ch.Rectangle)
             Next
             g.Restore(state)
+            g.PageUnit = unit
             Return j <= lastR
         End Function
     End Class
@@ -654,7 +662,6 @@ Namespace FarPoint.Win.Spread
                     .ReadOnly = c.Locked OrElse (c.CellType IsNot Nothing AndAlso c.CellType.ReadOnly)
                     .DefaultCellStyle.Font = c.Font
                     .DefaultCellStyle.BackColor = c.BackColor
-                    .DefaultCellStyle.Alignment = CType({16, 1, 16, 256}(c.VerticalAlignment) * {1, 1, 2, 4}(c.HorizontalAlignment), DataGridViewContentAlignment)
                 End With
             Next
             For r = 0 To MyBase.RowCount - 1
@@ -714,10 +721,19 @@ Namespace FarPoint.Win.Spread
             MyBase.OnCellValuePushed(e)
         End Sub
 
-        Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
-            Dim f = ActiveSheet?.Peek(e.RowIndex, e.ColumnIndex)?.Font
-            If f IsNot Nothing AndAlso e.RowIndex >= 0 Then e.CellStyle.Font = f
-            MyBase.OnCellFormatting(e)
+        ' Cell text is drawn with its cell's font and column's alignment, clipped to the cell (Mono's own cell
+        ' painting drops text whose font is taller than the row).
+        Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)
+            MyBase.OnCellPainting(e)
+            Dim s = ActiveSheet
+            If e.Handled OrElse s Is Nothing OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.ColumnIndex >= s.ColumnCount Then Return
+            e.Paint(e.ClipBounds, e.PaintParts And Not DataGridViewPaintParts.ContentForeground)
+            Dim c = s.Peek(e.RowIndex, e.ColumnIndex), col = s.ColList(e.ColumnIndex)
+            Dim selected = (e.State And DataGridViewElementStates.Selected) <> 0
+            Using sf = SheetView.CellFormat(col, StringFormatFlags.NoWrap), b As New SolidBrush(If(selected, e.CellStyle.SelectionForeColor, e.CellStyle.ForeColor))
+                e.Graphics.DrawString(c?.Text, If(c?.Font, If(col.Font, Font)), b, e.CellBounds, sf)
+            End Using
+            e.Handled = True
         End Sub
 
         Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
@@ -749,11 +765,6 @@ Namespace FarPoint.Win.Spread
             RaiseEvent DialogKey(Me, New DialogKeyEventArgs(Keys.Enter))
             Return True
         End Function
-
-        Protected Overrides Sub OnHandleCreated(e As EventArgs)
-            MyBase.OnHandleCreated(e)
-            SyncLayout(ActiveSheet)
-        End Sub
 
         ' The active sheet's charts are drawn over its cells.
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -792,6 +803,8 @@ Namespace FarPoint.Win.Spread.Chart
     Public Class SpreadChart
         Public Property Rectangle As Rectangle
         Public ReadOnly Property Model As New Global.FarPoint.Win.Chart.ChartModel
+        ''' <summary>Measures text in pixels (96 dpi) whatever unit the target Graphics uses.</summary>
+        Friend Shared ReadOnly Meter As Graphics = Graphics.FromImage(New Bitmap(1, 1))
 
         Public Property Size As Size
             Get
@@ -810,8 +823,8 @@ Namespace FarPoint.Win.Spread.Chart
             g.FillRectangle(Brushes.White, r)
             g.DrawRectangle(Pens.Gray, r.X, r.Y, r.Width, r.Height)
             For Each la In Model.LegendAreas
-                Dim f = If(la.TextFont, Control.DefaultFont), fh = f.GetHeight(g)
-                Dim lw = series.Select(Function(s) g.MeasureString(s.SeriesName, f).Width).DefaultIfEmpty(0).Max() + 30, lh = series.Count * fh + 8
+                Dim f = If(la.TextFont, Control.DefaultFont), fh = f.GetHeight(96)
+                Dim lw = series.Select(Function(s) Meter.MeasureString(s.SeriesName, f).Width).DefaultIfEmpty(0).Max() + 30, lh = series.Count * fh + 8
                 Dim lx = r.X + la.Location.X * r.Width - la.AlignmentX * lw, ly = r.Y + la.Location.Y * r.Height - la.AlignmentY * lh
                 If lx > plot.X + plot.Width / 2 Then plot.Width = lx - 10 - plot.X
                 g.DrawRectangle(Pens.Gray, lx, ly, lw, lh)
