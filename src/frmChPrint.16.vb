@@ -345,7 +345,7 @@ Partial Public Class frmChPrint
         Dim Result As Object
 
         ChDir(BasePath)
-        cbR.barcodeFile = BasePath & "\edbimg.bmp"
+        cbR.barcodeFile = Path.Combine(BasePath, "edbimg.bmp")
         ' An old image is deleted first, so the existence check below only sees a file written by
         ' this run.
         If Dir(cbR.barcodeFile) <> "" Then Kill(cbR.barcodeFile)

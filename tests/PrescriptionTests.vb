@@ -1,0 +1,304 @@
+Imports System.IO
+Imports System.Threading
+Imports pelnodexModCommon.modCommon
+Imports soldaRia
+Imports soldaRia.modCherbang
+
+''' <summary>
+''' The prescription (clsChPrint.chPrint): printed at once in each form family to the PDF queue, previewed, through
+''' the frmChPrint dialog, with its 2D barcode, from rows of chart 8000001 (clinic 1, 2024-08-05) put in here.
+''' </summary>
+Public Class PrescriptionTests
+    Private Const Chart = "8000001", Ymd = "20240805", Patient = "김처방"
+    Private Shared ReadOnly Drugs As String() = {"타이레놀정500mg", "무코스타정", "알마겔현탁액", "가스모틴정", "뮤코펙트정", "코대원시럽", "슈다페드정", "록소닌정", "에어탈정",
+                                                "판토록정", "싱귤레어정", "알레그라정", "레보프라정"}
+
+    ''' <summary>One visit of chart 8000001 in room 81 (이의사), issue number 1: the drugs as oral lines, one injection; with a second issue, number 2 in room 82 (박의사) with one drug.</summary>
+    Private Shared Sub Seed(drugCount As Integer, Optional yuhyung As String = "04", Optional chojae As String = "", Optional secondIssue As Boolean = False)
+        Connect()
+        For Each kind In {"kb", "jy", "jr", "jc", "js"}
+            TableCreate(myCon, "", "jr1", kind & "202408")
+            Exec("jr1", "DELETE FROM " & kind & "202408 WHERE " & kind & "_chart = @p0", Chart)
+        Next
+        Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel, wj_juso) VALUES (@p0, @p1, '8001011234567', '02-555-0101', '010-5555-0101', '서울 중구')", Chart, Patient)
+        Exec("cs2002", "REPLACE INTO bh (bh_chart, bh_chymd, bh_yuhyung, bh_jungno, bh_kwange, bh_piboname) VALUES (@p0, '20200101', @p1, '12345678901', '1', @p2)", Chart, yuhyung, Patient)
+        Exec("cs2002", "REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung, doctor_kwamok, doctor_saup, doctor_jongbl, doctor_license) VALUES ('81', '20200101', '이의사', '81', '1', '의사', '54321'), ('82', '20200101', '박의사', '81', '1', '의사', '65432')")
+        Exec("cs2002", "REPLACE INTO kt VALUES ('81', '가정의학과')")
+        Exec("cs2002", "REPLACE INTO codemyung VALUES ('유형', '04', '건강보험')")
+        Exec("cs2002", "REPLACE INTO yb VALUES ('03', 'TID', '1일 3회 식후 30분', ''), ('04', 'IM', '근육주사', '')")
+        For i = 0 To Drugs.Length
+            Dim code = If(i < Drugs.Length, "T80" & (i + 1).ToString("00"), "I8001")
+            Exec("cs2002", "REPLACE INTO ys VALUES (@p0, @p1, '3', '1')", code, If(i < Drugs.Length, "0310", "0420"))
+            Exec("cs2002", "REPLACE INTO jk VALUES (@p0, '20200101', @p1, @p2, 'N')", code, "6480000" & (i + 1).ToString("00"), If(i < Drugs.Length, Drugs(i), "린코마이신주"))
+        Next
+        Dim issue = Sub(gyobu As Integer, room As String)
+                        Exec("jr1", "INSERT INTO kb202408 (kb_saup, kb_weibgu, kb_chart, kb_yuhyung, kb_jinchal, kb_ymd, kb_gyobu, kb_gigan) VALUES ('1', '2', @p0, @p1, @p2, @p3, @p4, 7)", Chart, yuhyung, room, Ymd, gyobu)
+                        Exec("jr1", "INSERT INTO jr202408 (jr_saup, jr_weibgu, jr_chart, jr_yuhyung, jr_jinchal, jr_ymd, jr_chojae) VALUES ('1', '2', @p0, @p1, @p2, @p3, @p4)", Chart, yuhyung, room, Ymd, chojae)
+                        Exec("jr1", "INSERT INTO js202408 (js_saup, js_weibgu, js_chart, js_yuhyung, js_jinchal, js_ymd, js_dd, js_dup, js_skcode) VALUES ('1', '2', @p0, @p1, @p2, @p3, '05', @p4, @p5)", Chart, yuhyung, room, Ymd, gyobu, If(gyobu = 1, "J00", "K21.0"))
+                    End Sub
+        Dim line = Sub(gyobu As Integer, room As String, dup As Integer, hcode As String, code As String)
+                       Exec("jr1", "INSERT INTO jy202408 (jy_saup, jy_weibgu, jy_chart, jy_yuhyung, jy_jinchal, jy_ymd, jy_gyobu, jy_dup, jy_hcode, jy_mcode, jy_yscode, jy_gu, jy_ilto, jy_haesu, jy_chongto, jy_yongbup) " &
+                            "VALUES ('1', '2', @p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, '0', 3, 3, 3, @p9)", Chart, yuhyung, room, Ymd, gyobu, dup, hcode, If(hcode = "03", "10", "20"), code, If(hcode = "03", "TID", "IM"))
+                   End Sub
+        issue(1, "81")
+        For i = 1 To drugCount
+            line(1, "81", i, "03", "T80" & i.ToString("00"))
+        Next
+        line(1, "81", 99, "04", "I8001")
+        If secondIssue Then
+            issue(2, "82")
+            line(2, "82", 1, "03", "T8013")
+        End If
+    End Sub
+
+    ''' <summary>chPrint for the visit as the host calls it, in form (ChurbangPrtProg char 3); barcode turns char 15 to Y.</summary>
+    Private Shared Sub Print(form As String, Optional show As Boolean = False, Optional preview As Boolean = False, Optional pages As Integer = 0,
+                             Optional barcode As Boolean = False, Optional yuhyung As String = "04", Optional basePath As String = Nothing)
+        Dim settings = WSREC, prog = WSREC.ChurbangPrtProg
+        Mid(prog, 3, 1) = form
+        Mid(prog, 15, 1) = If(barcode, "Y", "N")
+        settings.ChurbangPrtProg = prog
+        Dim sn As New pelnodexModels.reSnRecord With {.Saup = "1", .Weibgu = "2", .Chart = Chart, .Yuhyung = yuhyung, .Jinchal = "81", .Ymd = Ymd}
+        Call New clsChPrint().chPrint(myCon, settings, WKSREC, sn, example.Host.CurrentUser, show, 0, 0, pages, Nothing, preview, If(basePath, pelnodexModCommon.modCommon.BasePath))
+    End Sub
+
+    ''' <summary>Runs a job and returns the PDFs it leaves in ~/PDF (cups-pdf) that name the patient, oldest first, once count of them are there.</summary>
+    Private Shared Function Printed(job As Action, Optional count As Integer = 1) As List(Of String)
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(folder)
+        Dim before = New HashSet(Of String)(Directory.GetFiles(folder, "*.pdf"))
+        job()
+        Dim found As New List(Of String)
+        Dim until = DateTime.Now.AddSeconds(90)
+        Do While found.Count < count AndAlso DateTime.Now < until
+            Thread.Sleep(1000)
+            found.AddRange(Directory.GetFiles(folder, "*.pdf").Where(Function(f) Not before.Contains(f) AndAlso Not found.Contains(f) AndAlso Text(f).Contains(Patient)))
+        Loop
+        Return found.OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).ToList()
+    End Function
+
+    ''' <summary>The text of a PDF in drawing order (pdftotext -raw), a form feed after each page; or what another poppler tool prints.</summary>
+    Private Shared Function Text(pdf As String, Optional tool As String = "pdftotext", Optional args As String = "-q -raw ""{0}"" -") As String
+        Dim p = Process.Start(New ProcessStartInfo(tool, String.Format(args, pdf)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim s = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return s
+    End Function
+
+    Private Shared Function Count(text As String, part As String) As Integer
+        Return (text.Length - text.Replace(part, "").Length) \ part.Length
+    End Function
+
+    ''' <summary>The printed marks (jy_etc4 char 3) of the visit's lines.</summary>
+    Private Shared Function Marks() As String
+        Return String.Concat(My_SELECT(myCon, "SELECT jy_etc4 FROM jr1.jy202408 WHERE jy_chart = '" & Chart & "' ORDER BY jy_gyobu, jy_dup", "cs2002").Rows.Cast(Of DataRow)().Select(Function(r) Mid(r(0).ToString(), 3, 1)))
+    End Function
+
+    ''' <summary>
+    ''' Runs act on the first shown form that matches, from a timer on this thread (so inside the modal loop that shows
+    ''' it); an exception is kept for the test instead of reaching the loop. A form left open after 60 s is closed.
+    ''' </summary>
+    Private Shared Sub WhenShown(match As Func(Of Form, Boolean), act As Action(Of Form), Optional failures As List(Of Exception) = Nothing)
+        Dim t As New Windows.Forms.Timer With {.Interval = 300}
+        Dim giveUp = DateTime.Now.AddSeconds(60)
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso match(x))
+                               If f Is Nothing AndAlso DateTime.Now < giveUp Then Return
+                               t.Stop()
+                               Try
+                                   If f Is Nothing Then Throw New TimeoutException("form not shown")
+                                   act(f)
+                               Catch ex As Exception
+                                   failures?.Add(ex)
+                                   If f IsNot Nothing Then f.Close()
+                               End Try
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>Presses the button of a dialog or message box that gives result.</summary>
+    Private Shared Sub Press(f As Form, result As DialogResult)
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
+        all = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(all(x)))
+        all(f).OfType(Of Button)().First(Function(b) b.DialogResult = result OrElse b.Text.Replace("&", "") = result.ToString()).PerformClick()
+    End Sub
+
+    Private Shared Function IsMessageBox(f As Form) As Boolean
+        Return Not TypeOf f Is frmChPrint AndAlso Not TypeOf f Is PrintPreviewDialog
+    End Function
+
+    <Theory>
+    <InlineData("1")>
+    <InlineData("2")>
+    <InlineData("3")>
+    <InlineData("J")>
+    <InlineData("H")>
+    Public Sub EachFormFamilyPrintsTheVisitAndMarksItPrinted(form As String)
+        Seed(3)
+        Dim pdfs = Printed(Sub() Print(form))
+        Assert.Single(pdfs)
+        Dim t = Text(pdfs(0))
+        ' Patient, doctor, chart, disease, drug and injection codes; and the clinic, drug names and usage, save on form 1,
+        ' whose PDF (cups-pdf) loses the text of many of those glyphs although it draws them.
+        Dim parts = {Patient, "이의사", "8000001", "J00", "648000001", "648000003", "648000014"}
+        If form <> "1" Then parts = parts.Concat({"솔다리아의원", "타이레놀정500mg", "무코스타정", "알마겔현탁액", "린코마이신주", "1일 3회 식후 30분"}).ToArray()
+        For Each part In parts
+            Assert.Contains(part, t)
+        Next
+        ' Two copies (ChurbangPrtProg char 7 "2": pharmacy and patient) of one page each.
+        Assert.Equal(2, Count(t, vbFormFeed))
+        Assert.Contains("환자보관용", t)
+        Assert.Equal("1111", Marks())
+    End Sub
+
+    <Fact>
+    Public Sub LinesPastAPageGoOnASecondPage_InEachOfThreeCopies()
+        ' 13 drug lines at 12 a page (form 1) make 2 pages; 3 copies are the pharmacy, patient and hospital ones.
+        Seed(13)
+        Dim t = Text(Printed(Sub() Print("1", pages:=3)).Single())
+        Assert.Equal(6, Count(t, vbFormFeed))
+        Assert.Equal(6, Count(t, "보관용"))
+        Assert.Contains("병원보관용", t)
+        Dim pages = t.Split(ChrW(12))
+        Assert.Contains("648000012", pages(0))
+        Assert.DoesNotContain("648000013", pages(0))
+        Assert.Contains("648000013", pages(1))
+        Assert.DoesNotContain("648000012", pages(1))
+    End Sub
+
+    <Theory>
+    <InlineData("04", "", 1, "")>
+    <InlineData("05", "", 2, "")>
+    <InlineData("08", "", 3, "")>
+    <InlineData("07", "", 4, "")>
+    <InlineData("03", "", 5, "일반")>
+    <InlineData("04", "8", 5, "")>
+    Public Sub PreviewShowsTheInsuranceMarkAndLeavesTheLinesUnprinted(yuhyung As String, chojae As String, mark As Integer, name As String)
+        Seed(3, yuhyung, chojae)
+        Dim shown = False
+        WhenShown(Function(f) TypeOf f Is PrintPreviewDialog, Sub(f)
+                                                                  shown = True
+                                                                  f.Close()
+                                                              End Sub)
+        Print("2", preview:=True, yuhyung:=yuhyung)
+        Assert.True(shown)
+        Assert.Equal(mark, Array.IndexOf(CurrentRecord.Yu, "√"))
+        Assert.Equal(1, CurrentRecord.Yu.Count(Function(y) y = "√"))
+        Assert.Equal(name, CurrentRecord.yuMyung)
+        ' An outpatient visit of chojae 8 is not claimed: the "other" box and a note.
+        Assert.Equal(If(chojae = "8", "※ 비 청 구", ""), CurrentRecord.etcMessage)
+        Assert.Equal("0000", Marks())
+    End Sub
+
+    <Fact>
+    Public Sub PrintedLinesAskBeforeAReprintMarkedAsSuch()
+        Seed(3)
+        Dim marked = "", failures As New List(Of Exception)
+        Dim pdfs = Printed(Sub()
+                               Print("2")
+                               marked = Marks()
+                               WhenShown(AddressOf IsMessageBox, Sub(m) Press(m, DialogResult.Yes), failures)
+                               Print("2")
+                           End Sub, 2)
+        Assert.Equal("1111", marked)
+        Assert.Empty(failures)
+        Assert.DoesNotContain("재출력", Text(pdfs(0)))
+        Assert.Contains("재출력", Text(pdfs(1)))
+    End Sub
+
+    <Fact>
+    Public Sub DialogShowsTheVisit_ReloadsOnIssueNumber_PrintsEveryIssueAfterYes()
+        Seed(3, secondIssue:=True)
+        Dim seen As New List(Of String), failures As New List(Of Exception)
+        Dim pdfs = Printed(Sub()
+                               WhenShown(Function(f) TypeOf f Is frmChPrint,
+                                         Sub(f)
+                                             Dim frm = DirectCast(f, frmChPrint)
+                                             Dim state = Function() String.Join(",", frm.cmbGyobu.Items.Cast(Of Object)()) & "|" & frm.cmbGyobu.Text & "|" & frm.cmbYuhyung.Text & "|" & frm.cmbJinchal.Text & "|" &
+                                                                    frm.txtDoctor.Text & "|" & frm.txtUseGigan.Text & "|" & frm.TxtPrintsu.Text & "|" & frm.cmbPatient.Text & "|" & CStr(frm.cmbSK.SelectedValue)
+                                             seen.Add(state())
+                                             frm.cmbGyobu.SelectedIndex = 1
+                                             seen.Add(state())
+                                             WhenShown(AddressOf IsMessageBox, Sub(m) Press(m, DialogResult.Yes), failures)
+                                             frm.btnPrint.PerformClick()
+                                         End Sub, failures)
+                               Print("2", show:=True)
+                           End Sub, 2)
+        Assert.Empty(failures)
+        Assert.Equal({"1,2|1|04 건강보험|81 이의사|이의사|3|2|약국+환자|Y", "1,2|2|04 건강보험|82 박의사|박의사|3|2|약국+환자|Y"}, seen)
+        Assert.Equal(2, pdfs.Count)
+        Dim first = Text(pdfs(0)), second = Text(pdfs(1))
+        Assert.Contains("이의사", first) : Assert.Contains("타이레놀정500mg", first) : Assert.DoesNotContain("레보프라정", first)
+        Assert.Contains("박의사", second) : Assert.Contains("레보프라정", second) : Assert.DoesNotContain("타이레놀정500mg", second)
+        Assert.Equal("11111", Marks())
+    End Sub
+
+    <Fact>
+    Public Sub DialogPageSetupDropDown_BarcodeOffsetsSavedAndReadBack_ThenExit()
+        Seed(3)
+        Dim dir = Path.Combine(Path.GetTempPath(), "soldaRia-prescription-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SuClient.ini"), Path.Combine(dir, "SuClient.ini"))
+        Dim keepBase = pelnodexModCommon.modCommon.BasePath
+        Dim items = "", values = "", failures As New List(Of Exception)
+        Try
+            WhenShown(Function(f) TypeOf f Is frmChPrint,
+                      Sub(f)
+                          Dim frm = DirectCast(f, frmChPrint)
+                          frm.btnPageSetup.PerformClick()
+                          items = String.Join(",", frm.btnPageSetup.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                          WhenShown(Function(d) d.Text.StartsWith("처방전바코드"),
+                                    Sub(d)
+                                        For Each kv In {("왼쪽", 600), ("위", 840), ("높이", 120), ("넓이", 130)}
+                                            DirectCast(d.Controls(kv.Item1), NumericUpDown).Value = kv.Item2
+                                        Next
+                                        Press(d, DialogResult.OK)
+                                    End Sub, failures)
+                          frm.btnBarcode.PerformClick()
+                          Dim l, t, h, w As Integer
+                          frm.PageSetupRead("2", l, t, h, w)
+                          values = String.Join(",", l, t, h, w)
+                          frm.btnExit.PerformClick()
+                      End Sub, failures)
+            Print("1", show:=True, basePath:=dir)
+        Finally
+            pelnodexModCommon.modCommon.BasePath = keepBase
+        End Try
+        Assert.Empty(failures)
+        Assert.Equal("사인설정,바코드설정,페이지설정", items)
+        Assert.Equal("600,840,120,130", values)
+        Assert.Equal("1/100 inch", IniFile_Read(Path.Combine(dir, "SuClient.ini"), "처방전바코드", "단위"))
+        Assert.Equal("0000", Marks())
+    End Sub
+
+    <Fact>
+    Public Sub DialogClosesOnAltE()
+        Seed(3)
+        Dim failures As New List(Of Exception)
+        WhenShown(Function(f) TypeOf f Is frmChPrint,
+                  Sub(f) GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.E Or Keys.Alt)}), failures)
+        Print("1", show:=True)
+        Assert.Empty(failures)
+        Assert.Empty(Application.OpenForms.OfType(Of frmChPrint)())
+    End Sub
+
+    <Fact>
+    Public Sub BarcodeRunPutsThe2DBarcodeOnThePage()
+        Seed(3)
+        Dim pdf = Printed(Sub() Print("2", barcode:=True)).Single()
+        ' One barcode image, on the first page of each of the two copies.
+        Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image ")))
+        Assert.NotNull(CurrentRecord.barCodeImg)
+    End Sub
+
+    <Fact>
+    Public Sub NumericStringAndNumericmyConcat()
+        Assert.True(NumericString("123"))
+        Assert.False(NumericString("12a"))
+        Assert.True(NumericString(""))
+        Assert.True(NumericString(Nothing))
+        Assert.Equal("123", NumericmyConcat("A-12 3"))
+        Assert.Equal("", NumericmyConcat(Nothing))
+        Assert.Equal("8001011234567", NumericmyConcat("800101-1234567"))
+    End Sub
+End Class
