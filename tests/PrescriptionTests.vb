@@ -219,13 +219,17 @@ Public Class PrescriptionTests
                                              seen.Add(state())
                                              frm.cmbGyobu.SelectedIndex = 1
                                              seen.Add(state())
+                                             frm.cmbJinchal.SelectedValue = "81"
+                                             seen.Add(state())
                                              WhenShown(AddressOf IsMessageBox, Sub(m) Press(m, DialogResult.Yes), failures)
                                              frm.btnPrint.PerformClick()
                                          End Sub, failures)
                                Print("2", show:=True)
                            End Sub, 2)
         Assert.Empty(failures)
-        Assert.Equal({"1,2|1|04 건강보험|81 이의사|이의사|3|2|약국+환자|Y", "1,2|2|04 건강보험|82 박의사|박의사|3|2|약국+환자|Y"}, seen)
+        ' Issue number 2 reloads room 82 and its doctor; choosing room 81 again reloads issue number 1.
+        Assert.Equal({"1,2|1|04 건강보험|81 이의사|이의사|3|2|약국+환자|Y", "1,2|2|04 건강보험|82 박의사|박의사|3|2|약국+환자|Y",
+                      "1,2|1|04 건강보험|81 이의사|이의사|3|2|약국+환자|Y"}, seen)
         Assert.Equal(2, pdfs.Count)
         Dim first = Text(pdfs(0)), second = Text(pdfs(1))
         Assert.Contains("이의사", first) : Assert.Contains("타이레놀정500mg", first) : Assert.DoesNotContain("레보프라정", first)
@@ -269,6 +273,27 @@ Public Class PrescriptionTests
         Assert.Equal("600,840,120,130", values)
         Assert.Equal("1/100 inch", IniFile_Read(Path.Combine(dir, "SuClient.ini"), "처방전바코드", "단위"))
         Assert.Equal("0000", Marks())
+    End Sub
+
+    <Fact>
+    Public Sub DialogPrinterChoiceIsUsedByPrint()
+        Seed(3)
+        Dim used As Printing.PrinterSettings = Nothing, failures As New List(Of Exception)
+        Dim pdfs = Printed(Sub()
+                               WhenShown(Function(f) TypeOf f Is frmChPrint,
+                                         Sub(f)
+                                             Dim frm = DirectCast(f, frmChPrint)
+                                             WhenShown(AddressOf IsMessageBox, Sub(d) Press(d, DialogResult.OK), failures)
+                                             frm.btnPrinter.PerformClick()
+                                             used = DirectCast(GetType(frmChPrint).GetField("PrintDocSetting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), Printing.PrinterSettings)
+                                             frm.btnPrint.PerformClick()
+                                         End Sub, failures)
+                               Print("2", show:=True)
+                           End Sub)
+        Assert.Empty(failures)
+        Assert.NotNull(used)
+        Assert.Equal("PDF", used.PrinterName)
+        Assert.Single(pdfs)
     End Sub
 
     <Fact>
