@@ -96,7 +96,7 @@ Public Class PrescriptionTests
 
     ''' <summary>
     ''' Runs act on the first shown form that matches, from a timer on this thread (so inside the modal loop that shows
-    ''' it); an exception is kept for the test instead of reaching the loop. A form left open after 60 s is closed.
+    ''' it); an exception is kept for the test instead of reaching the loop, and the form closed. None shown in 60 s fails.
     ''' </summary>
     Private Shared Sub WhenShown(match As Func(Of Form, Boolean), act As Action(Of Form), Optional failures As List(Of Exception) = Nothing)
         Dim t As New Windows.Forms.Timer With {.Interval = 300}
@@ -223,6 +223,7 @@ Public Class PrescriptionTests
                                              seen.Add(state())
                                              WhenShown(AddressOf IsMessageBox, Sub(m) Press(m, DialogResult.Yes), failures)
                                              frm.btnPrint.PerformClick()
+                                             If Not frm.IsDisposed Then Throw New InvalidOperationException("Print left the dialog open")
                                          End Sub, failures)
                                Print("2", show:=True)
                            End Sub, 2)
@@ -263,6 +264,7 @@ Public Class PrescriptionTests
                           frm.PageSetupRead("2", l, t, h, w)
                           values = String.Join(",", l, t, h, w)
                           frm.btnExit.PerformClick()
+                          If Not frm.IsDisposed Then Throw New InvalidOperationException("Exit left the dialog open")
                       End Sub, failures)
             Print("1", show:=True, basePath:=dir)
         Finally
@@ -297,14 +299,23 @@ Public Class PrescriptionTests
     End Sub
 
     <Fact>
-    Public Sub DialogClosesOnAltE()
+    Public Sub DialogPreviewsWithoutMarking_ThenClosesOnAltE()
         Seed(3)
-        Dim failures As New List(Of Exception)
+        Dim previewed = False, failures As New List(Of Exception)
         WhenShown(Function(f) TypeOf f Is frmChPrint,
-                  Sub(f) GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.E Or Keys.Alt)}), failures)
+                  Sub(f)
+                      WhenShown(Function(p) TypeOf p Is PrintPreviewDialog, Sub(p)
+                                                                                previewed = True
+                                                                                p.Close()
+                                                                            End Sub, failures)
+                      DirectCast(f, frmChPrint).btnPreview.PerformClick()
+                      GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.E Or Keys.Alt)})
+                      If Not f.IsDisposed Then Throw New InvalidOperationException("Alt+E left the dialog open")
+                  End Sub, failures)
         Print("1", show:=True)
         Assert.Empty(failures)
-        Assert.Empty(Application.OpenForms.OfType(Of frmChPrint)())
+        Assert.True(previewed)
+        Assert.Equal("0000", Marks())
     End Sub
 
     <Fact>
