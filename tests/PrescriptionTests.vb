@@ -319,12 +319,30 @@ Public Class PrescriptionTests
     End Sub
 
     <Fact>
-    Public Sub BarcodeRunPutsThe2DBarcodeOnThePage()
+    Public Sub BarcodeRunPutsOnThePageThe2DBarcodeOfTheFixedWidthRecord()
         Seed(3)
         Dim pdf = Printed(Sub() Print("2", barcode:=True)).Single()
         ' One barcode image, on the first page of each of the two copies.
         Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image ")))
-        Assert.NotNull(CurrentRecord.barCodeImg)
+        Dim image = Path.Combine(pelnodexModCommon.modCommon.BasePath, "edbimg.bmp")
+        Dim printed = File.ReadAllBytes(image)
+        ' Header: version, printer, #A, type 1 (건강보험), 공상, 종별, date + issue number, clinic, doctor, patient,
+        ' insured, department, disease and special codes, period, usage, then the 조제참고 field ("05", eight empty
+        ' slots, powder flag, disease codes); a Korean character counts two.
+        Dim fields = {("#EDC322", 7), ("L", 1), ("#A", 2), ("1", 1), ("", 2), ("", 2), ("2024080500001", 13), ("12345678", 15), ("솔다리아의원", 30),
+                      ("02-123-4567", 20), ("02-123-4568", 20), ("clinic@example.com", 40), ("이의사", 20), ("의사", 20), ("54321", 20), (Patient, 20),
+                      ("8001011234567", 13), ("1", 2), ("12345678901", 20), ("", 15), ("", 40), ("", 13), (Patient, 20), ("", 13), ("", 60), ("", 6),
+                      ("", 20), ("", 8), ("81", 2), ("", 5), ("", 5), ("", 4), ("3", 8), ("", 150), ("05||||||||0|J00|", 200)}.ToList()
+        ' One block per drug (#B: 급여 category, 내복, code, dose, times a day, days, usage code, |dose x 10000) and
+        ' injection (#C: 급여, 원외 2), then #E.
+        For i = 1 To 3
+            fields.AddRange({("#B", 2), ("1", 1), ("1", 1), ("64800000" & i, 9), ("", 7), ("003", 3), ("003", 3), ("TID", 6), ("|10000", 100)})
+        Next
+        fields.AddRange({("#C", 2), ("1", 1), ("2", 1), ("648000014", 9), ("", 7), ("003", 3), ("003", 3), ("IM", 6), ("|10000", 100), ("#E", 2)})
+        Dim record = String.Concat(fields.Select(Function(f) HLeft(f.Item1, f.Item2, False)))
+        File.Delete(image)
+        modChBarcode.EDBInker(record, Space(4096))
+        Assert.Equal(printed, File.ReadAllBytes(image))
     End Sub
 
     <Fact>
