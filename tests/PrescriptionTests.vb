@@ -325,7 +325,7 @@ Public Class PrescriptionTests
         ' One barcode image, on the first page of each of the two copies.
         Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image ")))
         Dim image = Path.Combine(pelnodexModCommon.modCommon.BasePath, "edbimg.bmp")
-        Dim printed = File.ReadAllBytes(image)
+        Dim drawn = File.ReadAllBytes(image)
         ' Header: version, printer, #A, type 1 (건강보험), 공상, 종별, date + issue number, clinic, doctor, patient,
         ' insured, department, disease and special codes, period, usage, then the 조제참고 field ("05", eight empty
         ' slots, powder flag, disease codes); a Korean character counts two.
@@ -342,7 +342,7 @@ Public Class PrescriptionTests
         Dim record = String.Concat(fields.Select(Function(f) HLeft(f.Item1, f.Item2, False)))
         File.Delete(image)
         modChBarcode.EDBInker(record, Space(4096))
-        Assert.Equal(printed, File.ReadAllBytes(image))
+        Assert.Equal(drawn, File.ReadAllBytes(image))
     End Sub
 
     <Fact>
