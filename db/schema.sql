@@ -73,6 +73,40 @@ CREATE TABLE IF NOT EXISTS `programlog` (
 
 -- ==== chart-cover designer: clsSelfChart ====
 
+-- 진단 (diagnosis of a day: jd_time HHmm)
+CREATE TABLE IF NOT EXISTS `jd` (
+  jd_chart VARCHAR(10) NOT NULL, jd_ymd VARCHAR(8) NOT NULL, jd_time VARCHAR(6) NOT NULL DEFAULT '', jd_sayu VARCHAR(200) NOT NULL DEFAULT '',
+  PRIMARY KEY (jd_chart, jd_ymd, jd_time)
+);
+
+-- 사업장 (workplace of an insurance number)
+CREATE TABLE IF NOT EXISTS `jh` (jh_saupkiho VARCHAR(15) NOT NULL PRIMARY KEY, jh_saupmyung VARCHAR(60) NOT NULL DEFAULT '');
+
+-- 입원 (admission: it_gubun '1', ward/room/bed code it_bscode)
+CREATE TABLE IF NOT EXISTS `it` (
+  it_chart VARCHAR(10) NOT NULL, it_ibymd VARCHAR(8) NOT NULL, it_gubun VARCHAR(2) NOT NULL DEFAULT '', it_bscode VARCHAR(20) NOT NULL DEFAULT '',
+  PRIMARY KEY (it_chart, it_ibymd, it_gubun)
+);
+
+-- 진료차트 폼지 (a field of the designed chart cover: kpoint code at column left, row top of the 53 x 73 grid;
+-- cprt_etc '1' masks a phone number)
+CREATE TABLE IF NOT EXISTS `cprt` (
+  cprt_prtgubun VARCHAR(2) NOT NULL, cprt_left INT NOT NULL, cprt_top INT NOT NULL, cprt_code VARCHAR(4) NOT NULL DEFAULT '',
+  cprt_font VARCHAR(4) NOT NULL DEFAULT '', cprt_bold VARCHAR(1) NOT NULL DEFAULT '', cprt_allskip VARCHAR(1) NOT NULL DEFAULT '',
+  cprt_etc VARCHAR(10) NOT NULL DEFAULT '',
+  PRIMARY KEY (cprt_prtgubun, cprt_left, cprt_top)
+);
+
+-- 진료기록코드 (the field codes of the chart cover; what each prints is fixed by clsSelfChart)
+CREATE TABLE IF NOT EXISTS `kpoint` (kpoint_code VARCHAR(4) NOT NULL PRIMARY KEY, kpoint_myung VARCHAR(60) NOT NULL DEFAULT '');
+INSERT IGNORE INTO kpoint VALUES ('01','차트번호-유형'),('02','유형'),('03','종별'),('04','첫내원일'),('05','진료과'),('06','진료의'),
+  ('07','X-ray번호'),('08','성명'),('09','성별/나이'),('10','성별'),('11','나이'),('12','주민번호'),('13','사업장기호'),('14','사업장명'),
+  ('15','피보험자'),('16','피보험자 주민번호'),('17','증번호'),('18','전화번호'),('19','휴대전화'),('20','주소'),('21','이메일'),
+  ('22','차량번호'),('23','가해자'),('24','최종내원일'),('26','자격일자'),('27','병실'),('28','관계'),('29','사고일자'),('30','사고시간'),
+  ('32','우편번호'),('34','첫내원 년'),('35','첫내원 월'),('36','첫내원 일'),('37','접수시간'),('38','출력 년'),('39','출력 월'),
+  ('40','출력 일'),('41','결혼 체크'),('43','자격일자(년월일)'),('44','사업장명'),('45','출력시간'),('46','생년월일'),('47','생년'),
+  ('48','생월'),('49','생일'),('55','진단시간'),('56','진단사유');
+
 -- ---- end of chart-cover designer ----
 
 -- ==== labels: clsBarcode, Lab ====

@@ -1,0 +1,142 @@
+Imports System.Reflection
+Imports pelnodexModCommon.modCommon
+Imports soldaRia
+
+''' <summary>
+''' The chart-cover designer (frmSelfChart, frmSelfChartUpdate, frmSelfChartKPoint) writes its tables, and
+''' clsSelfChart.SelfChartPrint prints each placed field's value with its mask.
+''' </summary>
+Public Class SelfChartTests
+    Private ReadOnly Admin As New pelnodexVarSetup.clsVarSetup.userRecord With {.ID = "ADMINISTRATOR"}
+
+    ''' <summary>While the returned timer runs, each modal form that opens gets answer; its kind goes into seen.</summary>
+    Private Function AnswerDialogs(answer As DialogResult, seen As List(Of String)) As Timer
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                   seen.Add(f.GetType().Name)
+                                   f.DialogResult = answer
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Sub CallPrivate(target As Object, name As String, ParamArray args() As Object)
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Sub
+
+    Private Function CprtRow(left As Integer, top As Integer) As DataTable
+        Return My_SELECT(myCon, "SELECT * FROM cprt WHERE cprt_prtgubun = '1' AND cprt_left = " & left & " AND cprt_top = " & top, WSREC.DBDir)
+    End Function
+
+    <Fact>
+    Public Sub FieldIsSavedThroughItsDialogAndDeletedFromTheGrid()
+        Connect()
+        Exec("cs2002", "DELETE FROM cprt WHERE cprt_left = 50 AND cprt_top = 70")
+        Dim seen As New List(Of String)
+        Using designer As New frmSelfChart(Admin)
+            designer.Show()
+            Dim dialog As New frmSelfChartUpdate(New frmSelfChart.CprtRecord With {.Left = 50, .Top = 70, .Code = "08"})
+            dialog.Show()
+            dialog.cmbSize.Text = "14"
+            dialog.chkBold.Checked = True
+            dialog.chkProtect.Checked = True
+            dialog.btnSave.PerformClick()
+            With CprtRow(50, 70).Rows(0)
+                Assert.Equal({"08", "14", "1", "1"}, {.Item("cprt_code"), .Item("cprt_font"), .Item("cprt_bold"), .Item("cprt_etc")})
+            End With
+
+            designer.DataQuery()
+            With designer.sprCprt.Sheets(0)
+                Assert.Equal("081411", .Cells(69, 49).Value)
+                .ActiveRowIndex = 69
+                .ActiveColumnIndex = 49
+                Using AnswerDialogs(DialogResult.Yes, seen)
+                    CallPrivate(designer, "sprCprt_KeyDown", designer.sprCprt, New KeyEventArgs(Keys.Delete))
+                End Using
+                Assert.Single(seen)
+                Assert.Equal(0, CprtRow(50, 70).Rows.Count)
+                Assert.Null(.Cells(69, 49).Value)
+            End With
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CodeFormProposesTheNextCodeAndSavesAndDeletesIt()
+        Connect()
+        Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code >= '90'")
+        Exec("cs2002", "INSERT INTO kpoint VALUES ('93', '시험')")
+        Dim seen As New List(Of String)
+        Try
+            Using form As New frmSelfChartKPoint
+                form.Show()
+                Assert.Equal("94", form.txtCode.Text)
+                form.txtMyung.Text = "시험코드"
+                Using AnswerDialogs(DialogResult.OK, seen)
+                    form.btnSave.PerformClick()
+                End Using
+                Dim myung = ""
+                Assert.True(frmSelfChart.KpointMyung("94", myung))
+                Assert.Equal("시험코드", myung)
+                Assert.Equal("95", form.txtCode.Text)
+
+                form.txtCode.Text = "94"
+                Using AnswerDialogs(DialogResult.Yes, seen)
+                    form.btnDelete.PerformClick()
+                End Using
+                Assert.False(frmSelfChart.KpointMyung("94"))
+                Assert.Equal(2, seen.Count)
+            End Using
+        Finally
+            Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code >= '90'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UnknownCodeIsRefusedAndAKnownOneOpensTheFieldDialog()
+        Connect()
+        Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code = '89'")
+        Using designer As New frmSelfChart(Admin)
+            designer.Show()
+            With designer.sprCprt.Sheets(0)
+                .ActiveRowIndex = 72
+                .ActiveColumnIndex = 52
+                For Each code In {"89", "08"}
+                    .Cells(72, 52).Value = code
+                    Dim seen As New List(Of String)
+                    Using AnswerDialogs(DialogResult.Cancel, seen)
+                        CallPrivate(designer, "ChartEditLoad")
+                    End Using
+                    Assert.Equal(If(code = "89", "MessageBoxForm", "frmSelfChartUpdate"), seen.Single())
+                Next
+            End With
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintPutsEachFieldsValueWithItsMask()
+        Connect()
+        Exec("cs2002", "DELETE FROM cprt WHERE cprt_prtgubun = '1'")
+        Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel) VALUES ('10000001', '홍길동', '8001011234567', '02-1234-5678', '01098765432')")
+        Exec("cs2002", "REPLACE INTO bh (bh_chart, bh_chymd, bh_yuhyung) VALUES ('10000001', '20240101', '04')")
+        Exec("cs2002", "REPLACE INTO jd (jd_chart, jd_ymd, jd_time, jd_sayu) VALUES ('10000001', '20240301', '0930', 'R51')")
+        ' code, left, top, protect
+        For Each f In {({"08", "5", "3", "0"}), ({"02", "30", "3", "0"}), ({"18", "5", "10", "1"}), ({"19", "5", "20", "1"}), ({"56", "5", "30", "0"}), ({"55", "30", "30", "0"})}
+            Exec("cs2002", "INSERT INTO cprt VALUES ('1', @p0, @p1, @p2, '12', '0', '', @p3)", f(1), f(2), f(0), f(3))
+        Next
+        Try
+            Dim text = PrintedPdfText(Sub() Call New clsSelfChart().SelfChartPrint("10000001", "", "20240301"))
+            Dim lines = text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) Trim(l)).ToList()
+            Assert.Contains(lines, Function(l) l Like "홍길동*보*험")
+            Assert.Contains("02-****-5678", lines)
+            Assert.Contains("010-****-5432", lines)
+            Assert.Contains(lines, Function(l) l Like "R51*09:30")
+            Assert.DoesNotContain("1234", text)
+            Assert.DoesNotContain("9876", text)
+            Assert.True(lines.IndexOf("02-****-5678") < lines.IndexOf("010-****-5432"))
+        Finally
+            Exec("cs2002", "DELETE FROM cprt WHERE cprt_prtgubun = '1'")
+        End Try
+    End Sub
+End Class
