@@ -119,7 +119,7 @@ Partial Class frmSelfChartKPoint
         Me.txtMyung.Border.Class = "TextBoxBorder"
         Me.txtMyung.Border.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.txtMyung.Location = New System.Drawing.Point(106, 3)
-        Me.txtMyung.MaxLength = 2
+        Me.txtMyung.MaxLength = 60
         Me.txtMyung.Name = "txtMyung"
         Me.txtMyung.PreventEnterBeep = True
         Me.txtMyung.Size = New System.Drawing.Size(245, 21)
