@@ -81,4 +81,63 @@ CREATE TABLE IF NOT EXISTS `programlog` (
 
 -- ==== spread templates: SPrint, ToosukRecord ====
 
+-- 수술 (an operation: the surgery records' patient and staff); 수술 내용 (texts of the earlier record)
+CREATE TABLE IF NOT EXISTS `operation` (
+  op_chart VARCHAR(10) NOT NULL, op_symd VARCHAR(8) NOT NULL, op_stime VARCHAR(4) NOT NULL DEFAULT '',
+  op_yuhyung VARCHAR(2) NOT NULL DEFAULT '', op_bscode VARCHAR(7) NOT NULL DEFAULT '', op_suname VARCHAR(40) NOT NULL DEFAULT '',
+  op_age VARCHAR(5) NOT NULL DEFAULT '', op_sex VARCHAR(2) NOT NULL DEFAULT '', op_doctorname VARCHAR(40) NOT NULL DEFAULT '',
+  op_asst1 VARCHAR(40) NOT NULL DEFAULT '', op_asst2 VARCHAR(40) NOT NULL DEFAULT '', op_scrubnurse VARCHAR(40) NOT NULL DEFAULT '',
+  PRIMARY KEY (op_chart, op_symd)
+);
+CREATE TABLE IF NOT EXISTS `sot` (
+  sot_chart VARCHAR(10) NOT NULL, sot_symd VARCHAR(8) NOT NULL, sot_prejindan TEXT, sot_postjindan TEXT, sot_title TEXT, sot_neyong TEXT,
+  PRIMARY KEY (sot_chart, sot_symd)
+);
+-- 수술기록 (the surgery record of an operation: staff, times yyyyMMddHHmm, texts, signature image)
+CREATE TABLE IF NOT EXISTS `opsub` (
+  os_chart VARCHAR(10) NOT NULL, os_ymd VARCHAR(8) NOT NULL, os_opname VARCHAR(100) NOT NULL DEFAULT '',
+  os_surgeon VARCHAR(40) NOT NULL DEFAULT '', os_asst1 VARCHAR(40) NOT NULL DEFAULT '', os_asst2 VARCHAR(40) NOT NULL DEFAULT '',
+  os_anesthetist VARCHAR(40) NOT NULL DEFAULT '', os_anesthemethod VARCHAR(40) NOT NULL DEFAULT '', os_scrubnurse VARCHAR(40) NOT NULL DEFAULT '',
+  os_circnurse VARCHAR(40) NOT NULL DEFAULT '', os_drains VARCHAR(40) NOT NULL DEFAULT '', os_spongecount VARCHAR(40) NOT NULL DEFAULT '',
+  os_biopsy VARCHAR(40) NOT NULL DEFAULT '', os_arrivedate VARCHAR(12) NOT NULL DEFAULT '', os_startdate VARCHAR(12) NOT NULL DEFAULT '',
+  os_enddate VARCHAR(12) NOT NULL DEFAULT '', os_anesthedate VARCHAR(12) NOT NULL DEFAULT '', os_anestheenddate VARCHAR(12) NOT NULL DEFAULT '',
+  os_healingdate VARCHAR(12) NOT NULL DEFAULT '', os_signdate VARCHAR(12) NOT NULL DEFAULT '', os_signname VARCHAR(40) NOT NULL DEFAULT '',
+  os_sign BLOB, os_prediagnosis TEXT, os_postdiagnosis TEXT, os_opfinding TEXT, os_procedure TEXT,
+  PRIMARY KEY (os_chart, os_ymd)
+);
+-- 접수 (a visit of a day)
+CREATE TABLE IF NOT EXISTS `gd` (
+  gd_ymd VARCHAR(8) NOT NULL, gd_chart VARCHAR(10) NOT NULL, gd_saup VARCHAR(2) NOT NULL DEFAULT '', gd_suname VARCHAR(40) NOT NULL DEFAULT '',
+  gd_sex VARCHAR(2) NOT NULL DEFAULT '', gd_nai VARCHAR(5) NOT NULL DEFAULT '', gd_jinchal VARCHAR(4) NOT NULL DEFAULT '',
+  gd_weibgu VARCHAR(1) NOT NULL DEFAULT '', gd_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  PRIMARY KEY (gd_ymd, gd_chart)
+);
+-- 투석 기록 (a dialysis session)
+CREATE TABLE IF NOT EXISTS `toorecord` (
+  tr_chart VARCHAR(10) NOT NULL, tr_ymd VARCHAR(8) NOT NULL, tr_dialyzer VARCHAR(40) NOT NULL DEFAULT '', tr_stime VARCHAR(4) NOT NULL DEFAULT '',
+  tr_etime VARCHAR(4) NOT NULL DEFAULT '', tr_bloodkind VARCHAR(40) NOT NULL DEFAULT '', tr_epo VARCHAR(40) NOT NULL DEFAULT '',
+  tr_initial VARCHAR(40) NOT NULL DEFAULT '', tr_maintenance VARCHAR(40) NOT NULL DEFAULT '', tr_total VARCHAR(40) NOT NULL DEFAULT '',
+  tr_anticoagulant VARCHAR(40) NOT NULL DEFAULT '', tr_anticoagulantstoptime VARCHAR(10) NOT NULL DEFAULT '',
+  tr_drywt DOUBLE NOT NULL DEFAULT 0, tr_prewt DOUBLE NOT NULL DEFAULT 0, tr_postwt DOUBLE NOT NULL DEFAULT 0, tr_wtgain DOUBLE NOT NULL DEFAULT 0,
+  tr_targetuf VARCHAR(10) NOT NULL DEFAULT '', tr_totaluf VARCHAR(10) NOT NULL DEFAULT '', tr_totaltime INT NOT NULL DEFAULT 0,
+  tr_place VARCHAR(40) NOT NULL DEFAULT '', tr_type VARCHAR(40) NOT NULL DEFAULT '', tr_machine VARCHAR(40) NOT NULL DEFAULT '',
+  tr_amount VARCHAR(40) NOT NULL DEFAULT '', tr_priming VARCHAR(40) NOT NULL DEFAULT '', tr_record TEXT,
+  PRIMARY KEY (tr_chart, tr_ymd)
+);
+-- 경과기록 (progress notes; gubun 'T' the dialysis room's, dc '1' cancelled)
+CREATE TABLE IF NOT EXISTS `progressnote` (
+  prog_chart VARCHAR(10) NOT NULL, prog_ymd VARCHAR(8) NOT NULL, prog_time VARCHAR(6) NOT NULL, prog_gubun VARCHAR(1) NOT NULL,
+  prog_saup VARCHAR(2) NOT NULL DEFAULT '', prog_yuhyung VARCHAR(2) NOT NULL DEFAULT '', prog_weibgu VARCHAR(1) NOT NULL DEFAULT '',
+  prog_jinchal VARCHAR(4) NOT NULL DEFAULT '', prog_dc VARCHAR(1) NOT NULL DEFAULT '', prog_progress TEXT,
+  PRIMARY KEY (prog_chart, prog_ymd, prog_time, prog_gubun)
+);
+-- 투석 기초검사: the base items, a patient's time points, and the value of each item at each time point
+CREATE TABLE IF NOT EXISTS `tsbase` (tb_auto INT NOT NULL AUTO_INCREMENT PRIMARY KEY, tb_name VARCHAR(40) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS `tshead` (
+  th_auto INT NOT NULL AUTO_INCREMENT PRIMARY KEY, th_chart VARCHAR(10) NOT NULL, th_ymd VARCHAR(8) NOT NULL, th_time VARCHAR(4) NOT NULL DEFAULT ''
+);
+CREATE TABLE IF NOT EXISTS `tsvalue` (
+  tv_tbauto INT NOT NULL, tv_thauto INT NOT NULL, tv_value VARCHAR(20) NOT NULL DEFAULT '', PRIMARY KEY (tv_tbauto, tv_thauto)
+);
+
 -- ---- end of spread templates ----

@@ -8,7 +8,7 @@ Namespace SPrint.Controller
         ''' </summary>
         Public AddValues As New SprPrintAddValues(Me)
         Friend editor As pelnodexModComSpread.SpreadTagCloneEditor
-        Public toosuk As New ToosukRecord(Me)
+        Public toosuk As New Global.soldaRia.ToosukRecord(Me)
 
         ''' <summary>
         ''' Current and older records share one form and differ only by sheet: 0 for current, 1 for
