@@ -2,7 +2,7 @@
 -- Load with: mysql cs2002 < example/SPrint.sample.sql
 SET NAMES utf8mb4;
 REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_sex) VALUES ('14000001', '김수술', '7503151234567', 'M');
-REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung, doctor_kwamok) VALUES ('01', '20200101', '이투석', '01');
+REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung, doctor_kwamok) VALUES ('14', '20200101', '이투석', '01');
 REPLACE INTO operation VALUES ('14000001', '20241215', '0930', '04', '305', '김수술', '49', 'M', '박외과', '최보조', '정보조', '한간호');
 REPLACE INTO sot VALUES ('14000001', '20241215', 'Acute cholecystitis', 'Acute cholecystitis with gallstones', 'Laparoscopic cholecystectomy',
   REPEAT('복강경을 이용하여 담낭을 절제하였다. 담낭벽은 비후되어 있었고 주위 조직과 유착이 심하였다. ', 30));
@@ -12,11 +12,11 @@ REPLACE INTO opsub VALUES ('14000001', '20241215', 'Laparoscopic cholecystectomy
   'Acute cholecystitis', 'Acute cholecystitis with gallstones',
   REPEAT('담낭은 크기가 커져 있었고 벽이 두꺼워져 있었으며 다수의 담석이 촉지되었다. ', 40),
   'Trocar 4개를 삽입하고 기복을 만든 뒤 Calot 삼각을 박리하여 담낭관과 담낭동맥을 결찰하고 절단하였다.\nJP drain 을 삽입하고 봉합하였다.');
-REPLACE INTO gd VALUES ('20241215', '14000001', '1', '김수술', 'M', '49', '01', '2', '04');
+REPLACE INTO gd VALUES ('20241215', '14000001', '1', '김수술', 'M', '49', '14', '2', '04');
 REPLACE INTO toorecord VALUES ('14000001', '20241215', 'FX80', '0900', '1300', 'AVF', 'EPO 4000', '1000', '500', '2500', 'Heparin', '1200',
   62.5, 65.2, 62.8, 2.7, '2500', '2400', 240, '인공신장실', 'HD', 'M-07', '500', 'NS 1000', '특이사항 없음');
-REPLACE INTO progressnote VALUES ('14000001', '20241215', '093000', 'T', '1', '04', '2', '01', '', '투석 시작. 혈압 안정적.'),
-  ('14000001', '20241215', '123000', 'T', '1', '04', '2', '01', '', '투석 종료. 합병증 없음.');
+REPLACE INTO progressnote VALUES ('14000001', '20241215', '093000', 'T', '1', '04', '2', '14', '', '투석 시작. 혈압 안정적.'),
+  ('14000001', '20241215', '123000', 'T', '1', '04', '2', '14', '', '투석 종료. 합병증 없음.');
 REPLACE INTO tsbase VALUES (1, '혈압(고)'), (2, '혈압(저)'), (3, '맥박'), (4, '체온'), (5, 'BFR');
 REPLACE INTO tshead VALUES (1401, '14000001', '20241215', '0900'), (1402, '14000001', '20241215', '1000'), (1403, '14000001', '20241215', '1100'), (1404, '14000001', '20241215', '1200');
 REPLACE INTO tsvalue VALUES (1, 1401, '140'), (2, 1401, '90'), (3, 1401, '78'), (4, 1401, '36.5'), (5, 1401, '250'),

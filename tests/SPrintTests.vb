@@ -93,7 +93,7 @@ Public Class SPrintTests
 
     <Fact>
     Public Sub DialysisRecordFillsBaseItemsNotesAndChart()
-        Exec("cs2002", "REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung) VALUES ('14', '20200101', '최투석')")
+        Exec("cs2002", "REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung) VALUES ('14', '20200101', '이투석')")
         Exec("cs2002", "REPLACE INTO progressnote VALUES ('14000003', '20241216', '093000', 'T', '1', '04', '2', '14', '', '투석 시작함')")
         Exec("cs2002", "DELETE FROM tsbase")
         Exec("cs2002", "INSERT INTO tsbase VALUES (1, '혈압(고)'), (2, '혈압(저)'), (3, '맥박'), (4, '체온'), (5, 'BFR')")
@@ -105,11 +105,11 @@ Public Class SPrintTests
         ctr.toosuk.SetPirntData(gd, tr)
 
         Dim s = ctr.GetSheets.Single()
-        Assert.Equal("14 최투석", Text(s, "진료실"))
+        Assert.Equal("14 이투석", Text(s, "진료실"))
         Assert.Equal("09:00", Text(s, "투석시작시간"))
         Assert.Equal("62.5", Text(s, "DryWt(kg)"))
         Assert.Equal("", Text(s, "PreWt(kg)"))
-        Assert.Contains("『외래,보험』『14 최투석』", Text(s, "경과기록"))
+        Assert.Contains("『외래,보험』『14 이투석』", Text(s, "경과기록"))
         Assert.EndsWith("투석 시작함", Text(s, "경과기록"))
         Assert.Equal({"09:00", "10:00"}, {Text(s, "Time1"), Text(s, "Time2")})
         Assert.Equal({"혈압(고)", "혈압(저)", "맥박"}, {s.Cells(14, 1).Text, s.Cells(15, 1).Text, s.Cells(16, 1).Text})
