@@ -69,6 +69,15 @@ CREATE TABLE IF NOT EXISTS `programlog` (
 
 -- ==== chart covers: clsChartPrint ====
 
+-- 사업장 (workplace of an insurance number)
+CREATE TABLE IF NOT EXISTS `jh` (jh_saupkiho VARCHAR(15) NOT NULL PRIMARY KEY, jh_saupmyung VARCHAR(60) NOT NULL DEFAULT '');
+
+-- 입원 (admission: it_gubun '1', ward/room/bed code it_bscode)
+CREATE TABLE IF NOT EXISTS `it` (
+  it_chart VARCHAR(10) NOT NULL, it_ibymd VARCHAR(8) NOT NULL, it_gubun VARCHAR(2) NOT NULL DEFAULT '', it_bscode VARCHAR(20) NOT NULL DEFAULT '',
+  PRIMARY KEY (it_chart, it_ibymd, it_gubun)
+);
+
 -- ---- end of chart covers ----
 
 -- ==== chart-cover designer: clsSelfChart ====

@@ -5,6 +5,37 @@ Partial Public Class clsChartPrint
     Private _patient As vData
 
     ''' <summary>
+    ''' Prints the chart cover of a patient on one page in the layout characters 3-4 of WSREC.ChartPrt name
+    ''' (CPrint02 ... CPrint67; "33" is CPrint03's variant, "53" CPrint14's, "58" and "64" are CPrint64_58 and
+    ''' CPrint64_64), on the printer named from character 6 on, else the default printer. A code no layout has
+    ''' prints nothing.
+    ''' </summary>
+    Public Sub ChartPrint(tChartRecord As pelnodexCalculateStructure.clsCalculateStructure.wjtRecord)
+        _chartRecord = tChartRecord
+        Datainsert()
+        Dim code As Integer = CInt(Val(Mid(WSREC.ChartPrt, 3, 2)))
+        ' idx is the layout code (CPrint03 tells "33" from "03" by it). yPit, CPrint03's row shift, is 0: its rows
+        ' are placed for the form as they are. Chk is "1" (한방) for a department code "80" and up, as CPrint02
+        ' reads it, "2" (양방) for another, "" when no department was found.
+        _patient.idx = code
+        _patient.yPit = 0
+        _patient.Chk = If(_patient.vKwamok = "", "", If(_patient.vKwamok >= "80", "1", "2"))
+        Dim name As String = Format(code, "00")
+        Select Case code
+            Case 33 : name = "03"
+            Case 53 : name = "14"
+            Case 58, 64 : name = "64_" & name
+        End Select
+        Dim layout = GetType(clsChartPrint).GetMethod("CPrint" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+        If layout Is Nothing Then Exit Sub
+        Dim pDoc As New Printing.PrintDocument
+        Dim tPrintName As String = Trim(Mid(WSREC.ChartPrt, 6))
+        If tPrintName <> "" Then pDoc.PrinterSettings.PrinterName = GetPrintName(tPrintName)
+        AddHandler pDoc.PrintPage, CType([Delegate].CreateDelegate(GetType(Printing.PrintPageEventHandler), Me, layout), Printing.PrintPageEventHandler)
+        pDoc.Print()
+    End Sub
+
+    ''' <summary>
     ''' Fills _patient from _chartRecord and the database. CPrint02 and CPrint03 read only what this
     ''' sets, so it must run before either page handler. It also overwrites _chartRecord.Fymd when
     ''' Setup52 is blank.
