@@ -127,7 +127,7 @@ Partial Public Class clsChartPrint
         g.myCelText_ForVB(_patient.vTel, 15, 16, 12, 30, "L", 0, 0) '전화
         ' The # placeholders lay out a numeric value, so an 8-digit number splits 4-2-2 around the
         ' dashes.
-        g.myCelText_ForVB(Format(_chartRecord.Chymd, "####-##-##"), 15, 16, 33, 53, "L", 0, 0)  '일자
+        g.myCelText_ForVB(Format(Val(_chartRecord.Chymd), "####-##-##"), 15, 16, 33, 53, "L", 0, 0)  '일자
 
         g.myCelText_ForVB(_patient.vJuso, 17, 18, 7, 53, "L", 0, 0) '환자주소  '5
 
@@ -162,7 +162,7 @@ Partial Public Class clsChartPrint
         g.myCelText_ForVB(_patient.vSaupkihoMyung, 24, 25, 13, 35, "L", 0, 0) '사업자명칭'8
         g.myCelText_ForVB(_patient.vJungNo, 26, 27, 13, 35, "L", 0, 0) '사업자 번호'9
         ' This is the same 4-2-2 split as CPrint24, with slashes instead of dashes.
-        g.myCelText_ForVB(Format(_chartRecord.Chymd, "####/##/##"), 28, 29, 13, 35, "L", 0, 0) '입원일
+        g.myCelText_ForVB(Format(Val(_chartRecord.Chymd), "####/##/##"), 28, 29, 13, 35, "L", 0, 0) '입원일
         ' Trim lets a padded code still match. The right-hand column on rows 17–29 is filled only
         ' for "07"; every other type leaves it empty.
         If Trim(_patient.vYuhyung) = "07" Then

@@ -61,7 +61,7 @@ Partial Public Class clsChartPrint
         Call CllD.myCelText_ForVB(_patient.vTel, 15, 16, 13, 30, "L")
         ' The record's own date goes here as 4-2-2 digit groups. Eight digits d1 to d8 come out as
         ' d1d2d3d4-d5d6-d7d8.
-        Call CllD.myCelText_ForVB(Format(_chartRecord.Chymd, "####-##-##"), 15, 16, 35, 53, "L")
+        Call CllD.myCelText_ForVB(Format(Val(_chartRecord.Chymd), "####-##-##"), 15, 16, 35, 53, "L")
 
         '-- 주소 (환자정보 YES)
         Call CllD.myCelText_ForVB(_patient.vJuso, 17, 18, 8, 53, "L")
@@ -304,7 +304,7 @@ Partial Public Class clsChartPrint
         Call CllD.myCelText_ForVB(_patient.vJuso, 20, 21, 5, 50, "L")
 
         '-- 우편번호 (환자정보 YES)
-        Call CllD.myCelText_ForVB(Format(_chartRecord.Post, "###-###"), 22, 23, 5, 20, "L")
+        Call CllD.myCelText_ForVB(Format(Val(_chartRecord.Post), "###-###"), 22, 23, 5, 20, "L")
         Call CllD.myCelText_ForVB(_patient.vTel, 22, 23, 22, 40, "L")                   '전화번호
         Call CllD.myCelText_ForVB("HP)" & _patient.vHptel, 22, 23, 39, 50, "L")
     End Sub

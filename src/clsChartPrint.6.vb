@@ -85,7 +85,7 @@ Partial Public Class clsChartPrint
         myDraw.myCelText_ForVB(_patient.vSaupkihoMyung, 12, 13, 38, 53, "L")
         ' The pattern inserts slashes into an eight-digit value, so 12345678 prints as
         ' "1234/56/78".
-        myDraw.myCelText_ForVB(Format(_chartRecord.Chymd, "####/##/##"), 14, 16, 38, 53, "L")
+        myDraw.myCelText_ForVB(Format(Val(_chartRecord.Chymd), "####/##/##"), 14, 16, 38, 53, "L")
         ' With no mobile number the phone sits on the lower row; otherwise it moves up one row so
         ' the "HP)" line fits beneath it in the same cell.
         If Trim(_patient.vHptel) = "" Then
