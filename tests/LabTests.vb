@@ -51,4 +51,29 @@ Public Class LabTests
         Assert.Contains(lines, Function(l) l.Contains("""2612150002""") AndAlso (l.StartsWith("BARCODE") OrElse l.StartsWith("Print1DBarcode")))
         Assert.Contains(lines, Function(l) l.Contains("""13000002 김영희 F 52"""))
     End Sub
+
+    Private Function Card(ymd As String, ParamArray drugs As String()) As pelnodexModCommon.JiwonRecords.MixPrintRecord
+        Dim r As New pelnodexModCommon.JiwonRecords.MixPrintRecord With {.Ymd = ymd}
+        ReDim r.mixR(drugs.Length)
+        For i = 0 To drugs.Length - 1
+            r.mixR(i + 1) = New pelnodexModCommon.JiwonRecords.MixRecord With {.ysMyung = drugs(i), .Ilto = "1", .Haesu = "3", .ToyakTimeList = "8A1P6P", .Yongbup = "PC30"}
+        Next
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub MedicineCardPrintsOneCardPerRecord()
+        Dim list As New List(Of pelnodexModCommon.JiwonRecords.MixPrintRecord) From {Card("20261215", "타이레놀정500mg", "무코스타정"), Card("20261216", "아목시실린캡슐")}
+        Dim ok As Boolean
+        Dim text = TestSupport.PrintedPdfText(Sub() ok = New userMedicineCardPrint().MedicinePrint(list))
+        Assert.True(ok)
+        Dim pages = text.Split(ChrW(12))
+        Assert.Contains("타이레놀정500mg", pages(0))
+        Assert.Contains("무코스타정", pages(0))
+        Assert.Contains("8A1P6P", pages(0))
+        Assert.Contains("PC30", pages(0))
+        Assert.Contains("아목시실린캡슐", pages(1))
+        Assert.Contains("20261216", pages(1))
+        Assert.False(New userMedicineCardPrint().MedicinePrint(New List(Of pelnodexModCommon.JiwonRecords.MixPrintRecord)))
+    End Sub
 End Class
