@@ -158,6 +158,27 @@ CREATE TABLE IF NOT EXISTS `it` (
 -- ---- end of chart-cover designer ----
 
 -- ==== labels: clsBarcode, Lab ====
+-- 설정 (settings by group and code: clientsetup this program's, serversetup every workstation's)
+CREATE TABLE IF NOT EXISTS `clientsetup` (
+  cs_gubun VARCHAR(10) NOT NULL, cs_code VARCHAR(10) NOT NULL, cs_value VARCHAR(200) NOT NULL DEFAULT '', PRIMARY KEY (cs_gubun, cs_code)
+);
+CREATE TABLE IF NOT EXISTS `serversetup` (
+  ss_gubun VARCHAR(10) NOT NULL, ss_code VARCHAR(10) NOT NULL, ss_value VARCHAR(200) NOT NULL DEFAULT '', PRIMARY KEY (ss_gubun, ss_code)
+);
+-- 기초목록 (option lists: a row turns an option on; some carry a value)
+CREATE TABLE IF NOT EXISTS `baselist` (
+  bl_gubun VARCHAR(20) NOT NULL, bl_code VARCHAR(40) NOT NULL, bl_value VARCHAR(200) NOT NULL DEFAULT '', PRIMARY KEY (bl_gubun, bl_code)
+);
+-- 복용 (dose times of a usage code: br_toyak slot flags, br_username time set 1-3, br_etc2 "hhmm,hhmm,hhmm,hhmm")
+CREATE TABLE IF NOT EXISTS `br` (
+  br_code VARCHAR(12) NOT NULL PRIMARY KEY, br_myung VARCHAR(60) NOT NULL DEFAULT '', br_toyak VARCHAR(6) NOT NULL DEFAULT '',
+  br_username VARCHAR(2) NOT NULL DEFAULT '', br_etc2 VARCHAR(40) NOT NULL DEFAULT ''
+);
+-- 사용자 정의 이름표 (user-designed band and label layouts by code: O+weibgu bands, P+weibgu labels)
+CREATE TABLE IF NOT EXISTS `customnameprint` (
+  np_code VARCHAR(4) NOT NULL, np_seq INT NOT NULL, np_text VARCHAR(100) NOT NULL DEFAULT '', np_x INT NOT NULL DEFAULT 0,
+  np_y INT NOT NULL DEFAULT 0, np_fontsize INT NOT NULL DEFAULT 12, np_barcode CHAR(1) NOT NULL DEFAULT 'N', PRIMARY KEY (np_code, np_seq)
+);
 
 -- ---- end of labels ----
 

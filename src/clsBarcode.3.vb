@@ -26,6 +26,7 @@ Partial Public Class clsBarcode
 
 
         sdate = Date.Now.ToString("yyyyMMdd")
+        Dim printerName As String = If(pelnodexModCommon.modCommon.WSREC.nameBand_printer = "", DefaultPrtName, pelnodexModCommon.modCommon.WSREC.nameBand_printer)
 
         mWJmodel = pelnodexModCommon.WjData.GetModel(chart, "wj_suname, wj_sex, wj_birthday", "", False)
 
@@ -43,9 +44,8 @@ Partial Public Class clsBarcode
             bsCode = ""
             sex = mWJmodel.sex
 
-            ' Nothing is passed as printer name, so printer selection is left to
-            ' CustomNameBandPrintTypeX.
-            Call CustomNameBandPrintTypeX(Nothing, chart, Yuhyung, suName, Nothing, sex, age,,,, mWJmodel.birthday, "", "2")
+            ' The band goes to the name-band printer (or the default), as OSungNameBandPrint does.
+            Call CustomNameBandPrintTypeX(printerName, chart, Yuhyung, suName, Nothing, sex, age, pelnodexModCommon.modCommon.APPPATH, pelnodexModCommon.modCommon.WSREC.nameBand_method, pelnodexModCommon.modCommon.WSREC.nameBand_left, mWJmodel.birthday, "", "2")
 
         Else
 
@@ -67,7 +67,7 @@ Partial Public Class clsBarcode
             bsCode = Itch.bsCode
             sex = mWJmodel.sex
 
-            Call CustomNameBandPrintTypeX(Nothing, chart, Yuhyung, suName, bsCode, sex, age,,,, mWJmodel.birthday, Itch.ibYmd, "1")
+            Call CustomNameBandPrintTypeX(printerName, chart, Yuhyung, suName, bsCode, sex, age, pelnodexModCommon.modCommon.APPPATH, pelnodexModCommon.modCommon.WSREC.nameBand_method, pelnodexModCommon.modCommon.WSREC.nameBand_left, mWJmodel.birthday, Itch.ibYmd, "1")
 
         End If
 
@@ -244,7 +244,7 @@ Partial Public Class clsBarcode
     End Function
 
 
-    Private Sub TscOpenPort(printerName As String)
+    Private Shared Sub TscOpenPort(printerName As String)
         Call openport(printerName)
     End Sub
 
@@ -411,6 +411,7 @@ Partial Public Class clsBarcode
             Call closeport()
         Next
 
+        Return True
     End Function
 
     Private Function MixPrintBarcodeType0(ByVal pMethod As String, ByVal pMaesu As String, ByVal pPrinter As String, ByVal Chart As String, ByVal Suname As String, ByVal Ymd As String, ByVal Sex As String, ByVal Age As String, ByVal bsCode As String, ByVal Jinchal As String,

@@ -121,8 +121,8 @@ Public Module modCommon
         Return sb.ToString()
     End Function
 
-    ''' <summary>A date from yyyyMMdd[HHmm[ss]], HHmm[ss] or any date text; pDefault when it is none.</summary>
-    Public Function getDate(pValue As String, pDefault As DateTime) As DateTime
+    ''' <summary>A date from yyyyMMdd[HHmm[ss]], HHmm[ss] or any date text; pDefault (else Date.MinValue) when it is none.</summary>
+    Public Function getDate(pValue As String, Optional pDefault As DateTime = Nothing) As DateTime
         Dim v = Trim(pValue & "").Replace("-", "").Replace(":", "").Replace(" ", "")
         Dim d As DateTime
         If DateTime.TryParseExact(v, {"yyyyMMddHHmmss", "yyyyMMddHHmm", "yyyyMMdd", "HHmmss", "HHmm"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return d

@@ -1,0 +1,132 @@
+Imports System.IO
+Imports System.Text
+Imports pelnodexModCommon
+
+''' <summary>
+''' TSC labels of clsBarcode (issue 11): what each call family sends to the TSC stand-in, and the rules they rest on:
+''' rows per page and page count, copies at least 1, the fixed-width record's fields, the dose-time choice.
+''' </summary>
+Public Class LabelTests
+    Private ReadOnly spool As String = Path.Combine(Path.GetTempPath(), "soldaRia-spool")
+    Private Const Chart = "1100001"
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("SOLDARIA_SPOOL", spool)
+        Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_sex, wj_birthday) VALUES (@p0, '홍길동', 'M', '19800515')", Chart)
+        modCommon.WSREC.DisplayBarcodeTime = False
+    End Sub
+
+    ''' <summary>What a job sends to a fresh printer (port) of that name.</summary>
+    Private Function Spooled(printer As String, job As Action) As String()
+        Dim file = Path.Combine(spool, printer)
+        If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
+        job()
+        Return System.IO.File.ReadAllLines(file, Encoding.UTF8)
+    End Function
+
+    ''' <summary>A fixed-width row: code 1-8, name 9-208, amount 209-216, count 217-219, the rest from 220.</summary>
+    Private Shared Function Row(name As String, amount As String, count As String, Optional rest As String = "") As String
+        Return "A0000001" & name.PadRight(200) & amount.PadRight(8) & count.PadRight(3) & rest
+    End Function
+
+    Private Shared Function Rows(n As Integer) As String()
+        Return {""}.Concat(Enumerable.Range(1, n).Select(Function(i) Row("수액" & i, CStr(i), "2", "IV" & i))).ToArray()
+    End Function
+
+    Private Shared Function Text(x As Integer, y As Integer, size As Integer, value As String, Optional face As String = "돋움") As String
+        Return $"WINDOWSFONT {x},{y},{size},0,2,0,""{face}"",""{value}"""
+    End Function
+
+    <Fact>
+    Public Sub MixedInjectionLabelPagesItsRowsWithHeaderAndCopies()
+        modCommon.WSREC.SuakBarCodePrinter = "TSC-MIX"
+        Dim lines = Spooled("TSC-MIX", Sub() Assert.True(New soldaRia.clsBarcode().MixPrintBarcode("0", "0", "", Chart, "홍길동", "20240105", "M", "43", "1010305", "01", "F1", "수액 믹스", Rows(6))))
+        ' 5 rows a page: 6 rows make 2 labels, each one set of 1 copy (copies "0" count as 1)
+        Assert.Equal({"PRINT 1,1", "PRINT 1,1"}, lines.Where(Function(l) l.StartsWith("PRINT")))
+        Assert.Equal("SIZE 50 mm, 22 mm", lines(0))
+        For Each t In {Text(50, 3, 18, "24-01-05"), Text(188, 3, 18, "101/0305"), Text(50, 24, 18, Chart), Text(188, 24, 18, "홍길동"),
+                       Text(350, 24, 18, "M/43"), Text(2, 45, 18, "생년월일:1980-05-15"), Text(2, 70, 18, "수액 믹스"), Text(362, 3, 18, "P:2")}
+            Assert.Contains(t, lines)
+        Next
+        ' the record's name (9-208) and amount/count (209-216, 217-219); the sixth row opens page 2
+        Assert.Contains(Text(44, 91, 18, "수액1"), lines)
+        Assert.Contains(Text(320, 91, 18, "1/2"), lines)
+        Assert.Equal(Text(44, 91, 18, "수액6"), lines.SkipWhile(Function(l) l <> Text(362, 3, 18, "P:2")).First(Function(l) l.StartsWith("WINDOWSFONT 44,")))
+    End Sub
+
+    <Theory>
+    <InlineData("Mix", "===>수액1")>
+    <InlineData("Toyak", "0.50")>
+    <InlineData("Jusa", "IV1")>
+    Public Sub BigFontLabelPrintsTheRowsOfItsLabel(kind As String, expected As String)
+        modCommon.WSREC.SuakBarCodePrinter = "TSC-BIG"
+        Dim bc As New soldaRia.clsBarcode()
+        Dim ok As Boolean
+        Dim lines = Spooled("TSC-BIG", Sub()
+                                           Select Case kind
+                                               Case "Mix" : ok = bc.MixPrintBarcode("6", "2", "", Chart, "홍길동", "20240105", "M", "43", "", "01", "F1", "믹스", Rows(4))
+                                               Case "Toyak" : ok = bc.ToyakMixPrintBarcode("6", "2", "TSC-BIG", Chart, "홍길동", "20240105", "M", "43", "", "01", Rows(4), "2", "Y")
+                                               Case Else : ok = bc.JusaPrintBarcode("6", "2", "", Chart, "홍길동", "20240105", "M", "43", "", "01", "F1", "주사", Rows(4))
+                                           End Select
+                                       End Sub)
+        Assert.True(ok)
+        ' 4 rows a page, 3 under the mixed-injection heading: 2 labels or 1, each in 2 copies
+        Assert.Equal(If(kind = "Mix", 2, 1), lines.Count(Function(l) l = "PRINT 1,2"))
+        Assert.Contains(lines, Function(l) l.EndsWith($"""{expected}"""))
+    End Sub
+
+    <Fact>
+    Public Sub MedicationAndInjectionLabelsReadTheirColumns()
+        Dim bc As New soldaRia.clsBarcode()
+        Dim rec = {"", Row("타이레놀", "6", "3", "TID1 X    합계")}
+        Dim toyak = Spooled("TSC-TOYAK", Sub() Assert.True(bc.ToyakMixPrintBarcode("1", "", "TSC-TOYAK", Chart, "홍길동", "20240105", "M", "43", "", "01", rec, "2", "Y")))
+        ' per day 6/3, the code from 219 and the rest from 229
+        Assert.Contains(Text(198, 84, 23, "2.00", "돋음"), toyak)
+        Assert.Contains(Text(275, 84, 23, "TID1", "돋음"), toyak)
+        Assert.Contains(Text(330, 84, 23, "합계", "돋음"), toyak)
+        modCommon.WSREC.SuakBarCodePrinter = "TSC-JUSA"
+        Dim jusa = Spooled("TSC-JUSA", Sub() Assert.True(bc.JusaPrintBarcode("1", "", "", Chart, "홍길동", "20240105", "M", "43", "", "01", "", "", rec, "2")))
+        Assert.Contains(Text(310, 60, 23, "6/3", "돋음"), jusa)
+        Assert.Contains(Text(370, 60, 23, "TID1 X", "돋음"), jusa)
+        Assert.Contains("PRINT 1,1", jusa)
+    End Sub
+
+    Private Shared Function Drug(name As String, yongbup As String) As YakgukBarcodeRecord
+        Return New YakgukBarcodeRecord With {.YsMyung = name, .Ilto = 1, .Haesu = 3, .Chongto = 3, .Yongbup = yongbup, .HCode = "03", .Ymd = "20240105"}
+    End Function
+
+    <Fact>
+    Public Sub PharmacyLabelsPageTenDrugsOrOneLabelPerDoseTime()
+        Exec("cs2002", "REPLACE INTO br (br_code, br_toyak, br_username, br_etc2) VALUES ('1311A', '1010', '2', '0700,0800,1300,2100'), ('1311B', '1110', '3', '')")
+        Exec("cs2002", "REPLACE INTO kt (kt_code, kt_myung) VALUES ('2533', '0900130019002300')")
+        Dim args = Function(sub_ As String, drugs As IEnumerable(Of YakgukBarcodeRecord)) New YakgukPrintBarcodeArgs With {
+            .PMethodSub = sub_, .Maesu = 1, .PrinterName = "TSC-YAK", .Chart = Chart, .Suname = "홍길동", .Sex = "M", .Age = "43", .Ymd = "20240105", .Weibgu = "2", .Jinchal = "01", .Records = drugs.ToList()}
+        Dim plain = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("", Enumerable.Range(1, 11).Select(Function(i) Drug("약" & i, "101")))))
+        Assert.Equal(2, plain.Count(Function(l) l.StartsWith("PRINT")))
+        Assert.Contains(Text(2, 60, 23, "약11"), plain)
+        ' one label per dose slot: br_etc2 times where set (slots 1 and 3 of 1010), else the kt times of br_username
+        Dim timed = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("Y", {Drug("가약", "11A"), Drug("나약", "11B")})))
+        Dim times = timed.Where(Function(l) l.StartsWith("WINDOWSFONT 385,")).Select(Function(l) l.Split(""""c)(3)).ToArray()
+        Assert.Equal({"7A", "9A", "1P", "1P", "7P"}, times)
+        Assert.Equal(3, timed.Count(Function(l) l.StartsWith("PRINT")))
+    End Sub
+
+    <Fact>
+    Public Sub PrescriptionChartAndSafetyLabelsFollowTheirSettings()
+        Exec("cs2002", "REPLACE INTO clientsetup VALUES ('0002', '100', 'Y,1,3,TSC-CHEOP'), ('0002', '31', 'Y,2,TSC-CHART,2')")
+        Exec("cs2002", "REPLACE INTO yb (yb_hang, yb_code, yb_myung, yb_trans) VALUES ('03', '1T9', '1일 3회', '하루 세번')")
+        Dim bc As New soldaRia.clsBarcode()
+        Dim cheop = Spooled("TSC-CHEOP", Sub() Assert.True(bc.CheopPrintBarcode(Chart, "홍길동", "20240105", "M", "43", "", "01", "타이레놀", 1.5, 3, "1T9")))
+        Assert.Contains(Text(198, 60, 23, "1.50/3", "돋음"), cheop)
+        Assert.Contains(Text(340, 60, 23, "하루 세번", "돋음"), cheop)
+        Assert.Equal("PRINT 1,3", cheop.Last())
+        Dim chartLabel = Spooled("TSC-CHART", Sub() Assert.True(bc.ChartBarCode(Chart, "홍길동", "")))
+        Assert.Equal(2, chartLabel.Count(Function(l) l = "SIZE 60 mm, 40 mm"))
+        Assert.Contains(Text(100, 60, 60, Chart), chartLabel)
+        Dim safe = Spooled("TSC-SAFE", Sub()
+                                           bc.PatientSafeBarCodePrint(2, "TSC-SAFE", "P1", "", "")
+                                           bc.PatientSafeBarCodePrint(0, "TSC-SAFE", "P1", "", "")
+                                       End Sub)
+        Assert.Equal({"SIZE 60 mm, 40 mm", "SIZE 50 mm, 25 mm"}, safe.Where(Function(l) l.StartsWith("SIZE")))
+    End Sub
+End Class
