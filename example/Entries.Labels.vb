@@ -68,3 +68,46 @@ Partial Public Module Entries
         Call New clsBarcode().PatientSafeBarCodePrint(CInt(Val(A(args, 0))), A(args, 1), A(args, 2), A(args, 3), A(args, 4))
     End Sub
 End Module
+
+Partial Public Module Entries
+    ''' <summary>
+    ''' NameBandPrint site method left chart yuhyung suname bsCode sex age [ibYmd] [weibgu] [hosName] [hosTel] [esGrade]
+    ''' [patStatus]: the workstation's name-band settings (nameBand_site, _method, _left) set as given, the printer
+    ''' from SuClient.ini (nameBand_printer).
+    ''' </summary>
+    Public Sub NameBandPrint(args As String())
+        modCommon.WSREC.nameBand_site = A(args, 0)
+        modCommon.WSREC.nameBand_method = A(args, 1)
+        modCommon.WSREC.nameBand_left = CInt(Val(A(args, 2)))
+        Report(New clsBarcode().NameBandPrint("", "", A(args, 3), A(args, 4), A(args, 5), A(args, 6), A(args, 7), A(args, 8), modCommon.APPPATH, "", "",
+                                              A(args, 11), A(args, 12), A(args, 13), A(args, 14), A(args, 9), If(A(args, 10) = "", "1", A(args, 10))))
+    End Sub
+
+    ''' <summary>CustomNameBandPrint chart weibgu (layout O+weibgu, the name-band printer)</summary>
+    Public Sub CustomNameBandPrint(args As String())
+        Report(New clsBarcode().CustomNameBandPrint(A(args, 0), A(args, 1)))
+    End Sub
+
+    ''' <summary>NameBandPrintType4 printer chart yuhyung suname bsCode sex age method left birthDay ibYmd (also Type5, Type9, TypeF)</summary>
+    Public Sub NameBandPrintType4(args As String())
+        Report(New clsBarcode().NameBandPrintType4(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
+    End Sub
+
+    Public Sub NameBandPrintType5(args As String())
+        Report(New clsBarcode().NameBandPrintType5(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
+    End Sub
+
+    Public Sub NameBandPrintType9(args As String())
+        Report(New clsBarcode().NameBandPrintType9(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
+    End Sub
+
+    Public Sub NameBandPrintTypeF(args As String())
+        Report(New clsBarcode().NameBandPrintTypeF(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
+    End Sub
+
+    ''' <summary>NameBandPrintTypeZ0 printer chart yuhyung suname bsCode sex age method birthDay hosName hosTel esGrade patStatus barcode(Y)</summary>
+    Public Sub NameBandPrintTypeZ0(args As String())
+        Report(New clsBarcode().NameBandPrintTypeZ0(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), 0,
+                                                    A(args, 8), A(args, 9), A(args, 10), A(args, 11), A(args, 12), A(args, 13) = "Y"))
+    End Sub
+End Module

@@ -323,7 +323,7 @@ L0:
             End If
             szPrintString = szPrintString & "^FO" & "100" & "," & "850" & "^A1R,40,40" & "^FR" & "^FD " & "^FS"
 
-            result = WritePrinter(hPtr, szPrintString, Len(szPrintString), lpcWritten)
+            result = WritePrinter(hPtr, szPrintString, System.Text.Encoding.Default.GetByteCount(szPrintString), lpcWritten)
             ''바코드
             If barPrint Then
                 ' ^BCR prints a Code 128 barcode rotated 90 degrees, 120 dots high, with the
@@ -358,7 +358,7 @@ L0:
                     szPrintString = szPrintString & "^FO" & "0" & "," & "1670" & "^A1R,40,40" & "^FR" & "^FD " & "^FS"
             End Select
 
-            result = WritePrinter(hPtr, szPrintString, Len(szPrintString), lpcWritten)
+            result = WritePrinter(hPtr, szPrintString, System.Text.Encoding.Default.GetByteCount(szPrintString), lpcWritten)
 
             ''End
             szPrintString = "^XZ"

@@ -129,4 +129,82 @@ Public Class LabelTests
                                        End Sub)
         Assert.Equal({"SIZE 60 mm, 40 mm", "SIZE 50 mm, 25 mm"}, safe.Where(Function(l) l.StartsWith("SIZE")))
     End Sub
+
+    ' ---- Bixolon labels and name bands (issue 12) ----
+
+    <Fact>
+    Public Sub BixolonLabelPagesItsRowsInTrueFont()
+        modCommon.WSREC.SuakBarCodePrinter = "BIX-MIX"
+        Dim lines = Spooled("BIX-MIX", Sub() Assert.True(New soldaRia.clsBarcode().MixPrintBarcode("4", "3", "", Chart, "홍길동", "20240105", "M", "43", "1010305", "01", "F1", "수액 믹스", Rows(9))))
+        ' 8 rows a page: 9 rows make 2 labels of 480 x 320 dots, 3 copies each
+        Assert.Equal({"Prints 1,3", "Prints 1,3"}, lines.Where(Function(l) l.StartsWith("Prints")))
+        Assert.Contains("SetPaper 0,1,480,320,0,0,16", lines)
+        Assert.Contains("PrintTrueFont 224,24,""돋움"",8,0,0,1,0,""홍길동"",0", lines)
+        Assert.Contains("PrintTrueFont 64,120,""돋움"",8,0,0,1,0,""수액1"",0", lines)
+        Assert.Contains("PrintTrueFont 64,120,""돋움"",8,0,0,1,0,""수액9"",0", lines)
+    End Sub
+
+    Private Function Band(method As String, Optional site As String = "", Optional weibgu As String = "1") As String()
+        modCommon.WSREC.nameBand_printer = "BIX-BAND"
+        modCommon.WSREC.nameBand_site = site
+        modCommon.WSREC.nameBand_method = method
+        modCommon.WSREC.nameBand_left = 2
+        Return Spooled("BIX-BAND", Sub() Call New soldaRia.clsBarcode().NameBandPrint("", "", Chart, "11", "홍길동", "1010305", "M", "43", "", "", "",
+                                                                                        "솔다리아의원", "02-123", "B", "낙상주의", "20240101", weibgu))
+    End Function
+
+    ''' <summary>OSungNameBandPrint: each method's routine (told by one text it alone prints there) and offset (left 2).</summary>
+    <Theory>
+    <InlineData("1", "120,376,""견고딕"",12,1,0,1,0,""등록번호: """)>
+    <InlineData("3", "120,464,""견고딕"",12,1,0,1,0,""등록번호: """)>
+    <InlineData("7", "72,768,""견고딕"",12,1,0,1,0,""생년월일: """)>
+    <InlineData("4", "120,392,""견고딕"",11,1,0,1,0,""이   름: """)>
+    <InlineData("5", "120,432,""견고딕"",11,1,0,1,0,""이   름: """)>
+    <InlineData("6", "120,440,""견고딕"",11,1,0,1,0,""이   름: """)>
+    <InlineData("8", "120,536,""견고딕"",12,1,0,1,0,""등록번호: """)>
+    <InlineData("B", "120,552,""견고딕"",12,1,0,1,0,""등록번호: """)>
+    <InlineData("C", "72,536,""견고딕"",12,1,0,1,0,""성 / 나이: """)>
+    <InlineData("9", "136,896,""견고딕"",12,1,0,1,0,""이   름: """)>
+    <InlineData("A", "72,680,""견 고딕"",12,1,0,1,0,""성/생일: """)>
+    <InlineData("D", "72,656,""견고딕"",12,1,0,1,0,""성/나이/생일: """)>
+    <InlineData("E", "120,616,""견고딕"",11,1,0,1,0,""이   름: """)>
+    <InlineData("F", "96,776,""견고딕"",12,1,0,1,0,""차   트: """)>
+    <InlineData("G", "56,720,""견고딕"",12,1,0,1,0,""성/년생: """)>
+    <InlineData("H", "56,720,""견고딕"",12,1,0,1,0,""성/생년: """)>
+    <InlineData("I", "56,720,""견고딕"",12,1,0,1,0,""생년월일: """)>
+    <InlineData("Q", "120,464,""견고딕"",12,1,0,1,0,""등록번호: """)>
+    Public Sub OSungBandDispatchesMethodToRoutineAndOffset(method As String, expected As String)
+        Dim lines = Band(method)
+        Assert.Contains($"PrintTrueFont {expected},0", lines)
+        Assert.Equal("Prints 1,1", lines.Single(Function(l) l.StartsWith("Prints")))
+    End Sub
+
+    <Fact>
+    Public Sub ZebraBandTellsTheWardAndPrintsZplWithTheChartBarcode()
+        Exec("cs2002", "REPLACE INTO serversetup VALUES ('00', '217', '1')")
+        Dim ward = Path.Combine(spool, "pelnodexWonmu")
+        If System.IO.File.Exists(ward) Then System.IO.File.Delete(ward)
+        Dim zpl = String.Concat(Band("1", "Z"))
+        Exec("cs2002", "DELETE FROM serversetup WHERE ss_gubun = '00' AND ss_code = '217'")
+        Assert.Equal({Chart & "|B|낙상주의"}, System.IO.File.ReadAllLines(ward, Encoding.UTF8))
+        Assert.StartsWith("^XA^LH30,30", zpl)
+        Assert.Contains("^FO030,1150^BCR,120,Y,N,N,N^FD" & Chart & "^FS", zpl)
+        ' Korean texts whole: the byte count given to WritePrinter is the text's, not its character count
+        Assert.Contains("^FD화재대피유형 : B^FS^FO100,850^A1R,50,50^FR^FD낙상주의^FS", zpl)
+        Assert.EndsWith("^FDM/1980-05-15^FS^FO0,1470^A1R,40,40^FR^FD병    실:^FS^FO0,1670^A1R,40,40^FR^FD305호^FS^FO0,1670^A1R,40,40^FR^FD ^FS^XZ", zpl)
+    End Sub
+
+    <Fact>
+    Public Sub CustomBandPrintsItsLayoutOnTheNameBandPrinter()
+        Exec("cs2002", "DELETE FROM customnameprint WHERE np_code = 'O2'")
+        Exec("cs2002", "INSERT INTO customnameprint VALUES ('O2', 1, '{suname} {sex}/{age}', 15, 40, 14, 'N'), ('O2', 2, '', 10, 90, 0, 'Y')")
+        modCommon.WSREC.nameBand_method = "X"
+        modCommon.WSREC.nameBand_left = 2
+        modCommon.WSREC.nameBand_printer = "BIX-CUSTOM"
+        Dim age = modCommon.AgeCalculate2(Now.ToString("yyyyMMdd"), "19800515")
+        Dim lines = Spooled("BIX-CUSTOM", Sub() Assert.True(New soldaRia.clsBarcode().CustomNameBandPrint(Chart, "2")))
+        ' x from y, y from x shifted by the name-band left: 8 * (15 + 2)
+        Assert.Contains($"PrintTrueFont 320,136,""견고딕"",14,1,0,1,0,""홍길동 M/{age}"",0", lines)
+        Assert.Contains("Print1DBarcode 720,96,1,4,8,48,1,1,""" & Chart & """", lines)
+    End Sub
 End Class
