@@ -2,8 +2,9 @@ Imports System.IO
 Imports System.Text
 
 ''' <summary>
-''' Lab specimen and QC labels (Lab.LabBarcode, Lab.LabQCBarcode) reach the label printer the method names, with the
-''' barcode number and the texts; the medicine card (userMedicineCardPrint) prints one card per record.
+''' Lab specimen and QC labels (clsBarcode.BarCodePrint, QcBarcodePrint through Lab.LabBarcode, Lab.LabQCBarcode) reach
+''' the label printer the method names, with the barcode number and the texts; the medicine card (MedicineCardPrint
+''' through userMedicineCardPrint) prints one card per record.
 ''' </summary>
 Public Class LabTests
     Private ReadOnly spool As String = Path.Combine(Path.GetTempPath(), "soldaRia-spool")
@@ -19,7 +20,7 @@ Public Class LabTests
     <Fact>
     Public Sub SpecimenLabelCarriesBarcodeAndTexts()
         Dim printer = "TSC-" & Guid.NewGuid().ToString("N")
-        Call New Lab.LabBarcode(2, printer, "13000001", "홍길동", "M", "34", "20261215", "EDTA", "2612150001", "외래/0001", "", "", "", "", "", "CBC 일반혈액", "").Print()
+        Call New clsBarcode().BarCodePrint(2, printer, "13000001", "홍길동", "M", "34", "20261215", "EDTA", "2612150001", "외래/0001", ExamMyung:="CBC 일반혈액")
         Dim lines = Spooled(printer)
         Assert.Contains("BARCODE 25,15,""39"",63,2,0,2,5,""2612150001""", lines)
         Assert.Contains("WINDOWSFONT 25,102,24,0,2,0,""돋움"",""13000001 홍길동 M 34""", lines)
@@ -30,7 +31,7 @@ Public Class LabTests
     <Fact>
     Public Sub QcLabelCarriesBarcodeAndMidMyung()
         Dim printer = "TSC-" & Guid.NewGuid().ToString("N")
-        Call New Lab.LabQCBarcode(6, printer, "QC2612150", "정도관리 Level 1").Print()
+        Call New clsBarcode().QcBarcodePrint(6, printer, "QC2612150", "정도관리 Level 1")
         Dim lines = Spooled(printer)
         Assert.Contains("SIZE 60 mm, 40 mm", lines)
         Assert.Contains("BARCODE 150,30,""128"",63,2,0,2,5,""QC2612150""", lines)
@@ -45,7 +46,7 @@ Public Class LabTests
     <InlineData(0, "CLS")>
     Public Sub MethodFiveGoesToBixolonTheRestToTsc(pMethod As Integer, firstCommand As String)
         Dim printer = "LAB-" & Guid.NewGuid().ToString("N")
-        Call New Lab.LabBarcode(pMethod, printer, "13000002", "김영희", "F", "52", "20261215", "Urine", "2612150002", "0002", "", "", "", "", "", "UA", "").Print()
+        Call New clsBarcode().BarCodePrint(pMethod, printer, "13000002", "김영희", "F", "52", "20261215", "Urine", "2612150002", "0002", ExamMyung:="UA")
         Dim lines = Spooled(printer)
         Assert.StartsWith(firstCommand, lines(0))
         Assert.Contains(lines, Function(l) l.Contains("""2612150002""") AndAlso (l.StartsWith("BARCODE") OrElse l.StartsWith("Print1DBarcode")))
@@ -65,7 +66,7 @@ Public Class LabTests
     Public Sub MedicineCardPrintsOneCardPerRecord()
         Dim list As New List(Of pelnodexModCommon.JiwonRecords.MixPrintRecord) From {Card("20261215", "타이레놀정500mg", "무코스타정"), Card("20261216", "아목시실린캡슐")}
         Dim ok As Boolean
-        Dim text = TestSupport.PrintedPdfText(Sub() ok = New userMedicineCardPrint().MedicinePrint(list))
+        Dim text = TestSupport.PrintedPdfText(Sub() ok = New clsBarcode().MedicineCardPrint(list))
         Assert.True(ok)
         Dim pages = text.Split(ChrW(12))
         Assert.Contains("타이레놀정500mg", pages(0))
@@ -74,6 +75,6 @@ Public Class LabTests
         Assert.Contains("PC30", pages(0))
         Assert.Contains("아목시실린캡슐", pages(1))
         Assert.Contains("20261216", pages(1))
-        Assert.False(New userMedicineCardPrint().MedicinePrint(New List(Of pelnodexModCommon.JiwonRecords.MixPrintRecord)))
+        Assert.False(New clsBarcode().MedicineCardPrint(New List(Of pelnodexModCommon.JiwonRecords.MixPrintRecord)))
     End Sub
 End Class
