@@ -142,16 +142,130 @@ CREATE TABLE IF NOT EXISTS `saupkiho` (saupkiho_code VARCHAR(15) NOT NULL PRIMAR
 
 -- ==== chart covers: clsChartPrint ====
 
+-- 사업장 (workplace of an insurance number)
+CREATE TABLE IF NOT EXISTS `jh` (jh_saupkiho VARCHAR(15) NOT NULL PRIMARY KEY, jh_saupmyung VARCHAR(60) NOT NULL DEFAULT '');
+
+-- 입원 (admission: it_gubun '1', ward/room/bed code it_bscode)
+CREATE TABLE IF NOT EXISTS `it` (
+  it_chart VARCHAR(10) NOT NULL, it_ibymd VARCHAR(8) NOT NULL, it_gubun VARCHAR(2) NOT NULL DEFAULT '', it_bscode VARCHAR(20) NOT NULL DEFAULT '',
+  PRIMARY KEY (it_chart, it_ibymd, it_gubun)
+);
+
 -- ---- end of chart covers ----
 
 -- ==== chart-cover designer: clsSelfChart ====
 
+-- 진단 (diagnosis of a day: jd_time HHmm)
+CREATE TABLE IF NOT EXISTS `jd` (
+  jd_chart VARCHAR(10) NOT NULL, jd_ymd VARCHAR(8) NOT NULL, jd_time VARCHAR(6) NOT NULL DEFAULT '', jd_sayu VARCHAR(200) NOT NULL DEFAULT '',
+  PRIMARY KEY (jd_chart, jd_ymd, jd_time)
+);
+
+-- 진료차트 폼지 (a field of the designed chart cover: kpoint code at column left, row top of the 53 x 73 grid;
+-- cprt_etc '1' masks a phone number)
+CREATE TABLE IF NOT EXISTS `cprt` (
+  cprt_prtgubun VARCHAR(2) NOT NULL, cprt_left INT NOT NULL, cprt_top INT NOT NULL, cprt_code VARCHAR(4) NOT NULL DEFAULT '',
+  cprt_font VARCHAR(4) NOT NULL DEFAULT '', cprt_bold VARCHAR(1) NOT NULL DEFAULT '', cprt_allskip VARCHAR(1) NOT NULL DEFAULT '',
+  cprt_etc VARCHAR(10) NOT NULL DEFAULT '',
+  PRIMARY KEY (cprt_prtgubun, cprt_left, cprt_top)
+);
+
+-- 진료기록코드 (the field codes of the chart cover; what each prints is fixed by clsSelfChart)
+CREATE TABLE IF NOT EXISTS `kpoint` (kpoint_code VARCHAR(4) NOT NULL PRIMARY KEY, kpoint_myung VARCHAR(60) NOT NULL DEFAULT '');
+INSERT IGNORE INTO kpoint VALUES ('01','차트번호-유형'),('02','유형'),('03','종별'),('04','첫내원일'),('05','진료과'),('06','진료의'),
+  ('07','X-ray번호'),('08','성명'),('09','성별/나이'),('10','성별'),('11','나이'),('12','주민번호'),('13','사업장기호'),('14','사업장명'),
+  ('15','피보험자'),('16','피보험자 주민번호'),('17','증번호'),('18','전화번호'),('19','휴대전화'),('20','주소'),('21','이메일'),
+  ('22','차량번호'),('23','가해자'),('24','최종내원일'),('26','자격일자'),('27','병실'),('28','관계'),('29','사고일자'),('30','사고시간'),
+  ('32','우편번호'),('34','첫내원 년'),('35','첫내원 월'),('36','첫내원 일'),('37','접수시간'),('38','출력 년'),('39','출력 월'),
+  ('40','출력 일'),('41','결혼 체크'),('43','자격일자(년월일)'),('44','사업장명'),('45','출력시간'),('46','생년월일'),('47','생년'),
+  ('48','생월'),('49','생일'),('55','진단시간'),('56','진단사유');
+
 -- ---- end of chart-cover designer ----
 
 -- ==== labels: clsBarcode, Lab ====
+-- 설정 (settings by group and code: clientsetup this program's, serversetup every workstation's)
+CREATE TABLE IF NOT EXISTS `clientsetup` (
+  cs_gubun VARCHAR(10) NOT NULL, cs_code VARCHAR(10) NOT NULL, cs_value VARCHAR(200) NOT NULL DEFAULT '', PRIMARY KEY (cs_gubun, cs_code)
+);
+CREATE TABLE IF NOT EXISTS `serversetup` (
+  ss_gubun VARCHAR(10) NOT NULL, ss_code VARCHAR(10) NOT NULL, ss_value VARCHAR(200) NOT NULL DEFAULT '', PRIMARY KEY (ss_gubun, ss_code)
+);
+-- 기초목록 (option lists: a row turns an option on; some carry a value)
+CREATE TABLE IF NOT EXISTS `baselist` (
+  bl_gubun VARCHAR(20) NOT NULL, bl_code VARCHAR(40) NOT NULL, bl_value VARCHAR(200) NOT NULL DEFAULT '', PRIMARY KEY (bl_gubun, bl_code)
+);
+-- 복용 (dose times of a usage code: br_toyak slot flags, br_username time set 1-3, br_etc2 "hhmm,hhmm,hhmm,hhmm")
+CREATE TABLE IF NOT EXISTS `br` (
+  br_code VARCHAR(12) NOT NULL PRIMARY KEY, br_myung VARCHAR(60) NOT NULL DEFAULT '', br_toyak VARCHAR(6) NOT NULL DEFAULT '',
+  br_username VARCHAR(2) NOT NULL DEFAULT '', br_etc2 VARCHAR(40) NOT NULL DEFAULT ''
+);
+-- 사용자 정의 이름표 (user-designed band and label layouts by code: O+weibgu bands, P+weibgu labels)
+CREATE TABLE IF NOT EXISTS `customnameprint` (
+  np_code VARCHAR(4) NOT NULL, np_seq INT NOT NULL, np_text VARCHAR(100) NOT NULL DEFAULT '', np_x INT NOT NULL DEFAULT 0,
+  np_y INT NOT NULL DEFAULT 0, np_fontsize INT NOT NULL DEFAULT 12, np_barcode CHAR(1) NOT NULL DEFAULT 'N', PRIMARY KEY (np_code, np_seq)
+);
 
 -- ---- end of labels ----
 
 -- ==== spread templates: SPrint, ToosukRecord ====
+
+-- 수술 (an operation: the surgery records' patient and staff); 수술 내용 (texts of the earlier record)
+CREATE TABLE IF NOT EXISTS `operation` (
+  op_chart VARCHAR(10) NOT NULL, op_symd VARCHAR(8) NOT NULL, op_stime VARCHAR(4) NOT NULL DEFAULT '',
+  op_yuhyung VARCHAR(2) NOT NULL DEFAULT '', op_bscode VARCHAR(7) NOT NULL DEFAULT '', op_suname VARCHAR(40) NOT NULL DEFAULT '',
+  op_age VARCHAR(5) NOT NULL DEFAULT '', op_sex VARCHAR(2) NOT NULL DEFAULT '', op_doctorname VARCHAR(40) NOT NULL DEFAULT '',
+  op_asst1 VARCHAR(40) NOT NULL DEFAULT '', op_asst2 VARCHAR(40) NOT NULL DEFAULT '', op_scrubnurse VARCHAR(40) NOT NULL DEFAULT '',
+  PRIMARY KEY (op_chart, op_symd)
+);
+CREATE TABLE IF NOT EXISTS `sot` (
+  sot_chart VARCHAR(10) NOT NULL, sot_symd VARCHAR(8) NOT NULL, sot_prejindan TEXT, sot_postjindan TEXT, sot_title TEXT, sot_neyong TEXT,
+  PRIMARY KEY (sot_chart, sot_symd)
+);
+-- 수술기록 (the surgery record of an operation: staff, times yyyyMMddHHmm, texts, signature image)
+CREATE TABLE IF NOT EXISTS `opsub` (
+  os_chart VARCHAR(10) NOT NULL, os_ymd VARCHAR(8) NOT NULL, os_opname VARCHAR(100) NOT NULL DEFAULT '',
+  os_surgeon VARCHAR(40) NOT NULL DEFAULT '', os_asst1 VARCHAR(40) NOT NULL DEFAULT '', os_asst2 VARCHAR(40) NOT NULL DEFAULT '',
+  os_anesthetist VARCHAR(40) NOT NULL DEFAULT '', os_anesthemethod VARCHAR(40) NOT NULL DEFAULT '', os_scrubnurse VARCHAR(40) NOT NULL DEFAULT '',
+  os_circnurse VARCHAR(40) NOT NULL DEFAULT '', os_drains VARCHAR(40) NOT NULL DEFAULT '', os_spongecount VARCHAR(40) NOT NULL DEFAULT '',
+  os_biopsy VARCHAR(40) NOT NULL DEFAULT '', os_arrivedate VARCHAR(12) NOT NULL DEFAULT '', os_startdate VARCHAR(12) NOT NULL DEFAULT '',
+  os_enddate VARCHAR(12) NOT NULL DEFAULT '', os_anesthedate VARCHAR(12) NOT NULL DEFAULT '', os_anestheenddate VARCHAR(12) NOT NULL DEFAULT '',
+  os_healingdate VARCHAR(12) NOT NULL DEFAULT '', os_signdate VARCHAR(12) NOT NULL DEFAULT '', os_signname VARCHAR(40) NOT NULL DEFAULT '',
+  os_sign BLOB, os_prediagnosis TEXT, os_postdiagnosis TEXT, os_opfinding TEXT, os_procedure TEXT,
+  PRIMARY KEY (os_chart, os_ymd)
+);
+-- 접수 (a visit of a day)
+CREATE TABLE IF NOT EXISTS `gd` (
+  gd_ymd VARCHAR(8) NOT NULL, gd_chart VARCHAR(10) NOT NULL, gd_saup VARCHAR(2) NOT NULL DEFAULT '', gd_suname VARCHAR(40) NOT NULL DEFAULT '',
+  gd_sex VARCHAR(2) NOT NULL DEFAULT '', gd_nai VARCHAR(5) NOT NULL DEFAULT '', gd_jinchal VARCHAR(4) NOT NULL DEFAULT '',
+  gd_weibgu VARCHAR(1) NOT NULL DEFAULT '', gd_yuhyung VARCHAR(2) NOT NULL DEFAULT '',
+  PRIMARY KEY (gd_ymd, gd_chart)
+);
+-- 투석 기록 (a dialysis session)
+CREATE TABLE IF NOT EXISTS `toorecord` (
+  tr_chart VARCHAR(10) NOT NULL, tr_ymd VARCHAR(8) NOT NULL, tr_dialyzer VARCHAR(40) NOT NULL DEFAULT '', tr_stime VARCHAR(4) NOT NULL DEFAULT '',
+  tr_etime VARCHAR(4) NOT NULL DEFAULT '', tr_bloodkind VARCHAR(40) NOT NULL DEFAULT '', tr_epo VARCHAR(40) NOT NULL DEFAULT '',
+  tr_initial VARCHAR(40) NOT NULL DEFAULT '', tr_maintenance VARCHAR(40) NOT NULL DEFAULT '', tr_total VARCHAR(40) NOT NULL DEFAULT '',
+  tr_anticoagulant VARCHAR(40) NOT NULL DEFAULT '', tr_anticoagulantstoptime VARCHAR(10) NOT NULL DEFAULT '',
+  tr_drywt DOUBLE NOT NULL DEFAULT 0, tr_prewt DOUBLE NOT NULL DEFAULT 0, tr_postwt DOUBLE NOT NULL DEFAULT 0, tr_wtgain DOUBLE NOT NULL DEFAULT 0,
+  tr_targetuf VARCHAR(10) NOT NULL DEFAULT '', tr_totaluf VARCHAR(10) NOT NULL DEFAULT '', tr_totaltime INT NOT NULL DEFAULT 0,
+  tr_place VARCHAR(40) NOT NULL DEFAULT '', tr_type VARCHAR(40) NOT NULL DEFAULT '', tr_machine VARCHAR(40) NOT NULL DEFAULT '',
+  tr_amount VARCHAR(40) NOT NULL DEFAULT '', tr_priming VARCHAR(40) NOT NULL DEFAULT '', tr_record TEXT,
+  PRIMARY KEY (tr_chart, tr_ymd)
+);
+-- 경과기록 (progress notes; gubun 'T' the dialysis room's, dc '1' cancelled)
+CREATE TABLE IF NOT EXISTS `progressnote` (
+  prog_chart VARCHAR(10) NOT NULL, prog_ymd VARCHAR(8) NOT NULL, prog_time VARCHAR(6) NOT NULL, prog_gubun VARCHAR(1) NOT NULL,
+  prog_saup VARCHAR(2) NOT NULL DEFAULT '', prog_yuhyung VARCHAR(2) NOT NULL DEFAULT '', prog_weibgu VARCHAR(1) NOT NULL DEFAULT '',
+  prog_jinchal VARCHAR(4) NOT NULL DEFAULT '', prog_dc VARCHAR(1) NOT NULL DEFAULT '', prog_progress TEXT,
+  PRIMARY KEY (prog_chart, prog_ymd, prog_time, prog_gubun)
+);
+-- 투석 기초검사: the base items, a patient's time points, and the value of each item at each time point
+CREATE TABLE IF NOT EXISTS `tsbase` (tb_auto INT NOT NULL AUTO_INCREMENT PRIMARY KEY, tb_name VARCHAR(40) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS `tshead` (
+  th_auto INT NOT NULL AUTO_INCREMENT PRIMARY KEY, th_chart VARCHAR(10) NOT NULL, th_ymd VARCHAR(8) NOT NULL, th_time VARCHAR(4) NOT NULL DEFAULT ''
+);
+CREATE TABLE IF NOT EXISTS `tsvalue` (
+  tv_tbauto INT NOT NULL, tv_thauto INT NOT NULL, tv_value VARCHAR(20) NOT NULL DEFAULT '', PRIMARY KEY (tv_tbauto, tv_thauto)
+);
 
 -- ---- end of spread templates ----
