@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 ''' <summary>The lookups and settings the prescription job (clsChPrint, frmChPrint) reads.</summary>
 Partial Public Module modCommon
 
-    ''' <summary>The host's base settings (기초자료) the prescription reads; the host sets them.</summary>
+    ''' <summary>The clinic's options (table baselist) the prescription reads.</summary>
     Public BaseListR As New BaseListRecord
 
     ''' <summary>

@@ -1,6 +1,6 @@
 -- A sample visit for the prescription (example host: Prescription 8000001 20240805 1 2 04 81 ...): patient 김처방,
 -- clinic 1, outpatient, 건강보험, room 81 (이의사), issue number 1 with three drugs and an injection, and issue number 2
--- in room 82 (박의사) with one drug. Load after db/schema.sql: mysql < db/prescription-sample.sql (the tests use the same rows).
+-- in room 82 (박의사) with one drug: mysql cs2002 < example/Prescription.sample.sql (the tests use the same rows).
 SET NAMES utf8mb4;
 USE cs2002;
 REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel, wj_juso) VALUES ('8000001', '김처방', '8001011234567', '02-555-0101', '010-5555-0101', '서울 중구');
