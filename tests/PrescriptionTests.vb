@@ -239,7 +239,7 @@ Public Class PrescriptionTests
     End Sub
 
     <Fact>
-    Public Sub DialogPageSetupDropDown_BarcodeOffsetsSavedAndReadBack_ThenExit()
+    Public Sub DialogPageSetupDropDown_SignBarcodePageOffsetsSavedAndReadBack_ThenExit()
         Seed(3)
         Dim dir = Path.Combine(Path.GetTempPath(), "soldaRia-prescription-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
@@ -252,17 +252,21 @@ Public Class PrescriptionTests
                           Dim frm = DirectCast(f, frmChPrint)
                           frm.btnPageSetup.PerformClick()
                           items = String.Join(",", frm.btnPageSetup.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
-                          WhenShown(Function(d) d.Text.StartsWith("처방전바코드"),
-                                    Sub(d)
-                                        For Each kv In {("왼쪽", 600), ("위", 840), ("높이", 120), ("넓이", 130)}
-                                            DirectCast(d.Controls(kv.Item1), NumericUpDown).Value = kv.Item2
-                                        Next
-                                        Press(d, DialogResult.OK)
-                                    End Sub, failures)
-                          frm.btnBarcode.PerformClick()
-                          Dim l, t, h, w As Integer
-                          frm.PageSetupRead("2", l, t, h, w)
-                          values = String.Join(",", l, t, h, w)
+                          ' Each item opens the offsets dialog of its section; what it saves, PageSetupRead reads back.
+                          For Each setup In {(frm.btnSignSetup, "처방전사인1", "1", {("왼쪽", 440), ("위", 370)}), (frm.btnBarcode, "처방전바코드", "2", {("왼쪽", 600), ("위", 840), ("높이", 120), ("넓이", 130)}),
+                                             (frm.btnPage, "처방전페이지1", "3", {("왼쪽여백", 5), ("위여백", 7)})}
+                              WhenShown(Function(d) d.Text.StartsWith(setup.Item2 & " "),
+                                        Sub(d)
+                                            For Each kv In setup.Item4
+                                                DirectCast(d.Controls(kv.Item1), NumericUpDown).Value = kv.Item2
+                                            Next
+                                            Press(d, DialogResult.OK)
+                                        End Sub, failures)
+                              setup.Item1.PerformClick()
+                              Dim l = 0, t = 0, h = 0, w = 0
+                              frm.PageSetupRead(setup.Item3, l, t, h, w)
+                              values &= String.Join(",", l, t, h, w) & " "
+                          Next
                           frm.btnExit.PerformClick()
                           If Not frm.IsDisposed Then Throw New InvalidOperationException("Exit left the dialog open")
                       End Sub, failures)
@@ -272,7 +276,7 @@ Public Class PrescriptionTests
         End Try
         Assert.Empty(failures)
         Assert.Equal("사인설정,바코드설정,페이지설정", items)
-        Assert.Equal("600,840,120,130", values)
+        Assert.Equal("440,370,0,0 600,840,120,130 5,7,0,0 ", values)
         Assert.Equal("1/100 inch", IniFile_Read(Path.Combine(dir, "SuClient.ini"), "처방전바코드", "단위"))
         Assert.Equal("0000", Marks())
     End Sub
