@@ -95,12 +95,6 @@ Namespace DevComponents.DotNetBar
                 ContextMenuStrip.Show(Me, 0, Height)
             End Set
         End Property
-
-        ' Pressing the button raises its Click and, when it has sub-items, opens them.
-        Protected Overrides Sub OnClick(e As EventArgs)
-            MyBase.OnClick(e)
-            If SubItems.Count > 0 Then Expanded = True
-        End Sub
     End Class
 
     Public Class ItemStyleColor
