@@ -5,12 +5,8 @@ Imports MySql.Data.MySqlClient
 Partial Public Module modCommon
 
     Private Function LookupOne(sql As String, ParamArray values() As Object) As String
-        Using cmd As New MySqlCommand(sql, OpenIn(myCon, WSREC.DBDir))
-            For i = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            Return Trim(cmd.ExecuteScalar() & "")
-        End Using
+        Dim dt = SelectRows(sql, values)
+        Return If(dt.Rows.Count = 0, "", Trim(dt.Rows(0)(0) & ""))
     End Function
 
     ''' <summary>The name of a code of a kind (유형, 관계, ...) from table codemyung; "" when unknown.</summary>
