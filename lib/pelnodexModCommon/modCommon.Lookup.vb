@@ -22,8 +22,14 @@ Partial Public Module modCommon
     End Function
 
     ''' <summary>The doctor entry of a room (진찰) valid on a date: started by then and not stopped before.</summary>
+    Private Function DoctorRow(columns As String, pJinchal As String, pYmd As String) As DataRow
+        Dim dt = SelectRows("SELECT " & columns & " FROM doctor WHERE doctor_code = @p0 AND doctor_ymd <= @p1 AND (doctor_jungji = '' OR doctor_jungji >= @p1) ORDER BY doctor_ymd DESC LIMIT 1", Trim(pJinchal & ""), pYmd & "")
+        Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0))
+    End Function
+
     Private Function DoctorColumn(column As String, pJinchal As String, pYmd As String) As String
-        Return LookupOne("SELECT " & column & " FROM doctor WHERE doctor_code = @p0 AND doctor_ymd <= @p1 AND (doctor_jungji = '' OR doctor_jungji >= @p1) ORDER BY doctor_ymd DESC LIMIT 1", Trim(pJinchal & ""), pYmd)
+        Dim r = DoctorRow(column, pJinchal, pYmd)
+        Return If(r Is Nothing, "", Trim(r(0) & ""))
     End Function
 
     Public Function doctorNameSeek(pJinchal As String, pYmd As String) As String

@@ -13,15 +13,10 @@ Partial Public Module modCommon
     Public Function jinchalMyungSeek2(pJinchal As String, pYmd As String, ByRef pDoctorName As String, ByRef pJongbl As String,
                                       ByRef pLicense As String, ByRef pKwamok As String) As String
         pDoctorName = "" : pJongbl = "" : pLicense = "" : pKwamok = ""
-        Using cmd As New MySqlCommand("SELECT doctor_myung, doctor_jongbl, doctor_license, doctor_kwamok FROM doctor WHERE doctor_code = @c AND doctor_ymd <= @y AND (doctor_jungji = '' OR doctor_jungji >= @y) ORDER BY doctor_ymd DESC LIMIT 1", OpenIn(myCon, WSREC.DBDir))
-            cmd.Parameters.AddWithValue("@c", Trim(pJinchal & ""))
-            cmd.Parameters.AddWithValue("@y", pYmd & "")
-            Using r = cmd.ExecuteReader()
-                If r.Read() Then
-                    pDoctorName = Trim(r.GetString(0)) : pJongbl = Trim(r.GetString(1)) : pLicense = Trim(r.GetString(2)) : pKwamok = Trim(r.GetString(3))
-                End If
-            End Using
-        End Using
+        Dim r = DoctorRow("doctor_myung, doctor_jongbl, doctor_license, doctor_kwamok", pJinchal, pYmd)
+        If r IsNot Nothing Then
+            pDoctorName = Trim(r(0) & "") : pJongbl = Trim(r(1) & "") : pLicense = Trim(r(2) & "") : pKwamok = Trim(r(3) & "")
+        End If
         Return pDoctorName
     End Function
 
