@@ -287,7 +287,7 @@ Partial Public Class frmChPrint
             ' Setup29 must start with "Y". The folder name is taken from the third character on,
             ' and the file is named after the room code.
             If Mid(WSREC.Setup29, 1, 1) = "Y" Then
-                .signFile = BasePath & "\" & Trim(Mid(WSREC.Setup29, 3)) & "\" & .Jinchal & ".jpg"
+                .signFile = Path.Combine(BasePath, Trim(Mid(WSREC.Setup29, 3)), .Jinchal & ".jpg")
                 If File.Exists(.signFile) Then
                     Try
                         Using bitmap1 As Bitmap = New Bitmap(.signFile)

@@ -53,8 +53,9 @@ Public Class PrescriptionTests
 
     ''' <summary>chPrint for the visit as the host calls it, in form (ChurbangPrtProg char 3); barcode turns char 15 to Y.</summary>
     Private Shared Sub Print(form As String, Optional show As Boolean = False, Optional preview As Boolean = False, Optional pages As Integer = 0,
-                             Optional barcode As Boolean = False, Optional yuhyung As String = "04", Optional basePath As String = Nothing)
+                             Optional barcode As Boolean = False, Optional yuhyung As String = "04", Optional basePath As String = Nothing, Optional setup29 As String = "")
         Dim settings = WSREC, prog = WSREC.ChurbangPrtProg
+        settings.Setup29 = setup29
         Mid(prog, 3, 1) = form
         Mid(prog, 15, 1) = If(barcode, "Y", "N")
         settings.ChurbangPrtProg = prog
@@ -323,30 +324,50 @@ Public Class PrescriptionTests
     End Sub
 
     <Fact>
-    Public Sub BarcodeRunPutsOnThePageThe2DBarcodeOfTheFixedWidthRecord()
-        Seed(3)
+    Public Sub BarcodeOfALongPrescriptionDecodesToTheFixedWidthRecordInCp949()
+        ' 13 drug lines and an injection: 837 bytes of header, 132 a line, 2 of end (2,687 bytes).
+        Seed(13)
         Dim pdf = Printed(Sub() Print("2", barcode:=True)).Single()
-        ' One barcode image, on the first page of each of the two copies.
+        ' One barcode image, on the first page of each of the two copies; the first, as the page carries it, decoded.
         Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image ")))
-        Dim image = Path.Combine(pelnodexModCommon.modCommon.BasePath, "edbimg.bmp")
-        Dim drawn = File.ReadAllBytes(image)
+        Dim prefix = Path.Combine(Path.GetTempPath(), "rx-barcode")
+        Text(pdf, "pdfimages", "-q -png -f 1 -l 1 ""{0}"" """ & prefix & """")
+        Dim cp949 = System.Text.Encoding.GetEncoding(949), bytes As Byte()
+        Using symbol As New Bitmap(prefix & "-000.png")
+            bytes = cp949.GetBytes(New ZXing.BarcodeReader With {.Options = New ZXing.Common.DecodingOptions With {.CharacterSet = cp949.WebName, .PossibleFormats = {ZXing.BarcodeFormat.QR_CODE}}}.Decode(symbol).Text)
+        End Using
         ' Header: version, printer, #A, type 1 (건강보험), 공상, 종별, date + issue number, clinic, doctor, patient,
         ' insured, department, disease and special codes, period, usage, then the 조제참고 field ("05", eight empty
-        ' slots, powder flag, disease codes); a Korean character counts two.
+        ' slots, powder flag, disease codes); a Korean character is two bytes.
         Dim fields = {("#EDC322", 7), ("L", 1), ("#A", 2), ("1", 1), ("", 2), ("", 2), ("2024080500001", 13), ("12345678", 15), ("솔다리아의원", 30),
                       ("02-123-4567", 20), ("02-123-4568", 20), ("clinic@example.com", 40), ("이의사", 20), ("의사", 20), ("54321", 20), (Patient, 20),
                       ("8001011234567", 13), ("1", 2), ("12345678901", 20), ("", 15), ("", 40), ("", 13), (Patient, 20), ("", 13), ("", 60), ("", 6),
                       ("", 20), ("", 8), ("81", 2), ("", 5), ("", 5), ("", 4), ("3", 8), ("", 150), ("05||||||||0|J00|", 200)}.ToList()
         ' One block per drug (#B: 급여 category, 내복, code, dose, times a day, days, usage code, |dose x 10000) and
         ' injection (#C: 급여, 원외 2), then #E.
-        For i = 1 To 3
-            fields.AddRange({("#B", 2), ("1", 1), ("1", 1), ("64800000" & i, 9), ("", 7), ("003", 3), ("003", 3), ("TID", 6), ("|10000", 100)})
+        For i = 1 To 13
+            fields.AddRange({("#B", 2), ("1", 1), ("1", 1), ("6480000" & i.ToString("00"), 9), ("", 7), ("003", 3), ("003", 3), ("TID", 6), ("|10000", 100)})
         Next
         fields.AddRange({("#C", 2), ("1", 1), ("2", 1), ("648000014", 9), ("", 7), ("003", 3), ("003", 3), ("IM", 6), ("|10000", 100), ("#E", 2)})
-        Dim record = String.Concat(fields.Select(Function(f) HLeft(f.Item1, f.Item2, False)))
-        File.Delete(image)
-        modChBarcode.EDBInker(record, Space(4096))
-        Assert.Equal(drawn, File.ReadAllBytes(image))
+        Assert.Equal(cp949.GetBytes(String.Concat(fields.Select(Function(f) HLeft(f.Item1, f.Item2, False)))), bytes)
+        Assert.Equal("이의사", cp949.GetString(bytes, 153, 6))
+        Assert.Equal(Patient, cp949.GetString(bytes, 213, 6))
+        Assert.Equal("#B11648000001", cp949.GetString(bytes, 837, 13))
+    End Sub
+
+    <Theory>
+    <InlineData("1")>
+    <InlineData("H")>
+    Public Sub SignatureOfTheRoomFromTheSetup29FolderIsOnThePage(form As String)
+        Seed(3)
+        Dim folder = Path.Combine(BasePath, "sign")
+        Directory.CreateDirectory(folder)
+        Using sign As New Bitmap(150, 90)
+            sign.Save(Path.Combine(folder, "81.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim pdf = Printed(Sub() Print(form, setup29:="Y sign")).Single()
+        ' The room's 150 x 90 image, once on each of the two copies.
+        Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image     150    90 ")))
     End Sub
 
     <Fact>
