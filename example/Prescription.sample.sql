@@ -7,7 +7,7 @@ REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel, wj_juso) VALUE
 REPLACE INTO bh (bh_chart, bh_chymd, bh_yuhyung, bh_jungno, bh_kwange, bh_piboname) VALUES ('8000001', '20200101', '04', '12345678901', '1', '김처방');
 REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung, doctor_kwamok, doctor_saup, doctor_jongbl, doctor_license) VALUES
   ('81', '20200101', '이의사', '81', '1', '의사', '54321'), ('82', '20200101', '박의사', '81', '1', '의사', '65432');
-REPLACE INTO kt VALUES ('81', '가정의학과');
+REPLACE INTO kt VALUES ('1681', '가정의학과');
 REPLACE INTO codemyung VALUES ('유형', '04', '건강보험');
 REPLACE INTO yb VALUES ('03', 'TID', '1일 3회 식후 30분', ''), ('04', 'IM', '근육주사', '');
 REPLACE INTO ys VALUES ('T8001', '0310', '3', '1'), ('T8002', '0310', '3', '1'), ('T8003', '0310', '3', '1'), ('T8013', '0310', '3', '1'), ('I8001', '0420', '3', '1');

@@ -95,6 +95,7 @@ Partial Public Class clsChartPrint
             .vPiboName = _chartRecord.Piboname
             .vSaupkiho = _chartRecord.SaupKiho
             .vSaupkihoMyung = _chartRecord.Saupmyung
+            .vBohumName = _chartRecord.Saupmyung
             .vSex = vSex
             .vSex2 = vSex2
             .vSuname = _chartRecord.Suname

@@ -52,11 +52,12 @@ Public Class ChartCoverTests
     End Sub
 
     <Fact>
-    Public Sub Start_SetsLayoutCodeAndOrientalOrWesternFromTheDoctorsDepartment()
-        Dim rec As New wjtRecord With {.Chart = "9000002", .Jinchal = "91"}
+    Public Sub Start_SetsLayoutCodeOrientalOrWesternFromTheDoctorsDepartmentAndTheInsurerName()
+        Dim rec As New wjtRecord With {.Chart = "9000002", .Jinchal = "91", .Saupmyung = "솔다리아화재"}
         Dim p = Filled(rec)
         Assert.Equal(99, p("idx"))
         Assert.Equal("2", p("Chk"))
+        Assert.Equal("솔다리아화재", p("vBohumName"))
         rec.Jinchal = "92"
         Assert.Equal("1", Filled(rec)("Chk"))
         rec.Jinchal = "99"

@@ -23,7 +23,7 @@ Public Class PrescriptionTests
         Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel, wj_juso) VALUES (@p0, @p1, '8001011234567', '02-555-0101', '010-5555-0101', '서울 중구')", Chart, Patient)
         Exec("cs2002", "REPLACE INTO bh (bh_chart, bh_chymd, bh_yuhyung, bh_jungno, bh_kwange, bh_piboname) VALUES (@p0, '20200101', @p1, '12345678901', '1', @p2)", Chart, yuhyung, Patient)
         Exec("cs2002", "REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung, doctor_kwamok, doctor_saup, doctor_jongbl, doctor_license) VALUES ('81', '20200101', '이의사', '81', '1', '의사', '54321'), ('82', '20200101', '박의사', '81', '1', '의사', '65432')")
-        Exec("cs2002", "REPLACE INTO kt VALUES ('81', '가정의학과')")
+        Exec("cs2002", "REPLACE INTO kt VALUES ('1681', '가정의학과')")
         Exec("cs2002", "REPLACE INTO codemyung VALUES ('유형', '04', '건강보험')")
         Exec("cs2002", "REPLACE INTO yb VALUES ('03', 'TID', '1일 3회 식후 30분', ''), ('04', 'IM', '근육주사', '')")
         For i = 0 To Drugs.Length

@@ -118,17 +118,20 @@ Public Class SelfChartTests
     Public Sub PrintPutsEachFieldsValueWithItsMask()
         Connect()
         Exec("cs2002", "DELETE FROM cprt WHERE cprt_prtgubun = '1'")
-        Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel) VALUES ('10000001', '홍길동', '8001011234567', '02-1234-5678', '01098765432')")
+        Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_jumin, wj_tel, wj_hptel, wj_jinchal, wj_kwamok) VALUES ('10000001', '홍길동', '8001011234567', '02-1234-5678', '01098765432', '91', '01')")
+        Exec("cs2002", "REPLACE INTO doctor (doctor_code, doctor_ymd, doctor_myung, doctor_kwamok, doctor_saup, doctor_jungji) VALUES ('91', '20200101', '김의사', '01', '1', '')")
+        Exec("cs2002", "REPLACE INTO kt (kt_code, kt_myung) VALUES ('1601', '내과')")
         Exec("cs2002", "REPLACE INTO bh (bh_chart, bh_chymd, bh_yuhyung) VALUES ('10000001', '20240101', '04')")
         Exec("cs2002", "REPLACE INTO jd (jd_chart, jd_ymd, jd_time, jd_sayu) VALUES ('10000001', '20240301', '0930', 'R51')")
-        ' code, left, top, protect
-        For Each f In {({"08", "5", "3", "0"}), ({"02", "30", "3", "0"}), ({"18", "5", "10", "1"}), ({"19", "5", "20", "1"}), ({"56", "5", "30", "0"}), ({"55", "30", "30", "0"})}
+        ' code, left, top, protect; the department (05) first, as the PDF keeps the text of the first glyphs drawn
+        For Each f In {({"05", "50", "1", "0"}), ({"08", "5", "3", "0"}), ({"02", "30", "3", "0"}), ({"18", "5", "10", "1"}), ({"19", "5", "20", "1"}), ({"56", "5", "30", "0"}), ({"55", "30", "30", "0"})}
             Exec("cs2002", "INSERT INTO cprt VALUES ('1', @p0, @p1, @p2, '12', '0', '', @p3)", f(1), f(2), f(0), f(3))
         Next
         Try
             Dim text = PrintedPdfText(Sub() Call New clsSelfChart().SelfChartPrint("10000001", "", "20240301"))
             Dim lines = text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) Trim(l)).ToList()
             Assert.Contains(lines, Function(l) l Like "홍길동*보*험")
+            Assert.Contains("내과", lines)
             Assert.Contains("02-****-5678", lines)
             Assert.Contains("010-****-5432", lines)
             Assert.Contains(lines, Function(l) l Like "R51*09:30")

@@ -16,9 +16,9 @@ Partial Public Module modCommon
         Return If(pWithCode AndAlso myung <> "", Trim(pCode) & " " & myung, myung)
     End Function
 
-    ''' <summary>The name of a department (진료과목) code, from table kt.</summary>
+    ''' <summary>The name of a department (진료과목) code, from table kt, where it stands under "16" and the code.</summary>
     Public Function KwamokNameSeek(con As MySqlConnection, pKwamok As String) As String
-        Return LookupOne("SELECT kt_myung FROM kt WHERE kt_code = @p0", Trim(pKwamok & ""))
+        Return LookupOne("SELECT kt_myung FROM kt WHERE kt_code = @p0", "16" & Trim(pKwamok & ""))
     End Function
 
     ''' <summary>The doctor entry of a room (진찰) valid on a date: started by then and not stopped before.</summary>
