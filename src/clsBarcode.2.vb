@@ -63,7 +63,7 @@ Partial Public Class clsBarcode
                     If pMethsubNum = 1 Then
                         ' For slot 1 only, a drug with no dose times at all still gets a line,
                         ' without a time. One that has times but none in slot 1 is dropped.
-                        If strTimeList = "" Then
+                        If Trim(strTimeList) = "" Then
                             mpR.codeRecord(chartNum) = tmpCode & tmpMyung & tmpIlto & tmpHaesu & tempYongBup
                         Else
                             chartNum -= 1

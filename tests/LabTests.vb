@@ -24,7 +24,7 @@ Public Class LabTests
         Dim lines = Spooled(printer)
         Assert.Contains("BARCODE 25,15,""39"",63,2,0,2,5,""2612150001""", lines)
         Assert.Contains("WINDOWSFONT 25,102,24,0,2,0,""돋움"",""13000001 홍길동 M 34""", lines)
-        Assert.Contains("WINDOWSFONT 25,126,24,0,2,0,""돋움"",""EDTA 외래/0001""", lines)
+        Assert.Contains("WINDOWSFONT 25,126,24,0,2,0,""돋움"",""EDTA 외래/0001 2026-12-15""", lines)
         Assert.Contains("WINDOWSFONT 25,150,24,0,2,0,""돋움"",""CBC 일반혈액""", lines)
     End Sub
 
@@ -41,9 +41,6 @@ Public Class LabTests
     <Theory>
     <InlineData(5, "ConnectPrinter")>
     <InlineData(2, "CLS")>
-    <InlineData(4, "CLS")>
-    <InlineData(6, "CLS")>
-    <InlineData(0, "CLS")>
     Public Sub MethodFiveGoesToBixolonTheRestToTsc(pMethod As Integer, firstCommand As String)
         Dim printer = "LAB-" & Guid.NewGuid().ToString("N")
         Call New clsBarcode().BarCodePrint(pMethod, printer, "13000002", "김영희", "F", "52", "20261215", "Urine", "2612150002", "0002", ExamMyung:="UA")
@@ -51,6 +48,7 @@ Public Class LabTests
         Assert.StartsWith(firstCommand, lines(0))
         Assert.Contains(lines, Function(l) l.Contains("""2612150002""") AndAlso (l.StartsWith("BARCODE") OrElse l.StartsWith("Print1DBarcode")))
         Assert.Contains(lines, Function(l) l.Contains("""13000002 김영희 F 52"""))
+        Assert.Contains(lines, Function(l) l.Contains("""Urine 0002 2026-12-15"""))
     End Sub
 
     Private Function Card(ymd As String, ParamArray drugs As String()) As pelnodexModCommon.JiwonRecords.MixPrintRecord

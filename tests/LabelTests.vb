@@ -91,8 +91,8 @@ Public Class LabelTests
         Assert.Contains("PRINT 1,1", jusa)
     End Sub
 
-    Private Shared Function Drug(name As String, yongbup As String) As YakgukBarcodeRecord
-        Return New YakgukBarcodeRecord With {.YsMyung = name, .Ilto = 1, .Haesu = 3, .Chongto = 3, .Yongbup = yongbup, .HCode = "03", .Ymd = "20240105"}
+    Private Shared Function Drug(name As String, yongbup As String, Optional hCode As String = "03") As YakgukBarcodeRecord
+        Return New YakgukBarcodeRecord With {.YsMyung = name, .Ilto = 1, .Haesu = 3, .Chongto = 3, .Yongbup = yongbup, .HCode = hCode, .Ymd = "20240105"}
     End Function
 
     <Fact>
@@ -104,10 +104,12 @@ Public Class LabelTests
         Dim plain = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("", Enumerable.Range(1, 11).Select(Function(i) Drug("약" & i, "101")))))
         Assert.Equal(2, plain.Count(Function(l) l.StartsWith("PRINT")))
         Assert.Contains(Text(2, 60, 23, "약11"), plain)
-        ' one label per dose slot: br_etc2 times where set (slots 1 and 3 of 1010), else the kt times of br_username
-        Dim timed = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("Y", {Drug("가약", "11A"), Drug("나약", "11B")})))
+        ' one label per dose slot: br_etc2 times where set (slots 1 and 3 of 1010), else the kt times of br_username;
+        ' an ointment (usage kind 02) has no times: on the first label only, without a time
+        Dim timed = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("Y", {Drug("가약", "11A"), Drug("나약", "11B"), Drug("다연고", "", "02")})))
         Dim times = timed.Where(Function(l) l.StartsWith("WINDOWSFONT 385,")).Select(Function(l) l.Split(""""c)(3)).ToArray()
-        Assert.Equal({"7A", "9A", "1P", "1P", "7P"}, times)
+        Assert.Equal({"7A", "9A", "", "1P", "1P", "7P"}, times)
+        Assert.Single(timed, Function(l) l.EndsWith("""다연고"""))
         Assert.Equal(3, timed.Count(Function(l) l.StartsWith("PRINT")))
     End Sub
 

@@ -10,8 +10,9 @@ Class LabBarcode
         Me.pMethod = pMethod
         Me.pPrinter = pPrinter
         Me.barNumber = BarNumber
-        ' One line each for the patient, the sample and slip, and the exam, as the caller's arguments group them.
-        Me.lines = {Trim(Chart & " " & Suname & " " & Sex & " " & Nai), Trim(Sampletype & " " & Slip), Trim(ExamMyung)}
+        ' One line each for the patient, the sample and slip with the date received (yyyy-MM-dd), and the exam, as the
+        ' caller's arguments group them.
+        Me.lines = {Trim(Chart & " " & Suname & " " & Sex & " " & Nai), Trim(Sampletype & " " & Slip & " " & Format(Val(Ymd), "0000-00-00")), Trim(ExamMyung)}
     End Sub
 
     Public Sub Print()
