@@ -21,12 +21,11 @@ Partial Public Module Entries
     Public Function ChartRecord(pChart As String, pYmd As String) As wjtRecord
         Dim r As New wjtRecord With {.Chart = pChart, .Chymd = pYmd}
         Dim row = ChartRow("SELECT *, " & Decryptsql("wj_jumin", "wjjumin") & " FROM wj WHERE wj_chart = @p0", pChart)
-        If row IsNot Nothing Then
-            r.Suname = row("wj_suname") & "" : r.Jumin = row("wjjumin") & "" : r.Tel = row("wj_tel") & ""
-            r.HpTel = row("wj_hptel") & "" : r.Post = row("wj_post") & "" : r.Juso = row("wj_juso") & ""
-            r.Jinchal = row("wj_jinchal") & "" : r.Kwamok = row("wj_kwamok") & "" : r.Xray = row("wj_xray") & ""
-            r.Fymd = row("wj_fymd") & ""
-        End If
+        If row Is Nothing Then Throw New ArgumentException("no patient (wj) with chart " & pChart)
+        r.Suname = row("wj_suname") & "" : r.Jumin = row("wjjumin") & "" : r.Tel = row("wj_tel") & ""
+        r.HpTel = row("wj_hptel") & "" : r.Post = row("wj_post") & "" : r.Juso = row("wj_juso") & ""
+        r.Jinchal = row("wj_jinchal") & "" : r.Kwamok = row("wj_kwamok") & "" : r.Xray = row("wj_xray") & ""
+        r.Fymd = row("wj_fymd") & ""
         row = ChartRow("SELECT *, " & Decryptsql("bh_pibojumin", "bhpibojumin") & ", (SELECT jh_saupmyung FROM jh WHERE jh_saupkiho = bh_saupkiho) AS saupmyung " &
                        "FROM bh WHERE bh_chart = @p0 AND bh_chymd <= @p1 ORDER BY bh_chymd DESC LIMIT 1", pChart, pYmd)
         If row IsNot Nothing Then

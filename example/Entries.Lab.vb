@@ -20,6 +20,7 @@ Partial Public Module Entries
             If Not arg.Contains("/") Then
                 list.Add(New MixPrintRecord With {.Ymd = arg, .mixR = {New MixRecord}})
             Else
+                If list.Count = 0 Then Throw New ArgumentException("the drug " & arg & " comes before its date")
                 Dim f = (arg & "////").Split("/"c)
                 Dim r = list(list.Count - 1)
                 r.mixR = r.mixR.Concat({New MixRecord With {.ysMyung = f(0), .Ilto = f(1), .Haesu = f(2), .ToyakTimeList = f(3), .Yongbup = f(4)}}).ToArray()

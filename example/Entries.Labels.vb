@@ -88,21 +88,10 @@ Partial Public Module Entries
         Report(New clsBarcode().CustomNameBandPrint(A(args, 0), A(args, 1)))
     End Sub
 
-    ''' <summary>NameBandPrintType4 printer chart yuhyung suname bsCode sex age method left birthDay ibYmd (also Type5, Type9, TypeF)</summary>
-    Public Sub NameBandPrintType4(args As String())
-        Report(New clsBarcode().NameBandPrintType4(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
-    End Sub
-
-    Public Sub NameBandPrintType5(args As String())
-        Report(New clsBarcode().NameBandPrintType5(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
-    End Sub
-
-    Public Sub NameBandPrintType9(args As String())
-        Report(New clsBarcode().NameBandPrintType9(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
-    End Sub
-
-    Public Sub NameBandPrintTypeF(args As String())
-        Report(New clsBarcode().NameBandPrintTypeF(A(args, 0), A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), modCommon.APPPATH, A(args, 7), CInt(Val(A(args, 8))), A(args, 9), A(args, 10)))
+    ''' <summary>NameBandPrintType kind printer chart yuhyung suname bsCode sex age method left birthDay ibYmd: NameBandPrintType4, 5, 9 or F as kind says</summary>
+    Public Sub NameBandPrintType(args As String())
+        Report(CallByName(New clsBarcode(), "NameBandPrintType" & A(args, 0), CallType.Method, A(args, 1), A(args, 2), A(args, 3), A(args, 4), A(args, 5), A(args, 6), A(args, 7),
+                          modCommon.APPPATH, A(args, 8), CInt(Val(A(args, 9))), A(args, 10), A(args, 11)))
     End Sub
 
     ''' <summary>NameBandPrintTypeZ0 printer chart yuhyung suname bsCode sex age method birthDay hosName hosTel esGrade patStatus barcode(Y)</summary>

@@ -4,7 +4,9 @@ Imports soldaRia.SPrint.Controller
 
 Partial Public Module Entries
     Private Function Rows(Of T)(sql As String, chart As String, ymd As String) As T
-        Return modCommon.DpQuery(Of T)(modCommon.myCon, sql, New With {chart, ymd}, modCommon.WSREC.DBDir).First()
+        Dim found = modCommon.DpQuery(Of T)(modCommon.myCon, sql, New With {chart, ymd}, modCommon.WSREC.DBDir)
+        If Not found.Any() Then Throw New ArgumentException("no " & GetType(T).Name & " row for chart " & chart & " on " & ymd)
+        Return found.First()
     End Function
 
     ''' <summary>OpRecord chart yyyyMMdd: prints the surgery record (수술기록) of the operation (tables operation, opsub).</summary>

@@ -27,7 +27,12 @@ Public Module Host
             Return 3
         End Try
         Console.WriteLine("Connected to " & modCommon.myCon.DataSource & " as " & CurrentUser.ID & " (" & modCommon.WSREC.DBDir & ")")
-        If method IsNot Nothing Then method.Invoke(Nothing, New Object() {args.Skip(1).ToArray()})
+        Try
+            If method IsNot Nothing Then method.Invoke(Nothing, New Object() {args.Skip(1).ToArray()})
+        Catch ex As TargetInvocationException
+            Console.Error.WriteLine(entry & ": " & ex.InnerException.Message)
+            Return 1
+        End Try
         Return 0
     End Function
 

@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Text
 
 ''' <summary>
 ''' Lab specimen and QC labels (clsBarcode.BarCodePrint, QcBarcodePrint through Lab.LabBarcode, Lab.LabQCBarcode) reach
@@ -7,21 +5,10 @@ Imports System.Text
 ''' through userMedicineCardPrint) prints one card per record.
 ''' </summary>
 Public Class LabTests
-    Private ReadOnly spool As String = Path.Combine(Path.GetTempPath(), "soldaRia-spool")
-
-    Public Sub New()
-        Environment.SetEnvironmentVariable("SOLDARIA_SPOOL", spool)
-    End Sub
-
-    Private Function Spooled(printer As String) As String()
-        Return File.ReadAllLines(Path.Combine(spool, printer), Encoding.UTF8)
-    End Function
-
     <Fact>
     Public Sub SpecimenLabelCarriesBarcodeAndTexts()
         Dim printer = "TSC-" & Guid.NewGuid().ToString("N")
-        Call New clsBarcode().BarCodePrint(2, printer, "13000001", "홍길동", "M", "34", "20261215", "EDTA", "2612150001", "외래/0001", ExamMyung:="CBC 일반혈액")
-        Dim lines = Spooled(printer)
+        Dim lines = Spooled(printer, Sub() Call New clsBarcode().BarCodePrint(2, printer, "13000001", "홍길동", "M", "34", "20261215", "EDTA", "2612150001", "외래/0001", ExamMyung:="CBC 일반혈액"))
         Assert.Contains("BARCODE 25,15,""39"",63,2,0,2,5,""2612150001""", lines)
         Assert.Contains("WINDOWSFONT 25,102,24,0,2,0,""돋움"",""13000001 홍길동 M 34""", lines)
         Assert.Contains("WINDOWSFONT 25,126,24,0,2,0,""돋움"",""EDTA 외래/0001 2026-12-15""", lines)
@@ -31,8 +18,7 @@ Public Class LabTests
     <Fact>
     Public Sub QcLabelCarriesBarcodeAndMidMyung()
         Dim printer = "TSC-" & Guid.NewGuid().ToString("N")
-        Call New clsBarcode().QcBarcodePrint(6, printer, "QC2612150", "정도관리 Level 1")
-        Dim lines = Spooled(printer)
+        Dim lines = Spooled(printer, Sub() Call New clsBarcode().QcBarcodePrint(6, printer, "QC2612150", "정도관리 Level 1"))
         Assert.Contains("SIZE 60 mm, 40 mm", lines)
         Assert.Contains("BARCODE 150,30,""128"",63,2,0,2,5,""QC2612150""", lines)
         Assert.Contains("WINDOWSFONT 25,117,24,0,2,0,""돋움"",""정도관리 Level 1""", lines)
@@ -43,8 +29,7 @@ Public Class LabTests
     <InlineData(2, "CLS")>
     Public Sub MethodFiveGoesToBixolonTheRestToTsc(pMethod As Integer, firstCommand As String)
         Dim printer = "LAB-" & Guid.NewGuid().ToString("N")
-        Call New clsBarcode().BarCodePrint(pMethod, printer, "13000002", "김영희", "F", "52", "20261215", "Urine", "2612150002", "0002", ExamMyung:="UA")
-        Dim lines = Spooled(printer)
+        Dim lines = Spooled(printer, Sub() Call New clsBarcode().BarCodePrint(pMethod, printer, "13000002", "김영희", "F", "52", "20261215", "Urine", "2612150002", "0002", ExamMyung:="UA"))
         Assert.StartsWith(firstCommand, lines(0))
         Assert.Contains(lines, Function(l) l.Contains("""2612150002""") AndAlso (l.StartsWith("BARCODE") OrElse l.StartsWith("Print1DBarcode")))
         Assert.Contains(lines, Function(l) l.Contains("""13000002 김영희 F 52"""))

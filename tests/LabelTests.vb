@@ -7,22 +7,12 @@ Imports pelnodexModCommon
 ''' rows per page and page count, copies at least 1, the fixed-width record's fields, the dose-time choice.
 ''' </summary>
 Public Class LabelTests
-    Private ReadOnly spool As String = Path.Combine(Path.GetTempPath(), "soldaRia-spool")
     Private Const Chart = "1100001"
 
     Public Sub New()
-        Environment.SetEnvironmentVariable("SOLDARIA_SPOOL", spool)
         Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_sex, wj_birthday) VALUES (@p0, '홍길동', 'M', '19800515')", Chart)
         modCommon.WSREC.DisplayBarcodeTime = False
     End Sub
-
-    ''' <summary>What a job sends to a fresh printer (port) of that name.</summary>
-    Private Function Spooled(printer As String, job As Action) As String()
-        Dim file = Path.Combine(spool, printer)
-        If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
-        job()
-        Return System.IO.File.ReadAllLines(file, Encoding.UTF8)
-    End Function
 
     ''' <summary>A fixed-width row: code 1-8, name 9-208, amount 209-216, count 217-219, the rest from 220.</summary>
     Private Shared Function Row(name As String, amount As String, count As String, Optional rest As String = "") As String
@@ -184,7 +174,7 @@ Public Class LabelTests
     <Fact>
     Public Sub ZebraBandTellsTheWardAndPrintsZplWithTheChartBarcode()
         Exec("cs2002", "REPLACE INTO serversetup VALUES ('00', '217', '1')")
-        Dim ward = Path.Combine(spool, "pelnodexWonmu")
+        Dim ward = Path.Combine(Spool, "pelnodexWonmu")
         If System.IO.File.Exists(ward) Then System.IO.File.Delete(ward)
         Dim zpl = String.Concat(Band("1", "Z"))
         Exec("cs2002", "DELETE FROM serversetup WHERE ss_gubun = '00' AND ss_code = '217'")

@@ -63,27 +63,9 @@ Public Class PrescriptionTests
         Call New clsChPrint().chPrint(myCon, settings, WKSREC, sn, example.Host.CurrentUser, show, 0, 0, pages, Nothing, preview, If(basePath, pelnodexModCommon.modCommon.BasePath))
     End Sub
 
-    ''' <summary>Runs a job and returns the PDFs it leaves in ~/PDF (cups-pdf) that name the patient, oldest first, once count of them are there.</summary>
+    ''' <summary>Runs a job and returns the PDFs it leaves that name the patient, oldest first, once count of them are there.</summary>
     Private Shared Function Printed(job As Action, Optional count As Integer = 1) As List(Of String)
-        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Directory.CreateDirectory(folder)
-        Dim before = New HashSet(Of String)(Directory.GetFiles(folder, "*.pdf"))
-        job()
-        Dim found As New List(Of String)
-        Dim until = DateTime.Now.AddSeconds(90)
-        Do While found.Count < count AndAlso DateTime.Now < until
-            Thread.Sleep(1000)
-            found.AddRange(Directory.GetFiles(folder, "*.pdf").Where(Function(f) Not before.Contains(f) AndAlso Not found.Contains(f) AndAlso Text(f).Contains(Patient)))
-        Loop
-        Return found.OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).ToList()
-    End Function
-
-    ''' <summary>The text of a PDF in drawing order (pdftotext -raw), a form feed after each page; or what another poppler tool prints.</summary>
-    Private Shared Function Text(pdf As String, Optional tool As String = "pdftotext", Optional args As String = "-q -raw ""{0}"" -") As String
-        Dim p = Process.Start(New ProcessStartInfo(tool, String.Format(args, pdf)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim s = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return s
+        Return PrintedPdfs(job, count, Patient)
     End Function
 
     Private Shared Function Count(text As String, part As String) As Integer
@@ -92,7 +74,7 @@ Public Class PrescriptionTests
 
     ''' <summary>The printed marks (jy_etc4 char 3) of the visit's lines.</summary>
     Private Shared Function Marks() As String
-        Return String.Concat(My_SELECT(myCon, "SELECT jy_etc4 FROM jr1.jy202408 WHERE jy_chart = '" & Chart & "' ORDER BY jy_gyobu, jy_dup", "cs2002").Rows.Cast(Of DataRow)().Select(Function(r) Mid(r(0).ToString(), 3, 1)))
+        Return String.Concat(Query("jr1", "SELECT jy_etc4 FROM jy202408 WHERE jy_chart = @p0 ORDER BY jy_gyobu, jy_dup", Chart).Rows.Cast(Of DataRow)().Select(Function(r) Mid(r(0).ToString(), 3, 1)))
     End Function
 
     ''' <summary>
@@ -138,7 +120,7 @@ Public Class PrescriptionTests
         Seed(3)
         Dim pdfs = Printed(Sub() Print(form))
         Assert.Single(pdfs)
-        Dim t = Text(pdfs(0))
+        Dim t = PdfText(pdfs(0))
         ' Patient, doctor, chart, disease, drug and injection codes; and the clinic, drug names and usage, save on form 1,
         ' whose PDF (cups-pdf) loses the text of many of those glyphs although it draws them.
         Dim parts = {Patient, "이의사", "8000001", "J00", "648000001", "648000003", "648000014"}
@@ -156,7 +138,7 @@ Public Class PrescriptionTests
     Public Sub LinesPastAPageGoOnASecondPage_InEachOfThreeCopies()
         ' 13 drug lines at 12 a page (form 1) make 2 pages; 3 copies are the pharmacy, patient and hospital ones.
         Seed(13)
-        Dim t = Text(Printed(Sub() Print("1", pages:=3)).Single())
+        Dim t = PdfText(Printed(Sub() Print("1", pages:=3)).Single())
         Assert.Equal(6, Count(t, vbFormFeed))
         Assert.Equal(6, Count(t, "보관용"))
         Assert.Contains("병원보관용", t)
@@ -203,8 +185,8 @@ Public Class PrescriptionTests
                            End Sub, 2)
         Assert.Equal("1111", marked)
         Assert.Empty(failures)
-        Assert.DoesNotContain("재출력", Text(pdfs(0)))
-        Assert.Contains("재출력", Text(pdfs(1)))
+        Assert.DoesNotContain("재출력", PdfText(pdfs(0)))
+        Assert.Contains("재출력", PdfText(pdfs(1)))
     End Sub
 
     <Fact>
@@ -233,7 +215,7 @@ Public Class PrescriptionTests
         Assert.Equal({"1,2|1|04 건강보험|81 이의사|이의사|3|2|약국+환자|Y", "1,2|2|04 건강보험|82 박의사|박의사|3|2|약국+환자|Y",
                       "1,2|1|04 건강보험|81 이의사|이의사|3|2|약국+환자|Y"}, seen)
         Assert.Equal(2, pdfs.Count)
-        Dim first = Text(pdfs(0)), second = Text(pdfs(1))
+        Dim first = PdfText(pdfs(0)), second = PdfText(pdfs(1))
         Assert.Contains("이의사", first) : Assert.Contains("타이레놀정500mg", first) : Assert.DoesNotContain("레보프라정", first)
         Assert.Contains("박의사", second) : Assert.Contains("레보프라정", second) : Assert.DoesNotContain("타이레놀정500mg", second)
         Assert.Equal("11111", Marks())
@@ -329,9 +311,9 @@ Public Class PrescriptionTests
         Seed(13)
         Dim pdf = Printed(Sub() Print("2", barcode:=True)).Single()
         ' One barcode image, on the first page of each of the two copies; the first, as the page carries it, decoded.
-        Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image ")))
+        Assert.Equal(2, PdfText(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image ")))
         Dim prefix = Path.Combine(Path.GetTempPath(), "rx-barcode")
-        Text(pdf, "pdfimages", "-q -png -f 1 -l 1 ""{0}"" """ & prefix & """")
+        PdfText(pdf, "pdfimages", "-q -png -f 1 -l 1 ""{0}"" """ & prefix & """")
         Dim cp949 = System.Text.Encoding.GetEncoding(949), bytes As Byte()
         Using symbol As New Bitmap(prefix & "-000.png")
             bytes = cp949.GetBytes(New ZXing.BarcodeReader With {.Options = New ZXing.Common.DecodingOptions With {.CharacterSet = cp949.WebName, .PossibleFormats = {ZXing.BarcodeFormat.QR_CODE}}}.Decode(symbol).Text)
@@ -367,7 +349,7 @@ Public Class PrescriptionTests
         End Using
         Dim pdf = Printed(Sub() Print(form, setup29:="Y sign")).Single()
         ' The room's 150 x 90 image, once on each of the two copies.
-        Assert.Equal(2, Text(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image     150    90 ")))
+        Assert.Equal(2, PdfText(pdf, "pdfimages", "-q -list ""{0}""").Split(ChrW(10)).Count(Function(l) l.Contains(" image     150    90 ")))
     End Sub
 
     <Fact>

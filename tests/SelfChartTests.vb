@@ -27,7 +27,7 @@ Public Class SelfChartTests
     End Sub
 
     Private Function CprtRow(left As Integer, top As Integer) As DataTable
-        Return My_SELECT(myCon, "SELECT * FROM cprt WHERE cprt_prtgubun = '1' AND cprt_left = " & left & " AND cprt_top = " & top, WSREC.DBDir)
+        Return Query(WSREC.DBDir, "SELECT * FROM cprt WHERE cprt_prtgubun = '1' AND cprt_left = @p0 AND cprt_top = @p1", left, top)
     End Function
 
     <Fact>

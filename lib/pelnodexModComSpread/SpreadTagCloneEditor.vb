@@ -31,7 +31,7 @@ Public Class SpreadTagCloneEditor
     Public Sub Commit()
         Dim count = texts.Select(Function(t) (t.Lines.Count + t.Count - 1) \ t.Count).DefaultIfEmpty(1).Max()
         For p = 0 To count - 1
-            Dim sheet = template.Copy()
+            Dim sheet = template.Clone()
             For Each v In values
                 Dim cell = sheet.Cells(v.Key)
                 If cell IsNot Nothing Then cell.Value = If(TypeOf v.Value Is String, Replace(v.Value, "[#Page]", CStr(p + 1)), v.Value)

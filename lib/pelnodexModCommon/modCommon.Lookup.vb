@@ -45,7 +45,7 @@ Partial Public Module modCommon
     ''' patient's wording (yb_trans) when there is one. pWecode, the drug's external code, is not needed for it.
     ''' </summary>
     Public Function YongbupNameSeek(con As MySqlConnection, pHang As String, pYongbup As String, Optional pWecode As String = "", Optional Trans As Boolean = False) As String
-        Using dt = My_SELECT(con, "SELECT yb_myung, yb_trans FROM yb WHERE yb_hang = '" & MySqlHelper.EscapeString(pHang & "") & "' AND yb_code = '" & MySqlHelper.EscapeString(Trim(pYongbup & "")) & "'", WSREC.DBDir)
+        Using dt = SelectRows("SELECT yb_myung, yb_trans FROM yb WHERE yb_hang = @p0 AND yb_code = @p1", pHang & "", Trim(pYongbup & ""))
             If dt.Rows.Count = 0 Then Return ""
             Dim transText = Trim(dt.Rows(0)("yb_trans") & "")
             Return If(Trans AndAlso transText <> "", transText, Trim(dt.Rows(0)("yb_myung") & ""))

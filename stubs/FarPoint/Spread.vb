@@ -5,20 +5,12 @@
 ' charts are line charts. Designer-only members (skins, renderers, scroll-bar settings, header styles) keep their value.
 '
 ' For the spread-template printer (pelnodexModComSpread.SpreadTagCloneEditor):
-'   SheetView.Copy() As SheetView
+'   SheetView.Clone() As SheetView
 '       a deep copy of the sheet: cells (Value, Tag, Font), row heights, columns, headers, charts. Values and tags
 '       must be serializable (strings, numbers, fonts, images); the copy belongs to no FpSpread.
-'   SheetView.PrintPage(e As System.Drawing.Printing.PrintPageEventArgs, page As Integer) As Boolean
-'       draws page `page` (0-based) of the sheet into e.MarginBounds and returns True while further pages of this
-'       sheet follow. The used range is rows 0 to the last row holding data or a chart, columns 0 to the last one
-'       holding data or a chart. 1 pixel prints as 1/96 inch, scaled down when the used width is wider than the
-'       margins; pages are cut between rows. Each non-empty cell's text is drawn in its cell rectangle with its
-'       font (cell, else column, else the default font) and column alignment, not clipped (long text runs on to
-'       the right and down); an Image value is drawn stretched over its cell; each chart is drawn over the rows it
-'       covers. It draws in GraphicsUnit.Point and restores the unit: Mono's printing misplaces text drawn in the
-'       default Display unit.
 '   FpSpread.PrintSheet(sheetIndex As Integer)
-'       prints that sheet (-1: every sheet, one after the other) on the default printer through a PrintDocument.
+'       prints that sheet (-1: every sheet, one after the other) on the default printer through a PrintDocument,
+'       page by page.
 
 Imports System.ComponentModel
 Imports System.Drawing.Printing
@@ -518,7 +510,7 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         ''' <summary>A deep copy of the sheet (see the top of this file).</summary>
-        Public Function Copy() As SheetView
+        Public Function Clone() As SheetView
             Dim f As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Using m As New IO.MemoryStream
                 f.Serialize(m, Me)
@@ -527,8 +519,16 @@ Namespace FarPoint.Win.Spread
             End Using
         End Function
 
-        ''' <summary>Draws page `page` (0-based) of the sheet's used range; True while more pages follow.</summary>
-        Public Function PrintPage(e As PrintPageEventArgs, page As Integer) As Boolean
+        ''' <summary>
+        ''' Draws page `page` (0-based) of the sheet into e.MarginBounds; True while further pages of this sheet follow.
+        ''' The used range is rows 0 to the last row holding data or a chart, columns 0 to the last one holding data or
+        ''' a chart. 1 pixel prints as 1/96 inch, scaled down when the used width is wider than the margins; pages are
+        ''' cut between rows. Each non-empty cell's text is drawn in its cell rectangle with its font (cell, else column,
+        ''' else the default font) and column alignment, not clipped (long text runs on to the right and down); an Image
+        ''' value is drawn stretched over its cell; each chart is drawn over the rows it covers. It draws in
+        ''' GraphicsUnit.Point and restores the unit: Mono's printing misplaces text drawn in the default Display unit.
+        ''' </summary>
+        Friend Function PrintPage(e As PrintPageEventArgs, page As Integer) As Boolean
             Dim colX(ColumnCount) As Single, rowY(RowCount) As Single, lastR = -1, lastC = -1
             For c = 0 To ColumnCount - 1 : colX(c + 1) = colX(c) + ColList(c).Width : Next
             For r = 0 To RowCount - 1
