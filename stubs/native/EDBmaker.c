@@ -29,6 +29,7 @@ int64_t EDBInker(const char *data, char *ret)
     symbol->symbology = BARCODE_QRCODE;
     symbol->input_mode = DATA_MODE;
     symbol->option_1 = 1;
+    symbol->output_options |= BARCODE_QUIET_ZONES;
     strcpy(symbol->outfile, "edbimg.bmp");
     int error = ZBarcode_Encode_and_Print(symbol, (unsigned char *)record, (int)(out - record), 0);
     ZBarcode_Delete(symbol);
