@@ -1,4 +1,3 @@
-
 ''' <summary>
 ''' Lab specimen and QC labels (clsBarcode.BarCodePrint, QcBarcodePrint through Lab.LabBarcode, Lab.LabQCBarcode) reach
 ''' the label printer the method names, with the barcode number and the texts; the medicine card (MedicineCardPrint

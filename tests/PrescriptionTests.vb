@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Threading
 Imports pelnodexModCommon.modCommon
 Imports soldaRia
 Imports soldaRia.modCherbang
