@@ -223,8 +223,7 @@ L0:
             SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
 
             ' CInt(Age) throws on non-numeric text. Any exception goes to the message box below,
-            ' and the function still reaches Return True, so False means only an empty layout or a
-            ' failed connection.
+            ' which ends the label, disconnects the printer and returns False.
             Dim print = New CustomNamePrintParse(Chart,
                                                  Suname,
                                                  Yuhyung,
@@ -255,7 +254,9 @@ L0:
 
         Catch ex As Exception
             MsgBox(ex.ToString)
-
+            EndLabel()
+            DisconnectPrinter()
+            Return False
         End Try
 
         Return True
@@ -407,11 +408,10 @@ L0:
             Case "3", "4"
                 Result = "20" & Result
             Case "5", "6", "7", "8"
-                ' Compares the six-digit YYMMDD with the four-digit YYMM of Ymd as text, character
-                ' by character. If it is not greater, the century is 20, otherwise 19. For
-                ' example, "150312" against Ymd "20240105" compares with "2401" and yields
-                ' "20150312".
-                If Trim(Result) <= Mid(Ymd, 3, 4) Then
+                ' Compares the YYMM of the birth date with the YYMM of Ymd as text. If it is not
+                ' greater, the century is 20, otherwise 19. For example, "150312" against Ymd
+                ' "20240105" compares "1503" with "2401" and yields "20150312".
+                If Left(Trim(Result), 4) <= Mid(Ymd, 3, 4) Then
                     Result = "20" & Result
                 Else
                     Result = "19" & Result
@@ -432,11 +432,11 @@ L0:
         ' Nothing, which callers treat as "not configured".
         If list.Length < 3 Then Return Nothing
 
-        Dim printer As String = [get](list, 1)
-        Dim tscId As String = [get](list, 2)
+        Dim printer As String = [get](list, 0)
+        Dim tscId As String = [get](list, 1)
         If tscId = "" Then Return Nothing
 
-        Dim maesu As Integer = CInt(Val([get](list, 3)))
+        Dim maesu As Integer = CInt(Val([get](list, 2)))
         ' A missing, zero or non-numeric count becomes one copy.
         If maesu < 1 Then maesu = 1
 

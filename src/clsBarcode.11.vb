@@ -225,8 +225,8 @@ Partial Public Class clsBarcode
             windowsfont(2, Y_Value, 18, 0, 2, 0, "돋움", Left(ChoepMyung, 12))
             ' ilto is shown with two decimals and thousands separators, then the count. For
             ' example 1.5 and 3 print as "1.50/3".
-            windowsfont(160, Y_Value, 18, 0, 2, 0, "돋음", Format(ilto, "#,##0.00") & "/" & Haesu)
-            windowsfont(233, Y_Value, 18, 0, 2, 0, "돋음", Yongbup)
+            windowsfont(160, Y_Value, 18, 0, 2, 0, "돋움", Format(ilto, "#,##0.00") & "/" & Haesu)
+            windowsfont(233, Y_Value, 18, 0, 2, 0, "돋움", Yongbup)
 
 Escape:
             ' All pMaesu copies come from one print call while the port is open once. This differs
@@ -279,11 +279,11 @@ ErrorHandle:
             '//처방명 및  용법
             Y_Value = 60
             windowsfont(2, Y_Value, 23, 0, 2, 0, "돋움", Left(ChoepMyung, 12))
-            windowsfont(198, Y_Value, 23, 0, 2, 0, "돋음", Format(ilto, "#,##0.00") & "/" & Haesu)
-            windowsfont(275, Y_Value, 23, 0, 2, 0, "돋음", Yongbup) ''//용법 코드
+            windowsfont(198, Y_Value, 23, 0, 2, 0, "돋움", Format(ilto, "#,##0.00") & "/" & Haesu)
+            windowsfont(275, Y_Value, 23, 0, 2, 0, "돋움", Yongbup) ''//용법 코드
 
             성명 = YongbupNameSeek(myCon, "03", Yongbup, Trans:=True)
-            windowsfont(340, Y_Value, 23, 0, 2, 0, "돋음", 성명) '_______//Default 용법지시 코드
+            windowsfont(340, Y_Value, 23, 0, 2, 0, "돋움", 성명) '_______//Default 용법지시 코드
 
 Escape:
             printlabel("1", pMaesu)
@@ -293,6 +293,7 @@ Escape:
             On Error GoTo 0
             Return True
 ErrorHandle:
+            closeport()
             On Error GoTo 0
             Return False
         End Function
@@ -325,8 +326,8 @@ ErrorHandle:
 
             Y_Value = 65
             windowsfont(3, Y_Value, 30, 0, 2, 0, "돋움", Left(ChoepMyung, 8))
-            windowsfont(260, Y_Value, 30, 0, 2, 0, "돋음", Format(ilto, "#,##0.00") & "/" & Haesu)
-            windowsfont(370, Y_Value, 30, 0, 2, 0, "돋음", Yongbup)
+            windowsfont(260, Y_Value, 30, 0, 2, 0, "돋움", Format(ilto, "#,##0.00") & "/" & Haesu)
+            windowsfont(370, Y_Value, 30, 0, 2, 0, "돋움", Yongbup)
 
 Escape:
             printlabel("1", pMaesu)
@@ -390,7 +391,7 @@ ErrorHandle:
             PrintTrueFont(360, 72, "돋움", 7, 0, False, True, False, Yongbup, False)
 
 
-            Prints(1, 1)
+            Prints(1, pMaesu)
             EndLabel()
             DisconnectPrinter()
 

@@ -42,12 +42,14 @@ Partial Public Class clsBarcode
             ' A dose of 1.5 with count 3 prints as "1.50/3".
             PrintTrueFont(8 * 35, 9 * 8, "돋움", 8, 0, False, True, False, Format(ilto, "#,##0.00") & "/" & Haesu, False)
             PrintTrueFont(8 * 45, 9 * 8, "돋움", 8, 0, False, True, False, Yongbup, False)
-            Prints(1, 1)
+            Prints(1, pMaesu)
             EndLabel()
             DisconnectPrinter()
             On Error GoTo 0
             Return True
 ErrHandle:
+            EndLabel()
+            DisconnectPrinter()
             On Error GoTo 0
             Return False
         End Function

@@ -79,8 +79,9 @@ Partial Public Class clsBarcode
 
             Next
         Catch e As Exception
-            ' An exception ends the loop early. Records added before it are still printed below.
-            MsgBox(String.Format("{0} - {1} - {2}", dd, tmpCode, tempYongBup))
+            ' An exception ends the loop and nothing is printed; the message names the record and the error.
+            MsgBox(String.Format("{0} - {1} - {2} - {3}", dd, tmpCode, tempYongBup, e.Message))
+            Return False
 
         End Try
 
@@ -170,8 +171,8 @@ Partial Public Class clsBarcode
                 End If
                 strIlto = Trim(Mid(codeRecord(((k - 1) * 10) + j), 209, 8))                      '일수로 나누면  1일 복용량이 나옴.
                 strHaesu = Trim(Mid(codeRecord(((k - 1) * 10) + j), 217, 3))                    '총복용량또는 갯수.
-                sJulCurrent = Trim(Mid(codeRecord(((k - 1) * 10) + j), 219, 6))               '06A08A08A 이런식으로 복용시간나열.
-                strToyak = Trim(Mid(codeRecord(((k - 1) * 10) + j), 229))
+                sJulCurrent = Trim(Mid(codeRecord(((k - 1) * 10) + j), 220, 10))               '06A08A08A 이런식으로 복용시간나열.
+                strToyak = Trim(Mid(codeRecord(((k - 1) * 10) + j), 230))
 
                 Call windowsfont(2, CInt(sjul), 23, 0, 2, 0, "돋움", Left(strYsmyung, 14)) 'Y 좌표를 계속 증가 시킴.
 
@@ -184,9 +185,9 @@ Partial Public Class clsBarcode
                         nAno = strIlto / strHaesu
                     End If
 
-                    Call windowsfont(330, CInt(sjul), 23, 0, 2, 0, "돋음", Format(Val(nAno), "###,##0.00"))
-                    Call windowsfont(385, CInt(sjul), 23, 0, 2, 0, "돋음", strToyak)
-                    Call windowsfont(420, CInt(sjul), 23, 0, 2, 0, "돋음", sJulCurrent)
+                    Call windowsfont(330, CInt(sjul), 23, 0, 2, 0, "돋움", Format(Val(nAno), "###,##0.00"))
+                    Call windowsfont(385, CInt(sjul), 23, 0, 2, 0, "돋움", strToyak)
+                    Call windowsfont(420, CInt(sjul), 23, 0, 2, 0, "돋움", sJulCurrent)
                 End If
                 ' Each line moves down 24 units, so ten lines run from 60 to 276.
                 sjul = sjul + 24
@@ -201,6 +202,7 @@ Partial Public Class clsBarcode
 
 ' Any runtime error in the routine ends here and returns False.
 L0:     ' 루틴 오류 처리.
+        Call closeport()
         YakgukPrintBarcodeType1 = False
         On Error GoTo 0
 
@@ -256,9 +258,9 @@ L0:     ' 루틴 오류 처리.
                         Dim brEtc2() As String = Split(tmpDt.Rows(0)("br_etc2"), ",")
                         If brEtc2.Count > 0 Then
                             Dim vTime06 As String = If(brEtc2(0) <> "", brEtc2(0), "0000")
-                            Dim vTime08 As String = If(brEtc2(1) <> "", brEtc2(1), "0000")
-                            Dim vTime12 As String = If(brEtc2(2) <> "", brEtc2(2), "0000")
-                            Dim vTime00 As String = If(brEtc2(3) <> "", brEtc2(3), "0000")
+                            Dim vTime08 As String = If([get](brEtc2, 1) <> "", brEtc2(1), "0000")
+                            Dim vTime12 As String = If([get](brEtc2, 2) <> "", brEtc2(2), "0000")
+                            Dim vTime00 As String = If([get](brEtc2, 3) <> "", brEtc2(3), "0000")
                             strSpcTime = vTime06 & vTime08 & vTime12 & vTime00
                             ' Four entries that are all 0000 or blank count as no custom times, so
                             ' the kt table is used instead.

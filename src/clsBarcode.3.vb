@@ -515,6 +515,7 @@ Partial Public Class clsBarcode
         On Error GoTo 0
         Exit Function
 xxxx:
+        Call closeport()
         MixPrintBarcodeType0 = False
         On Error GoTo 0
     End Function

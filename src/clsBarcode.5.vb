@@ -203,7 +203,7 @@ Partial Public Class clsBarcode
                 mdCode = Trim(Mid(codeRecord(i), 9, 200))
                 mdCode2 = Trim(Mid(codeRecord(i), 209, 8))
                 mdML = Trim(Mid(codeRecord(i), 217, 3))
-                mdCount = Trim(Mid(codeRecord(i), 219, 6))
+                mdCount = Trim(Mid(codeRecord(i), 220, 6))
                 mdSom = Trim(Mid(codeRecord(i), 226))
                 windowsfont(2, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", Left(mdCode, 8))
                 If pMethodsub = "Y" Then
@@ -213,12 +213,12 @@ Partial Public Class clsBarcode
                     If mdML > 0 Then
                         wkSom = mdCode2 / mdML
                     End If
-                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋음", Format(Val(wkSom), "###,##0.00"))
-                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋음", mdCount)
-                    windowsfont(295, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋음", mdSom)
+                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", Format(Val(wkSom), "###,##0.00"))
+                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCount)
+                    windowsfont(295, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdSom)
                 Else
-                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋음", mdCode2 & "/" & mdML)
-                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋음", mdCount)
+                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCode2 & "/" & mdML)
+                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCount)
                 End If
 
                 nowrec = nowrec + 21
@@ -231,6 +231,7 @@ Partial Public Class clsBarcode
         On Error GoTo 0
         Exit Function
 err_Renamed:
+        closeport()
         ToyakMixPrintBarcodeType0 = False
         On Error GoTo 0
     End Function

@@ -107,12 +107,12 @@ Partial Public Class clsBarcode
                 If s_ListArray_idx > UBound(codeRecord) Then Exit For
 
                 ' Fields sit at fixed 1-based columns: name from 9 (200 chars), quantity from 209
-                ' (8), days from 217 (3), code from 219 (6), and total from 229 to the end.
+                ' (8), days from 217 (3), code from 220 (10), and total from 230 to the end.
                 strGeup = Trim(Mid(codeRecord(s_ListArray_idx), 9, 200))
                 strSu = Trim(Mid(codeRecord(s_ListArray_idx), 209, 8)) '2016-03-17 Modify Space 처리 Modify VAL() =>Trim()
                 strPan = Trim(Mid(codeRecord(s_ListArray_idx), 217, 3))
-                strBrCd = Trim(Mid(codeRecord(s_ListArray_idx), 219, 6))     '폐쇄 제외
-                strTotalGeup = Trim(Mid(codeRecord(s_ListArray_idx), 229))    '탕제 및 기타 항목의 합계 금액
+                strBrCd = Trim(Mid(codeRecord(s_ListArray_idx), 220, 10))     '폐쇄 제외
+                strTotalGeup = Trim(Mid(codeRecord(s_ListArray_idx), 230))    '탕제 및 기타 항목의 합계 금액
 
                 '2017-08-24 출력포맷 변경
                 windowsfont(2, m_YSpace, 23, 0, 2, 0, "돋움", Left$(strGeup, 8))
@@ -127,13 +127,13 @@ Partial Public Class clsBarcode
                     End If
 
                     '2017-08-24 출력포맷 변경
-                    windowsfont(198, m_YSpace, 23, 0, 2, 0, "돋음", Format(Val(dNALSU), "###,##0.00"))
-                    windowsfont(275, m_YSpace, 23, 0, 2, 0, "돋음", strBrCd)
-                    windowsfont(330, m_YSpace, 23, 0, 2, 0, "돋음", strTotalGeup)
+                    windowsfont(198, m_YSpace, 23, 0, 2, 0, "돋움", Format(Val(dNALSU), "###,##0.00"))
+                    windowsfont(275, m_YSpace, 23, 0, 2, 0, "돋움", strBrCd)
+                    windowsfont(330, m_YSpace, 23, 0, 2, 0, "돋움", strTotalGeup)
                 Else
                     '2017-08-24 출력포맷 변경
-                    windowsfont(198, m_YSpace, 23, 0, 2, 0, "돋음", strSu & "/" & strPan)
-                    windowsfont(275, m_YSpace, 23, 0, 2, 0, "돋음", strBrCd)
+                    windowsfont(198, m_YSpace, 23, 0, 2, 0, "돋움", strSu & "/" & strPan)
+                    windowsfont(275, m_YSpace, 23, 0, 2, 0, "돋움", strBrCd)
                 End If
 
                 ' Item lines are 24 dots apart at font size 23.
@@ -150,6 +150,7 @@ Partial Public Class clsBarcode
         Exit Function
 
 ErrHandle:
+        closeport()
         ToyakMixPrintBarcodeType1 = False
         On Error GoTo 0
     End Function
@@ -176,8 +177,8 @@ ErrHandle:
         Dim strGeup As String = Trim(Mid(value, 9, 200))
         Dim strSu As String = Trim(Mid(value, 209, 8))
         Dim strPan As String = Trim(Mid(value, 217, 3))
-        Dim strBrCd As String = Trim(Mid(value, 219, 6))
-        Dim strTotalGeup As String = Trim(Mid(value, 229))
+        Dim strBrCd As String = Trim(Mid(value, 220, 10))
+        Dim strTotalGeup As String = Trim(Mid(value, 230))
 
         Dim calN As Double = 0
 
@@ -241,7 +242,7 @@ ErrHandle:
             WriteTsc(3, 3, Format(Val(Ymd), "0000-00-00"))
 
             If Trim(Weibgu) = "2" Then
-                WriteTsc(205, 3, Format(Val(Ymd), "0000-00-00"))
+                WriteTsc(205, 3, "외래환자")
             Else
                 If Trim(bsCode) <> "" Then WriteTsc(205, 3, Format(Val(Left(bsCode, 7)), "000/0000"))
             End If
@@ -406,8 +407,8 @@ ErrHandle:
                 strGeup = Trim(Mid(codeRecord(s_ListArray_idx), 9, 200))
                 strSu = Trim(Mid(codeRecord(s_ListArray_idx), 209, 8))
                 strPan = Trim(Mid(codeRecord(s_ListArray_idx), 217, 3))
-                strBrCd = Trim(Mid(codeRecord(s_ListArray_idx), 219, 6))
-                strTotalGeup = Trim(Mid(codeRecord(s_ListArray_idx), 229))    '탕제 및 기타 항목의 합계 금액
+                strBrCd = Trim(Mid(codeRecord(s_ListArray_idx), 220, 10))
+                strTotalGeup = Trim(Mid(codeRecord(s_ListArray_idx), 230))    '탕제 및 기타 항목의 합계 금액
 
                 '2017-08-24 출력포맷 변경
                 windowsfont(2, m_YSpace, 30, 0, 2, 0, "돋움", Left$(strGeup, 8))
@@ -422,14 +423,14 @@ ErrHandle:
                         dNALSU = CDbl(strSu) / CDbl(strPan)
                     End If
 
-                    windowsfont(240, m_YSpace, 30, 0, 2, 0, "돋음", Format(Val(dNALSU), "###,##0.00"))
-                    windowsfont(320, m_YSpace, 30, 0, 2, 0, "돋음", strBrCd)
-                    windowsfont(420, m_YSpace, 30, 0, 2, 0, "돋음", strTotalGeup)
+                    windowsfont(240, m_YSpace, 30, 0, 2, 0, "돋움", Format(Val(dNALSU), "###,##0.00"))
+                    windowsfont(320, m_YSpace, 30, 0, 2, 0, "돋움", strBrCd)
+                    windowsfont(420, m_YSpace, 30, 0, 2, 0, "돋움", strTotalGeup)
 
                 Else
 
-                    windowsfont(260, m_YSpace, 30, 0, 2, 0, "돋음", strSu & "/" & strPan)
-                    windowsfont(370, m_YSpace, 30, 0, 2, 0, "돋음", strBrCd)
+                    windowsfont(260, m_YSpace, 30, 0, 2, 0, "돋움", strSu & "/" & strPan)
+                    windowsfont(370, m_YSpace, 30, 0, 2, 0, "돋움", strBrCd)
                 End If
 
                 ' Item lines are 29 dots apart at font size 30.
@@ -445,6 +446,7 @@ ErrHandle:
         Exit Function
 
 ErrHandle:
+        closeport()
         ToyakMixPrintBarcodeType2 = False
         On Error GoTo 0
     End Function

@@ -103,12 +103,12 @@ Partial Public Class clsBarcode
                 ' 약이름 스페이스 제거
                 vName = Trim(Left(Mid(codeRecord(RecIndex), 9, 200), 8))
                 ' The record is fixed-position: the name field takes the 200 characters from
-                ' position 9, so quantity starts at 209 and unit at 217. Only the first 8 name
-                ' characters print.
+                ' position 9, so quantity starts at 209, unit at 217, route at 220 and time at 230.
+                ' Only the first 8 name characters print.
                 vQty = Trim(Mid(codeRecord(RecIndex), 209, 8))
                 vUnit = Trim(Mid(codeRecord(RecIndex), 217, 3))
-                vDv = Trim(Mid(codeRecord(RecIndex), 219, 6))
-                vTime = Trim(Mid(codeRecord(RecIndex), 229))
+                vDv = Trim(Mid(codeRecord(RecIndex), 220, 10))
+                vTime = Trim(Mid(codeRecord(RecIndex), 230))
 
                 ' ((Cnt - 1) * 3 + 9) * 8 equals (Cnt * 3 + 6) * 8, so the name and the other
                 ' columns share a row. The first record sits at 72, each next one 24 dots lower,
@@ -144,6 +144,8 @@ Partial Public Class clsBarcode
         Exit Function
 
 ErrorHandler:
+        Call EndLabel()
+        Call DisconnectPrinter()
         ToyakMixPrintBarcodeType4 = False
         On Error GoTo 0
 
@@ -236,8 +238,8 @@ ErrorHandler:
                 vName = Trim(Left(Mid(codeRecord(RecIndex), 9, 200), 8))
                 vQty = Trim(Mid(codeRecord(RecIndex), 209, 8))
                 vUnit = Trim(Mid(codeRecord(RecIndex), 217, 3))
-                vDv = Trim(Mid(codeRecord(RecIndex), 219, 6))
-                vTime = Trim(Mid(codeRecord(RecIndex), 229))
+                vDv = Trim(Mid(codeRecord(RecIndex), 220, 10))
+                vTime = Trim(Mid(codeRecord(RecIndex), 230))
 
                 ' Rows run from 72 for the first record to 168 for the fifth, inside the 200-dot
                 ' label height.
@@ -253,7 +255,7 @@ ErrorHandler:
                     End If
                     Call PrintTrueFont(200, (Cnt * 3 + 6) * 8, "돋움", 7, 0, False, True, False, Format(myVal(vSusilLoad), "###,##0.00"), False)
                     Call PrintTrueFont(280, (Cnt * 3 + 6) * 8, "돋움", 7, 0, False, True, False, vDv, False)
-                    Call PrintTrueFont(400, (Cnt * 3 + 6) * 8, "돋움", 7, 0, False, True, False, vTime, False)
+                    Call PrintTrueFont(352, (Cnt * 3 + 6) * 8, "돋움", 7, 0, False, True, False, vTime, False)
                 Else
                     Call PrintTrueFont(200, (Cnt * 3 + 6) * 8, "돋움", 7, 0, False, True, False, vQty & "/" & vUnit, False)
                     Call PrintTrueFont(280, (Cnt * 3 + 6) * 8, "돋움", 7, 0, False, True, False, vDv, False)
@@ -272,6 +274,8 @@ ErrorHandler:
         Exit Function
 
 ErrorHandler:
+        Call EndLabel()
+        Call DisconnectPrinter()
         ToyakMixPrintBarcodeType5 = False
         On Error GoTo 0
 
@@ -399,8 +403,8 @@ ErrorHandler:
 
                 ' Names are cut to 12 characters here, against 8 on the Toyak labels.
                 Call windowsfont(2, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", Microsoft.VisualBasic.Left(vName, 12))
-                Call windowsfont(250, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋음", vOrde & "/" & vUnit)
-                Call windowsfont(340, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋음", vQty)
+                Call windowsfont(250, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", vOrde & "/" & vUnit)
+                Call windowsfont(340, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", vQty)
 
                 mycntProcess = mycntProcess + 21
 

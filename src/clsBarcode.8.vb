@@ -100,8 +100,8 @@ Partial Public Class clsBarcode
 
                 ' The name is cut to 12 characters so it stays clear of the column at x = 310.
                 Call windowsfont(2, j2, 23, 0, 2, 0, "돋움", Left(codeChk1, 12))
-                Call windowsfont(310, j2, 23, 0, 2, 0, "돋음", codeChk2 & "/" & codeChk3)
-                Call windowsfont(370, j2, 23, 0, 2, 0, "돋음", codeChk4)
+                Call windowsfont(310, j2, 23, 0, 2, 0, "돋움", codeChk2 & "/" & codeChk3)
+                Call windowsfont(370, j2, 23, 0, 2, 0, "돋움", codeChk4)
                 j2 = j2 + 24
             Next j
             ' Each label is printed pMaesu times before the next label is built.
@@ -115,6 +115,7 @@ Partial Public Class clsBarcode
 
 ' Any error during printing makes the function return False. Labels already sent stay printed.
 PrintError:
+        Call closeport()
         JusaPrintBarcodeType1 = False
         On Error GoTo 0
 
@@ -190,8 +191,8 @@ PrintError:
                 ' The larger 30-point font allows only 8 characters of the name before the column
                 ' at x = 275.
                 Call windowsfont(3, j2, 30, 0, 2, 0, "돋움", Left(codeChk1, 8))
-                Call windowsfont(275, j2, 30, 0, 2, 0, "돋음", codeChk2 & "/" & codeChk3)
-                Call windowsfont(380, j2, 30, 0, 2, 0, "돋음", codeChk4)
+                Call windowsfont(275, j2, 30, 0, 2, 0, "돋움", codeChk2 & "/" & codeChk3)
+                Call windowsfont(380, j2, 30, 0, 2, 0, "돋움", codeChk4)
 
                 j2 = j2 + 29
             Next j
@@ -204,6 +205,7 @@ PrintError:
         Exit Function
 
 PrintError:
+        Call closeport()
         JusaPrintBarcodeType2 = False
         On Error GoTo 0
     End Function
@@ -320,6 +322,8 @@ PrintError:
         On Error GoTo 0
         Exit Function
 PrintError:
+        EndLabel()
+        DisconnectPrinter()
         JusaPrintBarcodeType4 = False
         On Error GoTo 0
     End Function

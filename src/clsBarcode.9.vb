@@ -136,6 +136,8 @@ Partial Public Class clsBarcode
         On Error GoTo 0
         Exit Function
 ERR_PRT:
+        EndLabel()
+        DisconnectPrinter()
         JusaPrintBarcodeType5 = False
         On Error GoTo 0
     End Function
@@ -221,7 +223,7 @@ Selcase_L3:
             Case "B"
                 '앞주민번호
                 PrintTrueFont(72, (43 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "앞주민번호: ", False)
-                PrintTrueFont(72, (67 + nLeft) * 8, "견고딕", 12, 1, False, True, False, Val(Mid(birthDay, 3, 6)), False)
+                PrintTrueFont(72, (67 + nLeft) * 8, "견고딕", 12, 1, False, True, False, Mid(birthDay, 3, 6), False)
 
             Case "C"
                 PrintTrueFont(72, (45 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "성 / 나이: ", False)
@@ -250,11 +252,11 @@ Selcase_L5:
                 PrintTrueFont(72, (102 + nLeft) * 8, "견고딕", 12, 1, False, True, False, Format(Val(birthDay), "0000-00-00"), False)
 
             Case "A"
-                PrintTrueFont(72, (83 + nLeft) * 8, "견 고딕", 12, 1, False, True, False, "성/생일: ", False)
+                PrintTrueFont(72, (83 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "성/생일: ", False)
                 PrintTrueFont(72, (102 + nLeft) * 8, "견고딕", 12, 1, False, True, False, Sex & "/" & Format(Val(birthDay), "0000-00-00"), False)
 
             Case "B"
-                PrintTrueFont(72, (103 + nLeft) * 8, "견 고딕", 15, 1, False, True, False, "낙상주의", False)
+                PrintTrueFont(72, (103 + nLeft) * 8, "견고딕", 15, 1, False, True, False, "낙상주의", False)
 
             Case "C"      '병동 2 명
                 PrintTrueFont(72, (80 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "병동/병실: ", False)

@@ -272,8 +272,8 @@ Partial Public Class clsBarcode
                 ' YakgukPrintBarcodeYongbub. The dosage columns are skipped only when this method
                 ' is called directly with "Y".
                 If args.PMethodSub <> "Y" Then
-                    Call windowsfont(340, yLine, 23, 0, 2, 0, "돋음", rec.Ilto & "/" & rec.Haesu & "/" & rec.Chongto)
-                    Call windowsfont(440, yLine, 23, 0, 2, 0, "돋음", Trim(rec.Yongbup))
+                    Call windowsfont(340, yLine, 23, 0, 2, 0, "돋움", rec.Ilto & "/" & rec.Haesu & "/" & rec.Chongto)
+                    Call windowsfont(440, yLine, 23, 0, 2, 0, "돋움", Trim(rec.Yongbup))
                 End If
                 yLine += lineHeight
             Next

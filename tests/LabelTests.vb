@@ -68,16 +68,26 @@ Public Class LabelTests
     <Fact>
     Public Sub MedicationAndInjectionLabelsReadTheirColumns()
         Dim bc As New soldaRia.clsBarcode()
-        Dim rec = {"", Row("타이레놀", "6", "3", "TID1 X    합계")}
-        Dim toyak = Spooled("TSC-TOYAK", Sub() Assert.True(bc.ToyakMixPrintBarcode("1", "", "TSC-TOYAK", Chart, "홍길동", "20240105", "M", "43", "", "01", rec, "2", "Y")))
-        ' per day 6/3, the code from 219 and the rest from 229
-        Assert.Contains(Text(198, 84, 23, "2.00", "돋음"), toyak)
-        Assert.Contains(Text(275, 84, 23, "TID1", "돋음"), toyak)
-        Assert.Contains(Text(330, 84, 23, "합계", "돋음"), toyak)
+        Dim rec = {"", Row("타이레놀", "6", "3", "TID1 PC 30합계")}
+        Dim toyak = Function(method As String, printer As String) Spooled(printer, Sub() Assert.True(bc.ToyakMixPrintBarcode(method, "", printer, Chart, "홍길동", "20240105", "M", "43", "", "01", rec, "2", "Y")))
+        ' per day 6/3, the usage code from 220 (10) and the rest from 230
+        Dim tsc = toyak("1", "TSC-TOYAK")
+        Assert.Contains(Text(198, 84, 23, "2.00"), tsc)
+        Assert.Contains(Text(275, 84, 23, "TID1 PC 30"), tsc)
+        Assert.Contains(Text(330, 84, 23, "합계"), tsc)
+        ' the Bixolon labels of 9 and 5 rows (400 dots wide: the time column inside it)
+        Assert.Equal(2, toyak("4", "BIX-TOYAK").Count(Function(l) l = "PrintTrueFont 280,72,""돋움"",8,0,0,1,0,""TID1 PC 30"",0" OrElse l = "PrintTrueFont 400,72,""돋움"",8,0,0,1,0,""합계"",0"))
+        Assert.Equal(2, toyak("5", "BIX-TOYAK").Count(Function(l) l = "PrintTrueFont 280,72,""돋움"",7,0,0,1,0,""TID1 PC 30"",0" OrElse l = "PrintTrueFont 352,72,""돋움"",7,0,0,1,0,""합계"",0"))
+        ' the 6-row label: a count of three digits (217-219), then 6 characters from 220 and the rest from 226
+        rec(1) = Row("타이레놀", "6", "100", "TID1 X합계")
+        Dim six = toyak("0", "TSC-TOYAK")
+        Assert.Contains(Text(233, 49, 18, "TID1 X"), six)
+        Assert.Contains(Text(295, 49, 18, "합계"), six)
+        rec(1) = Row("타이레놀", "6", "3", "TID1 PC 30합계")
         modCommon.WSREC.SuakBarCodePrinter = "TSC-JUSA"
         Dim jusa = Spooled("TSC-JUSA", Sub() Assert.True(bc.JusaPrintBarcode("1", "", "", Chart, "홍길동", "20240105", "M", "43", "", "01", "", "", rec, "2")))
-        Assert.Contains(Text(310, 60, 23, "6/3", "돋음"), jusa)
-        Assert.Contains(Text(370, 60, 23, "TID1 X", "돋음"), jusa)
+        Assert.Contains(Text(310, 60, 23, "6/3"), jusa)
+        Assert.Contains(Text(370, 60, 23, "TID1 PC 30"), jusa)
         Assert.Contains("PRINT 1,1", jusa)
     End Sub
 
@@ -87,31 +97,40 @@ Public Class LabelTests
 
     <Fact>
     Public Sub PharmacyLabelsPageTenDrugsOrOneLabelPerDoseTime()
-        Exec("cs2002", "REPLACE INTO br (br_code, br_toyak, br_username, br_etc2) VALUES ('1311A', '1010', '2', '0700,0800,1300,2100'), ('1311B', '1110', '3', '')")
+        Exec("cs2002", "REPLACE INTO br (br_code, br_toyak, br_username, br_etc2) VALUES ('1311A', '1010', '2', '0700,0800,1300'), ('1311B', '1110', '3', '')")
         Exec("cs2002", "REPLACE INTO kt (kt_code, kt_myung) VALUES ('2533', '0900130019002300')")
         Dim args = Function(sub_ As String, drugs As IEnumerable(Of YakgukBarcodeRecord)) New YakgukPrintBarcodeArgs With {
             .PMethodSub = sub_, .Maesu = 1, .PrinterName = "TSC-YAK", .Chart = Chart, .Suname = "홍길동", .Sex = "M", .Age = "43", .Ymd = "20240105", .Weibgu = "2", .Jinchal = "01", .Records = drugs.ToList()}
         Dim plain = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("", Enumerable.Range(1, 11).Select(Function(i) Drug("약" & i, "101")))))
         Assert.Equal(2, plain.Count(Function(l) l.StartsWith("PRINT")))
         Assert.Contains(Text(2, 60, 23, "약11"), plain)
-        ' one label per dose slot: br_etc2 times where set (slots 1 and 3 of 1010), else the kt times of br_username;
-        ' an ointment (usage kind 02) has no times: on the first label only, without a time
-        Dim timed = Spooled("TSC-YAK", Sub() Call New soldaRia.clsBarcode().YakgukBarcode(args("Y", {Drug("가약", "11A"), Drug("나약", "11B"), Drug("다연고", "", "02")})))
+        ' one label per dose slot: br_etc2 times where set (slots 1 and 3 of 1010; a fourth entry may be left out), else the
+        ' kt times of br_username; an ointment (usage kind 02) has no times: on the first label only, without a time, with
+        ' its usage code of ten characters whole
+        Dim timed = Spooled("TSC-YAK", Sub()
+                                           Using AnswerDialogs(DialogResult.OK, New List(Of String))
+                                               Call New soldaRia.clsBarcode().YakgukBarcode(args("Y", {Drug("가약", "11A"), Drug("나약", "11B"), Drug("다연고", "EXT 2TIMES", "02")}))
+                                           End Using
+                                       End Sub)
         Dim times = timed.Where(Function(l) l.StartsWith("WINDOWSFONT 385,")).Select(Function(l) l.Split(""""c)(3)).ToArray()
         Assert.Equal({"7A", "9A", "", "1P", "1P", "7P"}, times)
         Assert.Single(timed, Function(l) l.EndsWith("""다연고"""))
+        Assert.Single(timed, Function(l) l = Text(420, 108, 23, "EXT 2TIMES"))
         Assert.Equal(3, timed.Count(Function(l) l.StartsWith("PRINT")))
     End Sub
 
     <Fact>
     Public Sub PrescriptionChartAndSafetyLabelsFollowTheirSettings()
-        Exec("cs2002", "REPLACE INTO clientsetup VALUES ('0002', '100', 'Y,1,3,TSC-CHEOP'), ('0002', '31', 'Y,2,TSC-CHART,2')")
+        Exec("cs2002", "REPLACE INTO clientsetup VALUES ('0002', '100', 'Y,1,3,TSC-CHEOP'), ('0002', '31', '2,TSC-CHART,2')")
         Exec("cs2002", "REPLACE INTO yb (yb_hang, yb_code, yb_myung, yb_trans) VALUES ('03', '1T9', '1일 3회', '하루 세번')")
         Dim bc As New soldaRia.clsBarcode()
         Dim cheop = Spooled("TSC-CHEOP", Sub() Assert.True(bc.CheopPrintBarcode(Chart, "홍길동", "20240105", "M", "43", "", "01", "타이레놀", 1.5, 3, "1T9")))
-        Assert.Contains(Text(198, 60, 23, "1.50/3", "돋음"), cheop)
-        Assert.Contains(Text(340, 60, 23, "하루 세번", "돋음"), cheop)
+        Assert.Contains(Text(198, 60, 23, "1.50/3"), cheop)
+        Assert.Contains(Text(340, 60, 23, "하루 세번"), cheop)
         Assert.Equal("PRINT 1,3", cheop.Last())
+        ' layout 3, on a Bixolon printer, in its copies too
+        Exec("cs2002", "REPLACE INTO clientsetup VALUES ('0002', '100', 'Y,3,2,BIX-CHEOP')")
+        Assert.Single(Spooled("BIX-CHEOP", Sub() Assert.True(bc.CheopPrintBarcode(Chart, "홍길동", "20240105", "M", "43", "", "01", "타이레놀", 1.5, 3, "1T9"))), "Prints 1,2")
         Dim chartLabel = Spooled("TSC-CHART", Sub() Assert.True(bc.ChartBarCode(Chart, "홍길동", "")))
         Assert.Equal(2, chartLabel.Count(Function(l) l = "SIZE 60 mm, 40 mm"))
         Assert.Contains(Text(100, 60, 60, Chart), chartLabel)
@@ -157,7 +176,7 @@ Public Class LabelTests
     <InlineData("B", "120,552,""견고딕"",12,1,0,1,0,""등록번호: """)>
     <InlineData("C", "72,536,""견고딕"",12,1,0,1,0,""성 / 나이: """)>
     <InlineData("9", "136,896,""견고딕"",12,1,0,1,0,""이   름: """)>
-    <InlineData("A", "72,680,""견 고딕"",12,1,0,1,0,""성/생일: """)>
+    <InlineData("A", "72,680,""견고딕"",12,1,0,1,0,""성/생일: """)>
     <InlineData("D", "72,656,""견고딕"",12,1,0,1,0,""성/나이/생일: """)>
     <InlineData("E", "120,616,""견고딕"",11,1,0,1,0,""이   름: """)>
     <InlineData("F", "96,776,""견고딕"",12,1,0,1,0,""차   트: """)>
@@ -169,6 +188,12 @@ Public Class LabelTests
         Dim lines = Band(method)
         Assert.Contains($"PrintTrueFont {expected},0", lines)
         Assert.Equal("Prints 1,1", lines.Single(Function(l) l.StartsWith("Prints")))
+    End Sub
+
+    <Fact>
+    Public Sub BandBPrintsTheSixDigitsOfTheBirthDate()
+        Exec("cs2002", "UPDATE wj SET wj_birthday = '20050312' WHERE wj_chart = @p0", Chart)
+        Assert.Contains("PrintTrueFont 72,712,""견고딕"",12,1,0,1,0,""050312"",0", Band("B"))
     End Sub
 
     <Fact>
@@ -198,5 +223,15 @@ Public Class LabelTests
         ' x from y, y from x shifted by the name-band left: 8 * (15 + 2)
         Assert.Contains($"PrintTrueFont 320,136,""견고딕"",14,1,0,1,0,""홍길동 M/{age}"",0", lines)
         Assert.Contains("Print1DBarcode 720,96,1,4,8,48,1,1,""" & Chart & """", lines)
+        ' a blank age stops the band after its message: the label ended, the printer let go, False returned
+        modCommon.WSREC.nameBand_site = ""
+        Dim ok = True
+        lines = Spooled("BIX-CUSTOM", Sub()
+                                          Using AnswerDialogs(DialogResult.OK, New List(Of String))
+                                              ok = New soldaRia.clsBarcode().NameBandPrint("", "", Chart, "11", "홍길동", "", "M", "", "", weibgu:="2")
+                                          End Using
+                                      End Sub)
+        Assert.False(ok)
+        Assert.Equal({"EndLabel", "DisconnectPrinter"}, lines.Skip(lines.Length - 2))
     End Sub
 End Class

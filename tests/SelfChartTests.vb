@@ -9,19 +9,6 @@ Imports soldaRia
 Public Class SelfChartTests
     Private ReadOnly Admin As New pelnodexVarSetup.clsVarSetup.userRecord With {.ID = "ADMINISTRATOR"}
 
-    ''' <summary>While the returned timer runs, each modal form that opens gets answer; its kind goes into seen.</summary>
-    Private Function AnswerDialogs(answer As DialogResult, seen As List(Of String)) As Timer
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   seen.Add(f.GetType().Name)
-                                   f.DialogResult = answer
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     Private Sub CallPrivate(target As Object, name As String, ParamArray args() As Object)
         target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
@@ -58,6 +45,12 @@ Public Class SelfChartTests
                 Assert.Single(seen)
                 Assert.Equal(0, CprtRow(50, 70).Rows.Count)
                 Assert.Null(.Cells(69, 49).Value)
+
+                ' a stored field with no bold value keeps its retention in its own place
+                Exec("cs2002", "INSERT INTO cprt VALUES ('1', '50', '70', '08', '14', '', '', '1')")
+                designer.DataQuery()
+                Assert.Equal("0814 1", .Cells(69, 49).Value)
+                Exec("cs2002", "DELETE FROM cprt WHERE cprt_left = 50 AND cprt_top = 70")
             End With
         End Using
     End Sub
@@ -65,7 +58,7 @@ Public Class SelfChartTests
     <Fact>
     Public Sub CodeFormProposesTheNextCodeAndSavesAndDeletesIt()
         Connect()
-        Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code >= '90'")
+        Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code >= '90' OR LENGTH(kpoint_code) > 2")
         Exec("cs2002", "INSERT INTO kpoint VALUES ('93', '시험')")
         Dim seen As New List(Of String)
         Try
@@ -88,8 +81,14 @@ Public Class SelfChartTests
                 Assert.False(frmSelfChart.KpointMyung("94"))
                 Assert.Equal(2, seen.Count)
             End Using
+            ' past 99 the next code is 101, not 100 again
+            Exec("cs2002", "INSERT INTO kpoint VALUES ('100', '시험')")
+            Using form As New frmSelfChartKPoint
+                form.Show()
+                Assert.Equal("101", form.txtCode.Text)
+            End Using
         Finally
-            Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code >= '90'")
+            Exec("cs2002", "DELETE FROM kpoint WHERE kpoint_code >= '90' OR LENGTH(kpoint_code) > 2")
         End Try
     End Sub
 
@@ -138,6 +137,9 @@ Public Class SelfChartTests
             Assert.DoesNotContain("1234", text)
             Assert.DoesNotContain("9876", text)
             Assert.True(lines.IndexOf("02-****-5678") < lines.IndexOf("010-****-5432"))
+            ' at receipt (no visit date) the newest insurance row is read
+            Dim receipt = PrintedPdfText(Sub() Call New clsSelfChart().SelfChartPrint("10000001", "", ""))
+            Assert.Contains(receipt.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries), Function(l) Trim(l) Like "홍길동*보*험")
         Finally
             Exec("cs2002", "DELETE FROM cprt WHERE cprt_prtgubun = '1'")
         End Try

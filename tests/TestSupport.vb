@@ -45,6 +45,19 @@ Public Module TestSupport
         Return cmd
     End Function
 
+    ''' <summary>While the returned timer runs, each modal form that opens gets answer; its kind goes into seen.</summary>
+    Public Function AnswerDialogs(answer As DialogResult, seen As List(Of String)) As Windows.Forms.Timer
+        Dim t As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                   seen.Add(f.GetType().Name)
+                                   f.DialogResult = answer
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
     ''' <summary>The spool folder the device stand-ins write to in the tests (SOLDARIA_SPOOL).</summary>
     Public ReadOnly Spool As String = Path.Combine(Path.GetTempPath(), "soldaRia-spool")
 

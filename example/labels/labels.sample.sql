@@ -5,8 +5,8 @@ REPLACE INTO wj (wj_chart, wj_suname, wj_sex, wj_birthday) VALUES ('11000001', '
 REPLACE INTO bh (bh_chart, bh_chymd, bh_yuhyung) VALUES ('11000001', '20240101', '11');
 REPLACE INTO ich (ch_saup, ch_chart, ch_yuhyung, ch_startymd, ch_endymd) VALUES ('1', '11000002', '31', '20240101', '');
 REPLACE INTO it (it_chart, it_ibymd, it_gubun, it_bscode) VALUES ('11000002', '20240101', '1', '1010305');
--- 0002/100 prescription label: use, method, copies, printer; 0002/31 chart label: use, method, port, copies; 00/217 band barcode
-REPLACE INTO clientsetup VALUES ('0002', '100', 'Y,0,2,TSC'), ('0002', '31', 'Y,1,TSC,2');
+-- 0002/100 prescription label: use, method, copies, printer; 0002/31 chart label: printer (ChartBarCode takes its layout 1-3 there), port, copies; 00/217 band barcode
+REPLACE INTO clientsetup VALUES ('0002', '100', 'Y,0,2,TSC'), ('0002', '31', '1,TSC,2');
 REPLACE INTO serversetup VALUES ('00', '217', '1');
 REPLACE INTO br (br_code, br_myung, br_toyak, br_username, br_etc2) VALUES ('13101', '1일3회 식후', '1110', '2', ''), ('13102', '1일2회', '1010', '2', '0700,0800,1300,2100');
 REPLACE INTO kt (kt_code, kt_myung) VALUES ('2532', '0800120018002200');
