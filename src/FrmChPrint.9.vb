@@ -44,7 +44,9 @@ Partial Public Class frmChPrint
             ' The image is copied into a new Bitmap before the source is disposed. Image.FromFile
             ' keeps the file locked until the image is disposed.
             Using BlankImage
-                _drawPrinter.myDrawPic(New Bitmap(BlankImage), 29, 21, 34, 24)
+                Using sign As New Bitmap(BlankImage)
+                    _drawPrinter.myDrawPic(sign, 29, 21, 34, 24)
+                End Using
             End Using
         End If
 

@@ -178,6 +178,7 @@ Public Class clsChPrint
             ' at once and is then unloaded.
             If CurrentRecord.inShow = True Then
                 frm.ShowDialog()
+                frm.Dispose()
             Else
                 frm.PrescriptionPrint(CurrentRecord.inPreview, prtImg, printerName)
                 callFormUnload()

@@ -210,12 +210,12 @@ Public Class clsSelfChart
         Dim inDt As DataTable
         Dim inRow As DataRow
 
-        ' Picks the newest insurance row dated on or before Chymd, optionally for one insurance
-        ' type.
+        ' Picks the newest insurance row dated on or before Chymd (any date at receipt, when Chymd
+        ' is blank), optionally for one insurance type.
         SQL = " SELECT *, " & Decryptsql("bh_pibojumin", "bhpibojumin") & " FROM bh WHERE bh_chart = '" & wjR.Chart & "'  "
         If wjR.Yuhyung <> "" Then SQL = SQL & " AND bh_yuhyung = '" & MySqlHelper.EscapeString(wjR.Yuhyung & "") & "' "
 
-        SQL = SQL & " AND bh_chymd <=  '" & MySqlHelper.EscapeString(wjR.Chymd & "") & "'  "
+        If wjR.Chymd <> "" Then SQL = SQL & " AND bh_chymd <=  '" & MySqlHelper.EscapeString(wjR.Chymd & "") & "'  "
         SQL = SQL & " ORDER BY bh_chymd desc "
         inDt = My_SELECT(myCon, SQL, WSREC.DBDir)
         ' With no matching row, Yuhyung stays as passed and all insurance fields stay empty.
@@ -264,7 +264,7 @@ Public Class clsSelfChart
         Dim DT = My_SELECT(myCon, strSql, WSREC.DBDir)
         If DT.Rows.Count > 0 Then
             wjR.vJdSayu = Trim(DT.Rows(0).Item("jd_sayu") & "")
-            wjR.vJdtime = CStr(If(DT.Rows(0).Item("jd_time"), ""))
+            wjR.vJdtime = CStr(DT.Rows(0).Item("jd_time") & "")
         End If
         DT.Dispose()
     End Sub

@@ -384,11 +384,11 @@ Partial Public Class frmChPrint
             GongsangSeek = False
         Else
             ROWS = RS.Select()
-            CurrentRecord.Chojae = Trim(ROWS(0).Item("jr_chojae"))
-            CurrentRecord.sjHuhyu = Trim(ROWS(0).Item("jr_sjhuhyu"))
+            CurrentRecord.Chojae = Trim(ROWS(0).Item("jr_chojae") & "")
+            CurrentRecord.sjHuhyu = Trim(ROWS(0).Item("jr_sjhuhyu") & "")
 
             ' Codes not listed here leave Gongsang empty.
-            Select Case UCase(Trim$(ROWS(0).Item("jr_gongsang")))
+            Select Case UCase(Trim$(ROWS(0).Item("jr_gongsang") & ""))
                 Case "1"
                     CurrentRecord.Gongsang = ("1 (공상진료)")
                 Case "4"
@@ -417,7 +417,7 @@ Partial Public Class frmChPrint
             End Select
 
 
-            CurrentRecord.Restrict = Trim(ROWS(0).Item("jr_etc13"))
+            CurrentRecord.Restrict = Trim(ROWS(0).Item("jr_etc13") & "")
 
             ' Restrict is kept only for Yuhyung "04".
             If Trim(CurrentRecord.Yuhyung) <> "04" Then CurrentRecord.Restrict = ""

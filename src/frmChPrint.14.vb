@@ -296,6 +296,8 @@ Partial Public Class frmChPrint
             End If
         End While
 
+        ' Without any monthly table there are no diseases to read.
+        If newQuery = "" Then Exit Sub
         ' The final sort runs over the union, because each month's table only orders its own rows.
         SQL = $"SELECT * FROM ({newQuery}) tbl
                 ORDER BY js_ymd ASC, js_dup ASC "

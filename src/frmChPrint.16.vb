@@ -179,7 +179,7 @@ Partial Public Class frmChPrint
 
         Dim SkCNT As String
         SkCNT = ""
-        If Trim(cbR.skR(1).skCode) <> "" Then
+        If cbR.skR IsNot Nothing AndAlso Trim(cbR.skR(1).skCode) <> "" Then
             SkCNT = cbR.skR(1).skCode
             If Trim(cbR.skR(2).skCode) <> "" Then SkCNT = SkCNT & "!" & cbR.skR(2).skCode
         End If

@@ -46,9 +46,9 @@ Module modCherbang
 	''' <summary>
 	''' ANSI profile calls used to read and write INI files.
 	''' </summary>
-	Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Long
-	Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Long, ByVal lpFileName As String) As Long
-	Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Long, ByVal wMsg As Long, ByVal wParam As Long, ByVal lParam As Long) As Long
+	Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+	Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+	Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 	Public LoadingHwnd As Long
 	Public CurrentUserRecord As pelnodexVarSetup.clsVarSetup.userRecord
 
@@ -67,7 +67,7 @@ Module modCherbang
 
 		' Items, SelectedIndex and Text are reached late-bound on an Object, which Option Strict
 		' Off allows.
-		If Not TypeOf cmbObj Is System.Windows.Forms.ComboBox Or Not TypeOf cmbObj Is DevComponents.DotNetBar.Controls.ComboBoxEx Then
+		If Not TypeOf cmbObj Is System.Windows.Forms.ComboBox And Not TypeOf cmbObj Is DevComponents.DotNetBar.Controls.ComboBoxEx Then
 			kbSeek = False
 		Else
 			cmbObj.Items.Clear()

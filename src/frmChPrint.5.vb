@@ -135,9 +135,11 @@ Partial Public Class frmChPrint
             ppd.PrintPreviewControl.Zoom = 1
             ppd.Document = pDoc
             ppd.ShowDialog()
+            ppd.Dispose()
         Else
             pDoc.Print()
         End If
+        pDoc.Dispose()
 
 
         ' The log is written after the preview dialog closes, whether or not the user printed from

@@ -193,7 +193,7 @@ AAA:
             If CurrentRecord.nPages = 1 Then
                 nowX = 1
 
-                For k = 1 To UBound(.jojeR)
+                For k = 1 To If(.jojeR Is Nothing, 0, UBound(.jojeR))
                     If k > 9 Then Exit For
 
                     If Not .jojeR Is Nothing Then

@@ -103,7 +103,7 @@ Public Class frmSelfChart
                             ' Packed layout read back by ChartEditLoad: code in 1-2, font in 3-4,
                             ' bold at 5, protect at 6. Code "7", font "9", bold "1", protect "3"
                             ' gives "7 9 13".
-                            .Cells(CprtRecord.Top - 1, CprtRecord.Left - 1).Value = LSet(CprtRecord.Code, 2) & LSet(CprtRecord.Font, 2) & CprtRecord.Bold & CprtRecord.protect             '보존기간       3-2021
+                            .Cells(CprtRecord.Top - 1, CprtRecord.Left - 1).Value = LSet(CprtRecord.Code, 2) & LSet(CprtRecord.Font, 2) & LSet(CprtRecord.Bold, 1) & CprtRecord.protect             '보존기간       3-2021
                             .Cells(CprtRecord.Top - 1, CprtRecord.Left - 1).Tag = CprtRecord
                         End If
                     End If

@@ -32,9 +32,9 @@ Public Class frmSelfChartKPoint
         Dim MaxCode As Integer = 1
         Dim Query As String
         Dim dt As DataTable
-        ' MAX on the text codes is lexical, which matches numeric order only while every code is
-        ' two-digit and zero-padded. An empty table yields '' and so code 1.
-        Query = " SELECT IFNULL(MAX(kpoint_code),'') FROM kpoint "
+        ' MAX is taken over the codes as numbers, so "100" comes after "99". An empty table
+        ' yields '' and so code 1.
+        Query = " SELECT IFNULL(MAX(CAST(kpoint_code AS UNSIGNED)),'') FROM kpoint "
         dt = pelnodexModCommon.modCommon.My_SELECT(pelnodexModCommon.modCommon.myCon, Query, pelnodexModCommon.modCommon.WSREC.DBDir)
         If dt.Rows.Count > 0 Then
             If Trim(dt.Rows(0)(0) & "") = "" Then

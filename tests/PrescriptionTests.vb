@@ -218,6 +218,10 @@ Public Class PrescriptionTests
         Assert.Contains("이의사", first) : Assert.Contains("타이레놀정500mg", first) : Assert.DoesNotContain("레보프라정", first)
         Assert.Contains("박의사", second) : Assert.Contains("레보프라정", second) : Assert.DoesNotContain("타이레놀정500mg", second)
         Assert.Equal("11111", Marks())
+        ' kbSeek fills a plain combo box as it does the dialog's
+        Dim combo As New ComboBox
+        Assert.True(kbSeek(combo))
+        Assert.Equal({"1", "2"}, combo.Items.Cast(Of String)())
     End Sub
 
     <Fact>
