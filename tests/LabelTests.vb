@@ -12,6 +12,8 @@ Public Class LabelTests
     Public Sub New()
         Exec("cs2002", "REPLACE INTO wj (wj_chart, wj_suname, wj_sex, wj_birthday) VALUES (@p0, '홍길동', 'M', '19800515')", Chart)
         modCommon.WSREC.DisplayBarcodeTime = False
+        ' the bands print the chart number as text unless a test sets the barcode (00/217, which the README's sample sets)
+        Exec("cs2002", "DELETE FROM serversetup WHERE ss_gubun = '00' AND ss_code = '217'")
     End Sub
 
     ''' <summary>A fixed-width row: code 1-8, name 9-208, amount 209-216, count 217-219, the rest from 220.</summary>
