@@ -123,8 +123,7 @@ Partial Public Class ToosukRecord
         _sprintController.AddValue ("Wtgain(kg)", If (tr.WtGain = 0, "", tr.WtGain))
         _sprintController.AddValue ("Dr.Record", tr.Record)
 
-        Dim str = ConvartString (ymd, chart, saup, weibgu, yuhyung, jinchal)
-        _sprintController.AddValue ("경과기록", str)
+        _sprintController.AddValue ("경과기록", ConvartString (ymd, chart, saup, weibgu, yuhyung, jinchal))
         _sprintController.AddValue ("병원이름", modCommon.WSREC.HosName)
         _sprintController.AddValue ("작성일시", Format (Date.Now, "yyyy-MM-dd HH:mm"))
 
@@ -156,13 +155,13 @@ Partial Public Class ToosukRecord
 
         ' The chart is placed after SettingKicho has removed blank rows, so the rectangle built
         ' from the named cells and row heights reflects the final layout.
-        SettingKihoCharts (tbList, thList)
+        SettingKichoCharts (tbList, thList)
         _sprintController.editor.Commit ()
     End Sub
 
-    Private Sub SettingKihoCharts (tbList As List (Of Tsbase), thList As List (Of Tshead))
+    Private Sub SettingKichoCharts (tbList As List (Of Tsbase), thList As List (Of Tshead))
 
-        Dim slist As New FarPoint.Win.Spread.Chart.SpreadChart With {
+        Dim spreadChart As New FarPoint.Win.Spread.Chart.SpreadChart With {
             .Size = New Size (400, 300)
         }
 
@@ -207,10 +206,10 @@ Partial Public Class ToosukRecord
             Next
         Next
 
-        slist.Model.PlotAreas.Add (areaY)
-        slist.Model.LegendAreas.Add (lgArea)
-        slist.Rectangle = CreateChartRectangle (spr, slist, "기초차트_S", "기초차트_E")
-        Me.Sv.Charts.Add (slist)
+        spreadChart.Model.PlotAreas.Add (areaY)
+        spreadChart.Model.LegendAreas.Add (lgArea)
+        spreadChart.Rectangle = CreateChartRectangle (spr, spreadChart, "기초차트_S", "기초차트_E")
+        Me.Sv.Charts.Add (spreadChart)
     End Sub
 
     Private Sub AddDataToSeries (series As FarPoint.Win.Chart.LineSeries, value As Object, timeLabel As String)
@@ -385,7 +384,7 @@ Partial Public Class ToosukRecord
         SetPirntData (gd, tb)
     End Sub
 
-    Private Sub TooseukRecord_Load (sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ToosukRecord_Load (sender As Object, e As EventArgs) Handles Me.Load
         _isLoaded = True
     End Sub
 
@@ -395,7 +394,7 @@ Partial Public Class ToosukRecord
 
     Public Function ConvartString (Ymd As String, chart As String, saup As String, weibgu As String, yuhyung As String, jinchal As String) As String
 
-        Dim str As New List (Of String)
+        Dim notes As New List (Of String)
         Dim query As String = "
 SELECT prog_ymd, prog_time, prog_progress, prog_yuhyung, prog_weibgu, prog_jinchal FROM progressnote
 WHERE prog_gubun = 'T' 
@@ -443,11 +442,11 @@ AND prog_dc <> '1' "
             ' Each note gets a header line with date, time, visit type, insurance and clinic,
             ' followed by the note text on the next line.
             Dim prStr As String = $"▣ {Format (Val (pr.Ymd), "0000년00월00일")} {Format (Val (pr.Time), "00시00분00초")} ☞『{weibguName},{srYu}』『{pr.Jinchal} {modCommon.doctorNameSeek (pr.Jinchal, pr.Ymd)}』 ▣" & vbNewLine & pr.Progress
-            str.Add (prStr)
+            notes.Add (prStr)
         Next
 
         ' When there are no matching notes, the result is an empty string.
-        Return String.Join (vbNewLine, str)
+        Return String.Join (vbNewLine, notes)
     End Function
 
 End Class
