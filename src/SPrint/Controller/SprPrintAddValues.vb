@@ -60,7 +60,7 @@ Namespace SPrint.Controller
             ctr.AddValue("Chart", $"{op.Chart}-{op.Yuhyung}")
             ' CInt needs a numeric ward code. The mask splits it into 3 and 4 digits, so 1234567
             ' prints as 123/4567 and 5 prints as 000/0005.
-            ctr.AddValue("Wardno", $"{Format(CInt(op.Bscode), "000/0000")}")
+            ctr.AddValue("Wardno", Format(CInt(op.Bscode), "000/0000"))
             ctr.AddValue("Name", op.Suname)
             ctr.AddValue("Age", op.Age)
             ctr.AddValue("Sex", op.Sex)
@@ -78,7 +78,7 @@ Namespace SPrint.Controller
 
             ctr.AddValue("병원이름", WSREC.HosName)
             ' The page token is emitted as literal text, not as a computed number.
-            ctr.AddValue("Page", $"# Page : {"[#Page]"}")
+            ctr.AddValue("Page", "# Page : [#Page]")
 
             ctr.editor.Commit()
         End Sub
