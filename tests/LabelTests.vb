@@ -3,7 +3,7 @@ Imports System.Text
 Imports pelnodexModCommon
 
 ''' <summary>
-''' TSC labels of clsBarcode (issue 11): what each call family sends to the TSC stand-in, and the rules they rest on:
+''' TSC labels of clsBarcode: what each call family sends to the TSC stand-in, and the rules they rest on:
 ''' rows per page and page count, copies at least 1, the fixed-width record's fields, the dose-time choice.
 ''' </summary>
 Public Class LabelTests
@@ -143,7 +143,7 @@ Public Class LabelTests
         Assert.Equal({"SIZE 60 mm, 40 mm", "SIZE 50 mm, 25 mm"}, safe.Where(Function(l) l.StartsWith("SIZE")))
     End Sub
 
-    ' ---- Bixolon labels and name bands (issue 12) ----
+    ' ---- Bixolon labels and name bands ----
 
     <Fact>
     Public Sub BixolonLabelPagesItsRowsInTrueFont()
