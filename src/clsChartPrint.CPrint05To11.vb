@@ -37,7 +37,7 @@ Partial Public Class clsChartPrint
         ' out against this setting.
         g.Set_Position(e, 53, 74)
 
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB(_patient.vFirstYmd, 9, 11, 15, 30, "L", 0, 0, , , , 0.45)
         g.myCelText_ForVB(_chartRecord.Chart, 9, 11, 8, 25, "L", 0, 0, , , , 0.45)
         g.myCelText_ForVB(_chartRecord.Yuhyung & "(" & Trim(_patient.vYuhyungMyung) & ")", 9, 11, 30, 40, "L", 0, 0, , , , 0.45)
@@ -45,7 +45,7 @@ Partial Public Class clsChartPrint
         g.myCelText_ForVB(_chartRecord.Suname, 12, 13, 9, 20, "L", 0, 0, , , , 0.45)
         g.myCelText_ForVB(_patient.vJumin, 14, 15, 9, 20, "L", 0, 0, , , , 0.45)
 
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB(_patient.vJuso, 16, 17, 9, 30, "L", 0, 0, , , , 0.45)
         g.myCelText_ForVB(_patient.vTime, 18, 19, 9, 20, "L", 0, 0, , , , 0.45)
 
@@ -61,7 +61,7 @@ Partial Public Class clsChartPrint
 
 
 
-        g.Font("바탕", 12, 1)
+        g.Font("바탕", 12, FontStyle.Bold)
         ' Only the first character is checked. Any other value leaves both boxes unmarked.
         If Left(_patient.vSex, 1) = "남" Then
             g.myCelText_ForVB("O", 14, 15, 25, 28, "C", 0, 0, , , , 0.45)
@@ -69,7 +69,7 @@ Partial Public Class clsChartPrint
             g.myCelText_ForVB("O", 14, 15, 26, 30, "C", 0, 0, , , , 0.45)
         End If
 
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         ' This writes back into the shared record, so any later sheet printed from the same
         ' _patient also gets the age without "세". For example, "45세" becomes "45".
         _patient.vNai = Replace(_patient.vNai, "세", "")
@@ -94,7 +94,7 @@ Partial Public Class clsChartPrint
 
         g.Set_Position(e, 53, 74)
 
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB(_chartRecord.Chart & " - " & _chartRecord.Yuhyung & " (" & Trim(_patient.vYuhyungMyung) & ")", 9, 10, 6, 35, "L", 0, 0, , , , 0.45)
         ' Characters 1-4, 7-8 and 11-12 of vFirstYmd go into three separate boxes. Left and Mid
         ' return "" past the end of a short string, so a shorter value leaves boxes blank instead
@@ -104,7 +104,7 @@ Partial Public Class clsChartPrint
         g.myCelText_ForVB(Mid(_patient.vFirstYmd, 11, 2), 9, 10, 45, 50, "L", 0, 0, , , , 0.45)
 
         g.myCelText_ForVB(_chartRecord.Suname, 11, 12, 9, 20, "L", 0, 0, , , , 0.45)
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
 
         g.myCelText_ForVB(_patient.vSaupkiho, 13, 14, 9, 18, "L", 0, 0, , , , 0.45)
         g.myCelText_ForVB(_patient.vPiboName, 15, 16, 9, 18, "L", 0, 0, , , , 0.45)
@@ -134,25 +134,25 @@ Partial Public Class clsChartPrint
 
 
 
-        g.Font("바탕", 22, 1)
+        g.Font("바탕", 22, FontStyle.Bold)
         g.myCelText_ForVB("의  무  기  록  지 (외래)", 2, 3, 2, 52, "C", , , , , , 0.45)
 
         ' myDrawBox takes the column first and the row second, which is the reverse of
         ' myCelText_ForVB (rows first). When the first and third values are equal it draws a
         ' vertical rule, and when the second and fourth are equal it draws a horizontal one.
         g.myDrawBox(2, 5.5, 51, 68)
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB("등록번호", 6, 7.5, 2, 8, "L", , , , , , 0.45)
 
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB(_chartRecord.Chart & " - " & _chartRecord.Yuhyung, 6, 7.5, 7, 20, "L", , , , , , 0.45)
 
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB("성 명", 6, 7.5, 19, 24, "C", , , , , , 0.45)
 
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB(_patient.vSuname, 6, 7.5, 24, 35, "L", , , , , , 0.45)
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB("과       명", 6, 7.5, 35.5, 45, "L", , , , , , 0.45)
 
         g.myCelText_ForVB(_chartRecord.Kwamok, 6, 7.5, 41, 50, "L", , , , , , 0.45)
@@ -210,10 +210,10 @@ Partial Public Class clsChartPrint
         g.myDrawBox(35, 14.5, 35, 22.5)
         g.myDrawBox(41, 14.5, 41, 22.5)
 
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB("병  력  및  임  상  소  견", 22.5, 24, 1, 51, "C", , , , , , 0.45)
         g.myDrawBox(2, 24, 51, 24)
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB("진 단 명:", 24.5, 25.5, 2, 20, "L", , , , , , 0.45)
 
 
@@ -272,7 +272,7 @@ Partial Public Class clsChartPrint
         Dim g As New pelnodexDrawPrint.clsDrawPrint
         g.Set_Position(e, 53, 74)
 
-        g.Font("바탕", 14, 1)
+        g.Font("바탕", 14, FontStyle.Bold)
 
 
         ' Only insurance type "05" adds vBoho in parentheses after the chart number.
@@ -282,7 +282,7 @@ Partial Public Class clsChartPrint
             g.myCelText_ForVB(_chartRecord.Chart & "-" & _chartRecord.Yuhyung, 3, 4, 6, 20, "L", , , , , , 0.45)
         End If
 
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB(Trim(_patient.vSaupkiho), 57, 58, 16, 30, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vSaupkihoMyung, 57, 58, 26, 42, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vFirstYmd, 57, 58, 40, 50, "L", , , , , , 0.45)
@@ -291,10 +291,10 @@ Partial Public Class clsChartPrint
         g.myCelText_ForVB(_patient.vJungNo, 59, 60, 26, 42, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vJumin, 59, 60, 40, 50, "L", , , , , , 0.45)
 
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB(_patient.vSuname, 61, 62, 9, 22, "L", , , , , , 0.45)
 
-        g.Font("바탕", 11, 0)
+        g.Font("바탕", 11, FontStyle.Regular)
         g.myCelText_ForVB(_patient.vSex, 61, 62, 26, 35, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vNai, 61, 62, 33, 40, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vPiboJumin, 61, 62, 40, 50, "L", , , , , , 0.45)
@@ -312,7 +312,7 @@ Partial Public Class clsChartPrint
         ' The time is taken once per page, when printing starts, and not from the visit record.
         Dim VnowTime1 As String = Format(Date.Now, "HH:mm")
         g.Set_Position(e, 53, 74)
-        g.Font("바탕", 13, 1)
+        g.Font("바탕", 13, FontStyle.Bold)
         g.myCelText_ForVB(VnowTime1, 7, 8, 26, 32, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vFirstYmd, 7, 8, 35, 52, "L", , , , , , 0.45)
 
@@ -323,7 +323,7 @@ Partial Public Class clsChartPrint
             g.myCelText_ForVB(_chartRecord.Chart & "-" & _chartRecord.Yuhyung & "(" & Trim(_patient.vYuhyungMyung) & ")", 7, 8, 10, 50, "L", , , , , , 0.45)
         End If
         g.myCelText_ForVB(_chartRecord.Suname, 9, 10, 11, 22, "L", , , , , , 0.45)
-        g.Font("바탕", 11, 1)
+        g.Font("바탕", 11, FontStyle.Bold)
         g.myCelText_ForVB(_chartRecord.Piboname, 9, 10, 35, 52, "L", , , , , , 0.45)
         g.myCelText_ForVB(_patient.vJumin, 11, 12, 11, 22, "L", , , , , , 0.45)
 
