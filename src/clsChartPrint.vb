@@ -192,138 +192,138 @@ Partial Public Class clsChartPrint
     ''' units.
     ''' </summary>
     Private Sub CPrint02(Sender As Object, e As Printing.PrintPageEventArgs)   '건강보험
-        Dim obj As New pelnodexDrawPrint.clsDrawPrint
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
         Dim strTime As String
         strTime = Format(Now, "HH:mm")
-        obj.Set_Position(e, 53, 74, 0.0!, 0!)
-        obj.myDrawBox(2.0!, 5.0!, 52, 67.5)
-        obj.Font("바탕", 22, FontStyle.Underline + FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB("진   료   기   록   부", 5.7!, 7.7!, 2.0!, 52, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 22, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.Set_Position(e, 53, 74, 0.0!, 0!)
+        g.myDrawBox(2.0!, 5.0!, 52, 67.5)
+        g.Font("바탕", 22, FontStyle.Underline + FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB("진   료   기   록   부", 5.7!, 7.7!, 2.0!, 52, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 22, FontStyle.Bold, GraphicsUnit.Point, 1, False)
         ' This is a text comparison of the department code. Codes at or above "80" add "(한 방)" on
         ' the right of the title line.
         If _patient.vKwamok >= "80" Then '강장협
-            obj.myCelText_ForVB("(한 방)", 5.7!, 7.7!, 2.0!, 52, "R", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("(한 방)", 5.7!, 7.7!, 2.0!, 52, "R", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
-        obj.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB("등록번호:", 11, 12.0!, 1.0!, 9.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB("등록번호:", 11, 12.0!, 1.0!, 9.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
 
-        obj.myCelText_ForVB(_chartRecord.Chart + " - " + _chartRecord.Yuhyung, 11, 12.0!, 7.0!, 20.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB(_chartRecord.Chart + " - " + _chartRecord.Yuhyung, 11, 12.0!, 7.0!, 20.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
 
-        obj.myCelText_ForVB("X - NO :", 11, 12.0!, 17.0!, 24.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("X - NO :", 11, 12.0!, 17.0!, 24.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         ' vTime holds the X-ray number here.
-        obj.myCelText_ForVB(_patient.vTime, 11, 12.0!, 22.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("초 진 일 :", 11, 12.0!, 28.0!, 34.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vFirstYmd, 11, 12.0!, 34.0!, 44.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("시간(", 11, 12.0!, 43.0!, 48.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vTime, 11, 12.0!, 22.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("초 진 일 :", 11, 12.0!, 28.0!, 34.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vFirstYmd, 11, 12.0!, 34.0!, 44.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("시간(", 11, 12.0!, 43.0!, 48.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         ' strTime is the clock time at the moment the page is drawn.
-        obj.myCelText_ForVB(strTime, 11, 12.0!, 46.0!, 49.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(")", 11, 12.0!, 49.0!, 51.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myDrawBox(2, 12.5, 52, 12.5)
-        obj.myDrawBox(30, 12.5, 30, 14.5)
-        obj.myDrawBox(7, 12.5, 7, 22.5)
-        obj.myDrawBox(16, 12.5, 16, 20.5)
-        obj.myCelText_ForVB("수진자명", 13, 14.0!, 2.0!, 8.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB(_chartRecord.Suname, 13, 14.0!, 7.0!, 20.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB("사업기호", 15.0!, 16.0!, 2.0!, 8.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vSaupkiho, 15.0!, 16.0!, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("피보성명", 17.0!, 18.0!, 2.0!, 8.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vPiboName, 17.0!, 18.0!, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("관     계", 19.0!, 20.0!, 2.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vGwangae, 19.0!, 20.0!, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("주     소", 21.0!, 22.0!, 2.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vJuso, 21.0!, 22.0!, 7.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(strTime, 11, 12.0!, 46.0!, 49.0!, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(")", 11, 12.0!, 49.0!, 51.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myDrawBox(2, 12.5, 52, 12.5)
+        g.myDrawBox(30, 12.5, 30, 14.5)
+        g.myDrawBox(7, 12.5, 7, 22.5)
+        g.myDrawBox(16, 12.5, 16, 20.5)
+        g.myCelText_ForVB("수진자명", 13, 14.0!, 2.0!, 8.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB(_chartRecord.Suname, 13, 14.0!, 7.0!, 20.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB("사업기호", 15.0!, 16.0!, 2.0!, 8.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vSaupkiho, 15.0!, 16.0!, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("피보성명", 17.0!, 18.0!, 2.0!, 8.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vPiboName, 17.0!, 18.0!, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("관     계", 19.0!, 20.0!, 2.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vGwangae, 19.0!, 20.0!, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("주     소", 21.0!, 22.0!, 2.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vJuso, 21.0!, 22.0!, 7.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
 
-        obj.myDrawBox(22, 12.5, 22, 20.5)
-        obj.myCelText_ForVB("성별/연령", 13, 14.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vNai + "/" + _patient.vSex, 13, 14.0!, 22.0!, 27.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("명      칭", 15.0!, 16.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vSaupkihoMyung, 15.0!, 16.0!, 22.0!, 36.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("피보주민", 17.0!, 18.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vPiboJumin, 17.0!, 18.0!, 22.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("전화번호", 19.0!, 20.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myDrawBox(22, 12.5, 22, 20.5)
+        g.myCelText_ForVB("성별/연령", 13, 14.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vNai + "/" + _patient.vSex, 13, 14.0!, 22.0!, 27.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("명      칭", 15.0!, 16.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vSaupkihoMyung, 15.0!, 16.0!, 22.0!, 36.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("피보주민", 17.0!, 18.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vPiboJumin, 17.0!, 18.0!, 22.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("전화번호", 19.0!, 20.0!, 16.0!, 22.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         ' The phone cell is split into two half-height lines: mobile on the upper line, landline
         ' on the lower.
-        obj.myCelText_ForVB(_patient.vHptel, 18.5!, 19.5!, 22.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vTel, 19.5!, 20.5!, 22.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vHptel, 18.5!, 19.5!, 22.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vTel, 19.5!, 20.5!, 22.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         ''카테코리 등록번호
-        obj.myDrawBox(27, 12.5, 27, 14.5)
-        obj.myCelText_ForVB(Trim(_patient.vYuhyungMyung), 13, 14.0!, 27.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myDrawBox(27, 12.5, 27, 14.5)
+        g.myCelText_ForVB(Trim(_patient.vYuhyungMyung), 13, 14.0!, 27.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         If Trim(_patient.vBoho) <> "" Then
-            obj.myCelText_ForVB(_patient.vBoho, 13, 14.0!, 30.0!, 37.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(_patient.vBoho, 13, 14.0!, 30.0!, 37.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
-        obj.myDrawBox(35, 12.5, 35, 14.5)
-        obj.myDrawBox(35, 12.5, 35, 22.5)
-        obj.myDrawBox(40, 12.5, 40, 22.5)
-        obj.myCelText_ForVB("주민번호", 13, 14.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vJumin, 13, 14.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("증 번 호", 15.0!, 16.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vJungNo, 15.0!, 16.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myDrawBox(35, 12.5, 35, 14.5)
+        g.myDrawBox(35, 12.5, 35, 22.5)
+        g.myDrawBox(40, 12.5, 40, 22.5)
+        g.myCelText_ForVB("주민번호", 13, 14.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vJumin, 13, 14.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("증 번 호", 15.0!, 16.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vJungNo, 15.0!, 16.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         ' Type "08" relabels the last three rows. These are text comparisons, so type codes must
         ' stay two digits.
         If _chartRecord.Yuhyung = "08" Then
-            obj.myCelText_ForVB("성립기호", 17.0!, 18.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("성립기호", 17.0!, 18.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         Else
-            obj.myCelText_ForVB("가해자명", 17.0!, 18.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("가해자명", 17.0!, 18.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
         ' Accident details print only for type codes "07" and above. Lower types get labels with
         ' empty values.
         If _chartRecord.Yuhyung >= "07" Then
-            obj.myCelText_ForVB(_patient.vGahaeName, 17.0!, 18.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(_patient.vGahaeName, 17.0!, 18.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
         If _chartRecord.Yuhyung = "08" Then
-            obj.myCelText_ForVB("발생일자", 19.0!, 20.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("발생일자", 19.0!, 20.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         Else
-            obj.myCelText_ForVB("사고일자", 19.0!, 20.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("사고일자", 19.0!, 20.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
         If _chartRecord.Yuhyung >= "07" Then
-            obj.myCelText_ForVB(_patient.vSagoYmd, 19.0!, 20.0!, 40.0!, 53.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(_patient.vSagoYmd, 19.0!, 20.0!, 40.0!, 53.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
         If _chartRecord.Yuhyung = "08" Then
-            obj.myCelText_ForVB("업체명칭", 21.0!, 22.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("업체명칭", 21.0!, 22.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         Else
-            obj.myCelText_ForVB("차량번호", 21.0!, 22.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB("차량번호", 21.0!, 22.0!, 35.0!, 41.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
         If _chartRecord.Yuhyung >= "07" Then
-            obj.myCelText_ForVB(_patient.vCarNum, 21.0!, 22.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(_patient.vCarNum, 21.0!, 22.0!, 40.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
 
-        obj.myDrawBox(2, 14.5, 52, 14.5)
-        obj.myDrawBox(2, 16.5, 52, 16.5)
-        obj.myDrawBox(2, 18.5, 52, 18.5)
-        obj.myDrawBox(2, 20.5, 52, 20.5)
-        obj.myDrawBox(2, 22.5, 52, 22.5)
-        obj.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB(" Diagnosis ", 23.0!, 24.0!, 2.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB("1.", 23.0!, 24.0!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("6.", 23.0!, 24.0!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("2.", 24.5!, 25.5!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("7.", 24.5!, 25.5!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("3.", 26.0!, 27.0!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("8.", 26.0!, 27.0!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("4.", 27.5!, 28.5!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("9.", 27.5!, 28.5!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("5.", 29.0!, 30.0!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("10.", 29.0!, 30.0!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myDrawBox(2, 31, 52, 31)
-        obj.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB("C.C", 31.5!, 32.5!, 3.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 12, FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB("BP", 31.5!, 32.5!, 15.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("BT", 31.5!, 32.5!, 25.0!, 28.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("PR", 31.5!, 32.5!, 35.0!, 38.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB("RP", 31.5!, 32.5!, 45.0!, 48.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myDrawBox(2, 14.5, 52, 14.5)
+        g.myDrawBox(2, 16.5, 52, 16.5)
+        g.myDrawBox(2, 18.5, 52, 18.5)
+        g.myDrawBox(2, 20.5, 52, 20.5)
+        g.myDrawBox(2, 22.5, 52, 22.5)
+        g.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB(" Diagnosis ", 23.0!, 24.0!, 2.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 11, FontStyle.Regular, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB("1.", 23.0!, 24.0!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("6.", 23.0!, 24.0!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("2.", 24.5!, 25.5!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("7.", 24.5!, 25.5!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("3.", 26.0!, 27.0!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("8.", 26.0!, 27.0!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("4.", 27.5!, 28.5!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("9.", 27.5!, 28.5!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("5.", 29.0!, 30.0!, 13.0!, 30.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("10.", 29.0!, 30.0!, 33.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myDrawBox(2, 31, 52, 31)
+        g.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB("C.C", 31.5!, 32.5!, 3.0!, 9.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 12, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB("BP", 31.5!, 32.5!, 15.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("BT", 31.5!, 32.5!, 25.0!, 28.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("PR", 31.5!, 32.5!, 35.0!, 38.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB("RP", 31.5!, 32.5!, 45.0!, 48.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         '상호
-        obj.Font("바탕", 18, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.Font("바탕", 18, FontStyle.Bold, GraphicsUnit.Point, 1, False)
 
         ' The doctor's vSaup selects the WKSREC entry. A blank vSaup, as when no active doctor was
         ' found, gives index 0.
-        obj.myCelText_ForVB(WKSREC(CInt(Val(_patient.vSaup))).SangHo, 68!, 70!, 2, 52, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(WKSREC(CInt(Val(_patient.vSaup))).SangHo, 68!, 70!, 2, 52, "C", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         Dim fn1 = System.Windows.Forms.Application.StartupPath & "\chartdata\기본차트.bmp"
         ' The body drawing is optional. Without the file, that area is left blank.
         If System.IO.File.Exists(fn1) = True Then
@@ -331,7 +331,7 @@ Partial Public Class clsChartPrint
             ' The bitmap holds the file open until disposed, so Using releases it right after
             ' drawing.
             Using newImage As System.Drawing.Image = New Bitmap(fn1)
-                obj.myDrawPic(newImage, 32, 37, 52, 64, 0.0!, 0.0!, 0.0!, 0.0!)
+                g.myDrawPic(newImage, 32, 37, 52, 64, 0.0!, 0.0!, 0.0!, 0.0!)
             End Using
         End If
     End Sub
@@ -341,31 +341,31 @@ Partial Public Class clsChartPrint
     ''' vertically to fit the paper.
     ''' </summary>
     Private Sub CPrint03(Sender As Object, e As Printing.PrintPageEventArgs)   '건강보험
-        Dim obj As New pelnodexDrawPrint.clsDrawPrint
-        obj.Set_Position(e, 53, 74, 0.0!, 0.0!)
-        obj.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB(_chartRecord.Chart + " - " + _chartRecord.Yuhyung + " (" + Trim(_patient.vYuhyungMyung) + ")", _patient.yPit + 11, _patient.yPit + 12, 5.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        Dim g As New pelnodexDrawPrint.clsDrawPrint
+        g.Set_Position(e, 53, 74, 0.0!, 0.0!)
+        g.Font("바탕", 13, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB(_chartRecord.Chart + " - " + _chartRecord.Yuhyung + " (" + Trim(_patient.vYuhyungMyung) + ")", _patient.yPit + 11, _patient.yPit + 12, 5.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         ' Form layout "33" places the first-visit date 2 units further right.
         If _patient.idx = "33" Then
-            obj.myCelText_ForVB(_patient.vFirstYmd, _patient.yPit + 11, _patient.yPit + 12, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(_patient.vFirstYmd, _patient.yPit + 11, _patient.yPit + 12, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         Else
-            obj.myCelText_ForVB(_patient.vFirstYmd, _patient.yPit + 11, _patient.yPit + 12, 37.0!, 50.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(_patient.vFirstYmd, _patient.yPit + 11, _patient.yPit + 12, 37.0!, 50.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
-        obj.myCelText_ForVB(_chartRecord.Suname, _patient.yPit + 13, _patient.yPit + 14, 7.0!, 20.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.Font("바탕", 11, FontStyle.Bold, GraphicsUnit.Point, 1, False)
-        obj.myCelText_ForVB(_patient.vSaupkiho, _patient.yPit + 15, _patient.yPit + 16, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vPiboName, _patient.yPit + 17, _patient.yPit + 18, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vGwangae, _patient.yPit + 17, _patient.yPit + 18, 23.0!, 28.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_chartRecord.Suname, _patient.yPit + 13, _patient.yPit + 14, 7.0!, 20.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.Font("바탕", 11, FontStyle.Bold, GraphicsUnit.Point, 1, False)
+        g.myCelText_ForVB(_patient.vSaupkiho, _patient.yPit + 15, _patient.yPit + 16, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vPiboName, _patient.yPit + 17, _patient.yPit + 18, 7.0!, 18.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vGwangae, _patient.yPit + 17, _patient.yPit + 18, 23.0!, 28.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         If Trim(_patient.vBoho) <> "" Then
-            obj.myCelText_ForVB(Trim(_patient.vBoho), _patient.yPit + 17, _patient.yPit + 18, 31.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+            g.myCelText_ForVB(Trim(_patient.vBoho), _patient.yPit + 17, _patient.yPit + 18, 31.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
         End If
-        obj.myCelText_ForVB(_patient.vJuso, _patient.yPit + 19, _patient.yPit + 20, 7.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vNai + "/" + _patient.vSex, _patient.yPit + 13, _patient.yPit + 14, 23.0!, 28.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vSaupkihoMyung, _patient.yPit + 15, _patient.yPit + 16, 23.0!, 36.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vJumin, _patient.yPit + 13, _patient.yPit + 14, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vJungNo, _patient.yPit + 15, _patient.yPit + 16, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vPiboJumin, _patient.yPit + 17, _patient.yPit + 18, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
-        obj.myCelText_ForVB(_patient.vTel, _patient.yPit + 19, _patient.yPit + 20, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vJuso, _patient.yPit + 19, _patient.yPit + 20, 7.0!, 35.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vNai + "/" + _patient.vSex, _patient.yPit + 13, _patient.yPit + 14, 23.0!, 28.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vSaupkihoMyung, _patient.yPit + 15, _patient.yPit + 16, 23.0!, 36.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vJumin, _patient.yPit + 13, _patient.yPit + 14, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vJungNo, _patient.yPit + 15, _patient.yPit + 16, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vPiboJumin, _patient.yPit + 17, _patient.yPit + 18, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
+        g.myCelText_ForVB(_patient.vTel, _patient.yPit + 19, _patient.yPit + 20, 39.0!, 52.0!, "L", 0.0!, 0.0!, Nothing, -1, False, 0.45!)
 
     End Sub
 
