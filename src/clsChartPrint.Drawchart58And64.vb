@@ -160,8 +160,8 @@ Partial Public Class clsChartPrint
         ' Using disposes the bitmap once it is drawn.
         strFileName = Application.StartupPath & "\chartdata\기본56.bmp"
         If File.Exists(strFileName) Then
-            Using etWork As Image = New Bitmap(strFileName)
-                dPrt.myDrawPic(etWork, 35, 30, 50, 49)
+            Using picture As Image = New Bitmap(strFileName)
+                dPrt.myDrawPic(picture, 35, 30, 50, 49)
             End Using
         End If
     End Sub
@@ -309,8 +309,8 @@ Partial Public Class clsChartPrint
 
         strFileName = Application.StartupPath & "\chartdata\기본56.bmp"
         If File.Exists(strFileName) Then
-            Using etWork As Image = New Bitmap(strFileName)
-                dPrt.myDrawPic(etWork, 35, 30, 50, 49)
+            Using picture As Image = New Bitmap(strFileName)
+                dPrt.myDrawPic(picture, 35, 30, 50, 49)
             End Using
         End If
     End Sub
