@@ -370,7 +370,7 @@ Public Class clsSelfChart
                                                                     Dim dtmp As String = ""
                                                                     Dim wK As String() = Split(value, "-")
 
-                                                                    Dim pretect As New Func(Of String, String)(Function(tValue As String) As String
+                                                                    Dim protect As New Func(Of String, String)(Function(tValue As String) As String
                                                                                                                    Dim kDtmp As String = ""
                                                                                                                    For Each TK As Char In tValue
                                                                                                                        kDtmp = kDtmp + "*"
@@ -379,9 +379,9 @@ Public Class clsSelfChart
                                                                                                                End Function)
                                                                     Select Case wK.Length
                                                                         Case 2
-                                                                            dtmp = String.Format("{0}-{1}", pretect(wK(0)), wK(1))
+                                                                            dtmp = String.Format("{0}-{1}", protect(wK(0)), wK(1))
                                                                         Case 3
-                                                                            dtmp = String.Format("{0}-{1}-{2}", wK(0), pretect(wK(1)), wK(2))
+                                                                            dtmp = String.Format("{0}-{1}-{2}", wK(0), protect(wK(1)), wK(2))
                                                                         Case Else
                                                                             dtmp = wK(0)
                                                                             ' Without hyphens, the last four digits stay and the
