@@ -110,10 +110,10 @@ Public Class frmSelfChartKPoint
 
         ' 같은 코드가 있으면 해당 명칭으로 포커스 이동 및 수정가능
         txtCode.Text = strCode
-        Dim code As String = ""
-        frmSelfChart.KpointMyung(strCode, code)
+        Dim myung As String = ""
+        frmSelfChart.KpointMyung(strCode, myung)
 
-        txtMyung.Text = code
+        txtMyung.Text = myung
         txtMyung.Focus()
     End Sub
 
