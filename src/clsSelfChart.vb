@@ -413,10 +413,10 @@ Public Class clsSelfChart
             Dim wjR = PrintData.Item2
             ' Layout positions are 1-based and converted to 0-based here. Rows with cprt_top above
             ' 73 are never printed.
-            Dim l As Integer = (Prtrecord.Top - 1)
-            Dim k As Integer = (Prtrecord.Left - 1)
+            Dim row As Integer = (Prtrecord.Top - 1)
+            Dim col As Integer = (Prtrecord.Left - 1)
 
-            If l <= 72 Then
+            If row <= 72 Then
                 DrawPrC.Font("굴림", CSng(Val(Prtrecord.Font)), IIf(Prtrecord.Bold = "1", FontStyle.Bold, FontStyle.Regular))
                 Dim printText As String = ""
                 ' Codes not listed here print nothing for that layout row.
@@ -540,8 +540,8 @@ Public Class clsSelfChart
                         If Not (wjR.Marry = "0" Or wjR.Marry = "") Then mSnP = 2
                     End If
 
-                    ' Passing l + 1 restores the original 1-based top row for drawing.
-                    DrawPrC.myText_ForVB(printText, l + 1, l + 2, k + mSnP, 74 - 21, "L")
+                    ' Passing row + 1 restores the original 1-based top row for drawing.
+                    DrawPrC.myText_ForVB(printText, row + 1, row + 2, col + mSnP, 74 - 21, "L")
                 End If
             End If
         Next
