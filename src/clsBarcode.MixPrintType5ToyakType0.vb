@@ -205,7 +205,7 @@ Partial Public Class clsBarcode
                 mdML = Trim(Mid(codeRecord(i), 217, 3))
                 mdCount = Trim(Mid(codeRecord(i), 220, 6))
                 mdSom = Trim(Mid(codeRecord(i), 226))
-                windowsfont(2, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", Left(mdCode, 8))
+                windowsfont(2, nowrec, 18, 0, 2, 0, "돋움", Left(mdCode, 8))
                 If pMethodsub = "Y" Then
                     ' With Option Strict Off, the string fields are coerced to numbers. The mdML >
                     ' 0 check avoids dividing by zero, and 500 / 100 prints as "5.00".
@@ -213,12 +213,12 @@ Partial Public Class clsBarcode
                     If mdML > 0 Then
                         wkSom = mdCode2 / mdML
                     End If
-                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", Format(Val(wkSom), "###,##0.00"))
-                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCount)
-                    windowsfont(295, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdSom)
+                    windowsfont(160, nowrec, 18, 0, 2, 0, "돋움", Format(Val(wkSom), "###,##0.00"))
+                    windowsfont(233, nowrec, 18, 0, 2, 0, "돋움", mdCount)
+                    windowsfont(295, nowrec, 18, 0, 2, 0, "돋움", mdSom)
                 Else
-                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCode2 & "/" & mdML)
-                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCount)
+                    windowsfont(160, nowrec, 18, 0, 2, 0, "돋움", mdCode2 & "/" & mdML)
+                    windowsfont(233, nowrec, 18, 0, 2, 0, "돋움", mdCount)
                 End If
 
                 nowrec = nowrec + 21

@@ -402,9 +402,9 @@ ErrorHandler:
                 vQty = Trim(Mid(codeRecord(RecIndex), 220, 10))
 
                 ' Names are cut to 12 characters here, against 8 on the Toyak labels.
-                Call windowsfont(2, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", Microsoft.VisualBasic.Left(vName, 12))
-                Call windowsfont(250, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", vOrde & "/" & vUnit)
-                Call windowsfont(340, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", vQty)
+                Call windowsfont(2, mycntProcess, 18, 0, 2, 0, "돋움", Microsoft.VisualBasic.Left(vName, 12))
+                Call windowsfont(250, mycntProcess, 18, 0, 2, 0, "돋움", vOrde & "/" & vUnit)
+                Call windowsfont(340, mycntProcess, 18, 0, 2, 0, "돋움", vQty)
 
                 mycntProcess = mycntProcess + 21
 
