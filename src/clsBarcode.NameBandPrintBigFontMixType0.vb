@@ -288,7 +288,6 @@ Partial Public Class clsBarcode
             Call TscOpenPort(pPrinter)
 
             Dim XZero As Integer
-            Dim tString As String
             Dim rTop As Integer
 
             XZero = 1
@@ -405,8 +404,7 @@ Partial Public Class clsBarcode
             End Select
 
 
-            tString = "1"
-            Call printlabel(tString, pMaesu)
+            Call printlabel("1", pMaesu)
 
             Call closeport()
         Next

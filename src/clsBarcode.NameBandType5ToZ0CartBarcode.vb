@@ -383,8 +383,7 @@ L0:
     ''' </summary>
     Private Shared ReadOnly Property DefaultPrtName As String
         Get
-            Dim list As New PrinterSettings
-            Return list.PrinterName
+            Return New PrinterSettings().PrinterName
         End Get
     End Property
 
@@ -493,34 +492,16 @@ L0:
             For Each item In objList
 
                 If item.barCode Then
-                    Dim x As String = CStr(item.xValue)
-                    Dim y As String = CStr(item.yValue)
-                    Dim w As String = "128"
-                    Dim h As String = "63"
-                    Dim type As String = "2"
-                    Dim loc As String = "0"
-                    Dim width2 As String = "2"
-                    Dim height2 As String = "5"
                     ' The barcode always encodes the chart number, whatever the item's text.
-                    Call barcode(x, y, w, h, type, loc, width2, height2, chart)
+                    Call barcode(CStr(item.xValue), CStr(item.yValue), "128", "63", "2", "0", "2", "5", chart)
                 Else
-                    Dim txt As String = print.GetText(item.text)
-                    Dim x As Integer = item.xValue
-                    Dim y As Integer = item.yValue
-                    Dim fontSize As Integer = item.fontSize
-                    Dim bt As Integer = 0
-                    Dim fontType As Integer = 2
-                    Dim bt2 As Integer = 0
-                    Dim font = "돋움"
-                    Call windowsfont(x, y, fontSize, bt, fontType, bt2, font, txt)
+                    Call windowsfont(item.xValue, item.yValue, item.fontSize, 0, 2, 0, "돋움", print.GetText(item.text))
 
                 End If
 
             Next
 
-            Dim q2 As String = "1"
-            Dim q3 As String = "1"
-            Call printlabel(q2, q3)
+            Call printlabel("1", "1")
 
             Call closeport()
         Next

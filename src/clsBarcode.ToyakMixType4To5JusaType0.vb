@@ -334,19 +334,12 @@ ErrorHandler:
             ' job.
             TscOpenPort(pPrinter)
 
-            Dim am As Integer, v1 As String, v2 As String, v3 As String, v4 As String, v5 As String, v6 As String, v7 As String
-            v1 = Trim(pMethod)
+            Dim am As Integer
 
-            If v1 = "3" Then  ' 진단파트
-                v2 = "50" : v3 = "25" : v4 = "3" : v5 = "13" : v6 = "0" : v7 = "3" : v1 = "-2"
-                Call setup(v2, v3, v4, v5, v6, v7, v1)
+            If Trim(pMethod) = "3" Then  ' 진단파트
+                Call setup("50", "25", "3", "13", "0", "3", "-2")
             Else
-                ' Both branches pass the same TSCLIB setup arguments except the height: this
-                ' branch fills v7 to v1 in reverse so setup gets width 50, height 22, speed 3,
-                ' density 13, sensor 0, gap 3, offset -2, while the "3" branch differs only by
-                ' height 25.
-                v7 = "50" : v6 = "22" : v5 = "3" : v4 = "13" : v3 = "0" : v2 = "3" : v1 = "-2"
-                Call setup(v7, v6, v5, v4, v3, v2, v1)
+                Call setup("50", "22", "3", "13", "0", "3", "-2")
             End If
 
             Call ClearBuffer_tsc()
