@@ -356,8 +356,8 @@ ErrorHandle:
             ClearBuffer()
 
 
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
-            SetPaper(0, 1, compWidth, compHeight, 0, 0, 16)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
+            SetPaper(0, 1, compWidth, compHeight, GAP, 0, 16)
 
 
             PrintTrueFont(8, 0, "돋움", 7, 0, False, True, False, "일자:", False)

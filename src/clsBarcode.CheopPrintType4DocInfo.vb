@@ -15,8 +15,8 @@ Partial Public Class clsBarcode
             If ConnectPrinter(pPrinter) = False Then Return False
             StartLabel()
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
-            SetPaper(0, 1, pmmWid, pmmHei, 0, 0, 16)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
+            SetPaper(0, 1, pmmWid, pmmHei, GAP, 0, 16)
             ' X positions are multiples of 8. Rows sit at y 0, 24, 48 and 72, three 8-unit
             ' steps apart.
             PrintTrueFont(8, 0, "돋움", 8, 0, False, True, False, "일자:", False)

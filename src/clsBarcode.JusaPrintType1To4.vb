@@ -241,9 +241,9 @@ PrintError:
             StartLabel()
 
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
 
-            SetPaper(0, 1, dWidth, dHeight, 0, 0, 16)
+            SetPaper(0, 1, dWidth, dHeight, GAP, 0, 16)
 
             Dim y As Integer
             ' In this layout y counts in units of 8 dots, and each text row is 3 units (24 dots)

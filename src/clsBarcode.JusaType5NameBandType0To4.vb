@@ -58,10 +58,10 @@ Partial Public Class clsBarcode
             End If
             StartLabel()
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
             ' Rows are spaced 8 dots apart, and COL counts rows, so each step of 3 moves down 24
             ' dots.
-            SetPaper(0, 1, VAL_0, VAL_1, 0, 0, 16)
+            SetPaper(0, 1, VAL_0, VAL_1, GAP, 0, 16)
 
             COL = 0
 
@@ -171,8 +171,8 @@ ERR_PRT:
 
         StartLabel()
         ClearBuffer()
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, VAL_0, VAL_1, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, VAL_0, VAL_1, BLACKMARK, 0, 24)
 
 Selcase_L1:
         Select Case Trim(pMethod)
@@ -185,7 +185,7 @@ Selcase_L1:
         Select Case Trim(pMethod)
             Case "B"
                 If barPrint Then
-                    Print1DBarcode(120, (47 + nLeft) * 8, 1, 4, 8, 48, 1, True, Chart)            '등록번호
+                    Print1DBarcode(120, (47 + nLeft) * 8, CODE128, 4, 8, 48, ROTATE_90, True, Chart)            '등록번호
                 Else
                     PrintTrueFont(120, (47 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "등록번호: ", False)
                     ' Val drops leading zeros, so chart "0001234" prints as 1234.
@@ -195,7 +195,7 @@ Selcase_L1:
                 PrintTrueFont(120, (87 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "이   름: ", False)
             Case Else
                 If barPrint Then
-                    Print1DBarcode(120, (42 + nLeft) * 8, 1, 4, 4, 32, 1, True, Chart)            '등록번호
+                    Print1DBarcode(120, (42 + nLeft) * 8, CODE128, 4, 4, 32, ROTATE_90, True, Chart)            '등록번호
                 Else
                     PrintTrueFont(120, (45 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "등록번호: ", False)
                     PrintTrueFont(128, (65 + nLeft) * 8, "견고딕", 15, 1, False, True, False, Val(Chart), False)
@@ -314,8 +314,8 @@ ERR_PRT:
 
         StartLabel()
         ClearBuffer()
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, VAL_0, VAL_1, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, VAL_0, VAL_1, BLACKMARK, 0, 24)
 
         PrintTrueFont(120, (47 + nLeft) * 8, "견고딕", 11, 1, False, True, False, "이   름: ", False)
         PrintTrueFont(128, (61 + nLeft) * 8, "견고딕", 13, 1, False, True, False, Trim(Suname), False)

@@ -310,8 +310,8 @@ ErrPosition:
 
             StartLabel()
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
-            SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 16)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
+            SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 16)
 
             '*********** 라벨발행위치 set ************************
             iWrec = 0

@@ -51,8 +51,8 @@ Partial Public Class clsBarcode
             End If
             StartLabel()
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
-            SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 16)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
+            SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 16)
             Dim sRow As Integer = 0
             Dim rRow As Integer = 8      '한줄에 8도트
 

@@ -37,8 +37,8 @@ Partial Public Class clsBarcode
         StartLabel()
         ClearBuffer()
 
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
         ' Every coordinate is multiplied by 8, and nLeft is added to the second coordinate before
         ' scaling. For example, with nLeft 2, (52 + 2) × 8 = 432.
@@ -95,10 +95,10 @@ L0:
         StartLabel()
         ClearBuffer()
 
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
-        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, 1, 4, 8, 64, 1, True, Chart)
+        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, CODE128, 4, 8, 64, ROTATE_90, True, Chart)
 
         Call PrintTrueFont(17 * 8, (90 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "이   름: ", False)
         ' Only an exact "I" appends "(Sex/Age)" after the name.
@@ -157,12 +157,12 @@ L3:
         StartLabel()
         ClearBuffer()
 
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
         ' Same layout as type 9, except the chart number is printed where the room would be, and
         ' the birth line never depends on pMethod.
-        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, 1, 4, 8, 64, 1, True, Chart)
+        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, CODE128, 4, 8, 64, ROTATE_90, True, Chart)
 
         Call PrintTrueFont(17 * 8, (90 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "이   름: ", False)
         Call PrintTrueFont(18 * 8, (106 + nLeft) * 8, "견고딕", 14, 1, False, True, False, Trim(Suname), False)
@@ -219,8 +219,8 @@ L0:
             StartLabel()
             ClearBuffer()
 
-            SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-            SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+            SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+            SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
             ' CInt(Age) throws on non-numeric text. Any exception goes to the message box below,
             ' which ends the label, disconnects the printer and returns False.
@@ -240,7 +240,7 @@ L0:
                 ' Barcode items always encode Chart, whatever their text, at height 48 instead of
                 ' the 64 used in the fixed layouts.
                 If item.barCode Then
-                    Print1DBarcode(fun_y(item.yValue), fun_x(item.xValue), 1, 4, 8, 48, 1, True, Chart)
+                    Print1DBarcode(fun_y(item.yValue), fun_x(item.xValue), CODE128, 4, 8, 48, ROTATE_90, True, Chart)
                 Else
                     Dim txt As String = print.GetText(item.text)
                     PrintTrueFont(fun_y(item.yValue), fun_x(item.xValue), "견고딕", item.fontSize, 1, False, True, False, txt, False)

@@ -60,8 +60,8 @@ Partial Public Class clsBarcode
 
             Call StartLabel()
             Call ClearBuffer()
-            Call SetConfigOfPrinter(3, 20, 2, True, 0, True) ' 길이
-            Call SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 4 * 4)
+            Call SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True) ' 길이
+            Call SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 4 * 4)
 
             Call PrintTrueFont(8, 0, "돋움", 8, 0, False, True, False, "일자:", False)
             ' Same six characters of Ymd as three two-digit groups; the format restores any
@@ -199,8 +199,8 @@ ErrorHandler:
 
             Call StartLabel()
             Call ClearBuffer()
-            Call SetConfigOfPrinter(3, 20, 2, True, 0, True) ' 길이
-            Call SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 4 * 4)
+            Call SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True) ' 길이
+            Call SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 4 * 4)
 
 
             Call PrintTrueFont(8, 0, "돋움", 7, 0, False, True, False, "일자:", False)

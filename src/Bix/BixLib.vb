@@ -29,7 +29,7 @@ Friend Class BixLib
 
     Public Function SetConfig(nOrientation As Integer)
         '용지설정
-        Return modBixolon.SetConfigOfPrinter(3, 20, nOrientation, True, 0, True)
+        Return modBixolon.SetConfigOfPrinter(modBixolon.SPEED_50, 20, nOrientation, True, 0, True)
     End Function
 
     Public Function SetPaper()
@@ -46,7 +46,7 @@ Friend Class BixLib
                 nLength = 200
             End If
 
-            Return modBixolon.SetPaper(0, 1, nWidth, nLength, 0, 0, 16)
+            Return modBixolon.SetPaper(0, 1, nWidth, nLength, modBixolon.GAP, 0, 16)
         End If
 
         ' Only the 검사실 kind sets the paper. Other kinds leave the printer's paper unchanged and
@@ -73,9 +73,9 @@ Friend Class BixLib
         ' Other kinds draw no barcode here.
         If kind = BixKind.검사실 Then
             If pMethod = "5" Then
-                modBixolon.Print1DBarcode(150, 20, 1, 2, 100, 80, 0, True, barNumber)
+                modBixolon.Print1DBarcode(150, 20, modBixolon.CODE128, 2, 100, 80, modBixolon.ROTATE_0, True, barNumber)
             Else
-                modBixolon.Print1DBarcode(96, 4, 1, 2, 100, 80, 0, True, barNumber)
+                modBixolon.Print1DBarcode(96, 4, modBixolon.CODE128, 2, 100, 80, modBixolon.ROTATE_0, True, barNumber)
             End If
         End If
     End Function
