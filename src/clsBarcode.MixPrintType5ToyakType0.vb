@@ -142,9 +142,9 @@ Partial Public Class clsBarcode
                                      ByVal Age As String, ByVal bsCode As String, ByVal Jinchal As String,
                                      ByVal codeRecord() As String, Optional ByVal Weibgu As String = "", Optional ByVal pMethodsub As String = "") As Boolean
 
-        ' Any runtime error jumps to err_Renamed and returns False, even if some labels have
+        ' Any runtime error jumps to ErrHandle and returns False, even if some labels have
         ' already printed.
-        On Error GoTo err_Renamed
+        On Error GoTo ErrHandle
         Dim i, ii, j, jj, maxno, nowrec As Integer
         Dim mdCode, mdCode2, mdML, mdCount, mdSom As String
         Dim wSuname, wkSom As String
@@ -230,7 +230,7 @@ Partial Public Class clsBarcode
         ToyakMixPrintBarcodeType0 = True
         On Error GoTo 0
         Exit Function
-err_Renamed:
+ErrHandle:
         closeport()
         ToyakMixPrintBarcodeType0 = False
         On Error GoTo 0

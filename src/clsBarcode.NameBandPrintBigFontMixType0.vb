@@ -421,9 +421,9 @@ Partial Public Class clsBarcode
         ' Showing the print time costs one item row, leaving 4 items per page instead of 5.
         Dim printItemCount As Integer = If(pelnodexModCommon.modCommon.WSREC.DisplayBarcodeTime, 4, 5)
 
-        ' Any error in any page jumps to xxxx and returns False. True is returned only after every
+        ' Any error in any page jumps to ErrHandle and returns False. True is returned only after every
         ' page has been sent.
-        On Error GoTo xxxx
+        On Error GoTo ErrHandle
 
         ' Same paging as Print50x25BigFontBarcode: items 1..UBound, ceiling division, and at least
         ' one page.
@@ -512,7 +512,7 @@ Partial Public Class clsBarcode
         MixPrintBarcodeType0 = True
         On Error GoTo 0
         Exit Function
-xxxx:
+ErrHandle:
         Call closeport()
         MixPrintBarcodeType0 = False
         On Error GoTo 0

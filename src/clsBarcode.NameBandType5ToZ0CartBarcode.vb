@@ -16,8 +16,8 @@ Partial Public Class clsBarcode
     Public Function NameBandPrintType5(pPrinter As String, Chart As String, Yuhyung As String, Suname As String, bsCode As String, Sex As String, Age As String, tAPPPATH As String, _
                                        pMethod As String, Optional nLeft As Integer = 0, Optional birthDay As String = "", Optional ByVal Ibymd As String = "") As Boolean
 
-        ' Any runtime error after this point jumps to L0 and the function returns False.
-        On Error GoTo L0
+        ' Any runtime error after this point jumps to ErrHandle and the function returns False.
+        On Error GoTo ErrHandle
 
         Dim nWidth As Long = 1510 / 10
         Dim nHeight As Long = 9080 / 10
@@ -67,7 +67,7 @@ Partial Public Class clsBarcode
 
         On Error GoTo 0
         Return True
-L0:
+ErrHandle:
         On Error GoTo 0
         Return False
 
@@ -76,7 +76,7 @@ L0:
     Public Function NameBandPrintType9(pPrinter As String, Chart As String, Yuhyung As String, Suname As String, bsCode As String, Sex As String, Age As String, tAPPPATH As String, _
                                     pMethod As String, Optional nLeft As Integer = 0, Optional birthDay As String = "", Optional ByVal Ibymd As String = "") As Boolean
 
-        On Error GoTo L3
+        On Error GoTo ErrHandle
 
         Dim nWidth As Long = 1510 / 10
         Dim nHeight As Long = 9080 / 10
@@ -131,14 +131,14 @@ L0:
         On Error GoTo 0
         Return True
 
-L3:
+ErrHandle:
         On Error GoTo 0
         Return False
 
     End Function
 
     Public Function NameBandPrintTypeF(pPrinter As String, Chart As String, Yuhyung As String, Suname As String, bsCode As String, Sex As String, Age As String, tAPPPATH As String, pMethod As String, Optional nLeft As Integer = 0, Optional birthDay As String = "", Optional ByVal Ibymd As String = "") As Boolean
-        On Error GoTo L0
+        On Error GoTo ErrHandle
 
         Dim nWidth As Long = 1510 / 10
         Dim nHeight As Long = 9080 / 10
@@ -178,7 +178,7 @@ L3:
 
         On Error GoTo 0
         Return True
-L0:
+ErrHandle:
         On Error GoTo 0
         Return False
     End Function

@@ -112,7 +112,7 @@ Partial Public Class clsBarcode
         Dim strHaesu As String
         Dim strToyak As String
 
-        On Error GoTo L0
+        On Error GoTo ErrHandle
 
         ' A blank printer name falls back to the default printer.
         pPrinter = IIf(Trim(pPrinter) = "", DefaultPrtName, pPrinter)
@@ -201,7 +201,7 @@ Partial Public Class clsBarcode
         Exit Function
 
 ' Any runtime error in the routine ends here and returns False.
-L0:     ' 루틴 오류 처리.
+ErrHandle:     ' 루틴 오류 처리.
         Call closeport()
         YakgukPrintBarcodeType1 = False
         On Error GoTo 0
