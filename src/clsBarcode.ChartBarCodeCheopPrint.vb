@@ -245,7 +245,7 @@ ErrorHandle:
         Private Function Type1() As Boolean
 
             On Error GoTo ErrorHandle
-            Dim Y_Value As Integer, 성명 As String
+            Dim Y_Value As Integer, 용법명 As String
             TscOpenPort(pPrinter)
 
             setup("60", "40", "3", "13", "0", "3", "-2")
@@ -282,8 +282,8 @@ ErrorHandle:
             windowsfont(198, Y_Value, 23, 0, 2, 0, "돋움", Format(ilto, "#,##0.00") & "/" & Haesu)
             windowsfont(275, Y_Value, 23, 0, 2, 0, "돋움", Yongbup) ''//용법 코드
 
-            성명 = YongbupNameSeek(myCon, "03", Yongbup, Trans:=True)
-            windowsfont(340, Y_Value, 23, 0, 2, 0, "돋움", 성명) '_______//Default 용법지시 코드
+            용법명 = YongbupNameSeek(myCon, "03", Yongbup, Trans:=True)
+            windowsfont(340, Y_Value, 23, 0, 2, 0, "돋움", 용법명) '_______//Default 용법지시 코드
 
 Escape:
             printlabel("1", pMaesu)

@@ -105,7 +105,7 @@ Partial Public Class clsBarcode
         Dim nPage As Integer
         Dim j As Integer
         Dim k As Integer
-        Dim strTemp As String
+        Dim patientName As String
         Dim nAno As String
         Dim strYsmyung As String
         Dim strIlto As String
@@ -127,7 +127,7 @@ Partial Public Class clsBarcode
         ' With no records a single label still prints, with the header only.
         If nPage = 0 Then nPage = 1
         For k = 1 To nPage
-            strTemp = Suname
+            patientName = Suname
             ' Each label is a separate job: the port is opened, set up, cleared, printed and
             ' closed once per page.
             TscOpenPort(pPrinter)
@@ -153,7 +153,7 @@ Partial Public Class clsBarcode
             Call windowsfont(2, 27, 23, 0, 2, 0, "돋움", "차트:")
             Call windowsfont(60, 27, 23, 0, 2, 0, "돋움", Chart)
             Call windowsfont(164, 27, 23, 0, 2, 0, "돋움", "성명:")
-            Call windowsfont(222, 27, 23, 0, 2, 0, "돋움", strTemp)
+            Call windowsfont(222, 27, 23, 0, 2, 0, "돋움", patientName)
             Call windowsfont(325, 27, 23, 0, 2, 0, "돋움", "성/나이:")
             Call windowsfont(418, 27, 23, 0, 2, 0, "돋움", Sex & "/" & Age)
             '

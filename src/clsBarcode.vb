@@ -66,8 +66,8 @@ Partial Public Class clsBarcode
 
         ' All layout work for lab labels is done by Lab.LabBarcode. A blank or whitespace printer
         ' name has already been replaced by DefaultPrtName.
-        Dim cMix As New Lab.LabBarcode(pMethod, pPrinter, Chart, Suname, Sex, Nai, Ymd, Sampletype, BarNumber, Slip, MidMyung, Doctor, Weibgu, Byungsil, Jinchal, ExamMyung, barType)
-        cMix.Print()
+        Dim lbBarcode As New Lab.LabBarcode(pMethod, pPrinter, Chart, Suname, Sex, Nai, Ymd, Sampletype, BarNumber, Slip, MidMyung, Doctor, Weibgu, Byungsil, Jinchal, ExamMyung, barType)
+        lbBarcode.Print()
         Exit Sub
     End Sub
     Public Sub PatientSafeBarCodePrint(pMethod As Integer, pPrinter As String, BarNumber As String, HosName As String, HosTel As String)
@@ -216,7 +216,7 @@ Partial Public Class clsBarcode
         If lastIndex Mod pageLineCount <> 0 Then pmax += 1
         If pmax = 0 Then pmax = 1
         For pIndex = 1 To pmax
-            Dim pedit = wRec.suname
+            Dim patientName = wRec.suname
             ' The port is opened and closed once per page. Each page is printed Maesu times before
             ' the next page starts.
             Call TscOpenPort(args.PrinterName)
@@ -250,7 +250,7 @@ Partial Public Class clsBarcode
             Call windowsfont(60, 27, 23, 0, 2, 0, "돋움", args.Chart)
 
             Call windowsfont(164, 27, 23, 0, 2, 0, "돋움", "성명:")
-            Call windowsfont(222, 27, 23, 0, 2, 0, "돋움", pedit)
+            Call windowsfont(222, 27, 23, 0, 2, 0, "돋움", patientName)
             Call windowsfont(325, 27, 23, 0, 2, 0, "돋움", "성/나이:")
             Call windowsfont(418, 27, 23, 0, 2, 0, "돋움", wRec.sex & "/" & age)
 

@@ -38,7 +38,7 @@ Friend Class BixLib
             Dim nWidth As Integer, nLength As Integer
             ' pMethod "5" selects the larger 480 by 320 label and every other value gets 400 by
             ' 200. The one-argument Draw1DBarcode uses the same test to move the barcode.
-            If pMethod = CStr(5) Then
+            If pMethod = "5" Then
                 nWidth = 480
                 nLength = 320
             Else
