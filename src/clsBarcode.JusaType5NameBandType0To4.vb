@@ -23,13 +23,13 @@ Partial Public Class clsBarcode
         Dim IDX As Integer
         Dim MaxLine As Integer
 
-        Dim v1nurabn As Integer
+        Dim itemIndex As Integer
         Dim mcode As String
         Dim mqty As String
         Dim mQ_GB As String
         Dim mQ_DIV As String
-        Dim VAL_0 As Long
-        Dim VAL_1 As Long
+        Dim LabelWidth As Long
+        Dim LabelHeight As Long
 
         Dim nPrnMode As Integer
 
@@ -39,8 +39,8 @@ Partial Public Class clsBarcode
 
         On Error GoTo ERR_PRT
 
-        VAL_0 = 400
-        VAL_1 = 200
+        LabelWidth = 400
+        LabelHeight = 200
 
         MAX = UBound(codeRecord)
 
@@ -61,7 +61,7 @@ Partial Public Class clsBarcode
             SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
             ' Rows are spaced 8 dots apart, and COL counts rows, so each step of 3 moves down 24
             ' dots.
-            SetPaper(0, 1, VAL_0, VAL_1, GAP, 0, 16)
+            SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 16)
 
             COL = 0
 
@@ -102,19 +102,19 @@ Partial Public Class clsBarcode
             PrintTrueFont(0, COL * 8, "돋움", 7, 0, False, True, False, "-------------------------------------------------", False)
             ' Index of the first entry on this page, minus one. Page 2 at 5 per page starts at
             ' entry 6.
-            v1nurabn = (ROW - 1) * nPrnMode
+            itemIndex = (ROW - 1) * nPrnMode
 
             For IDX = 1 To nPrnMode
-                v1nurabn = v1nurabn + 1
+                itemIndex = itemIndex + 1
                 ' The last page may hold fewer lines than nPrnMode.
-                If v1nurabn > MAX Then Exit For
+                If itemIndex > MAX Then Exit For
 
                 ' Each entry is fixed-width: item at 9–208, dose at 209–216, unit at 217–219,
                 ' usage at 220–229.
-                mcode = Trim(Mid(codeRecord(v1nurabn), 9, 200)) '항목
-                mqty = Trim(Mid(codeRecord(v1nurabn), 209, 8)) '용량
-                mQ_GB = Trim(Mid(codeRecord(v1nurabn), 217, 3)) '단위
-                mQ_DIV = Trim(Mid(codeRecord(v1nurabn), 220, 10)) '용법
+                mcode = Trim(Mid(codeRecord(itemIndex), 9, 200)) '항목
+                mqty = Trim(Mid(codeRecord(itemIndex), 209, 8)) '용량
+                mQ_GB = Trim(Mid(codeRecord(itemIndex), 217, 3)) '단위
+                mQ_DIV = Trim(Mid(codeRecord(itemIndex), 220, 10)) '용법
 
                 ' The item is cut to 12 characters so it stays clear of the dose column at x=280.
                 PrintTrueFont(8, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, Left(mcode, 12), False)
@@ -159,11 +159,11 @@ ERR_PRT:
         ' Changes the current directory of the whole process and does not restore it.
         ChDir(tAPPPATH)
 
-        Dim VAL_0 As Long
-        Dim VAL_1 As Long
+        Dim nWidth As Long
+        Dim nHeight As Long
 
-        VAL_0 = 160
-        VAL_1 = 2160
+        nWidth = 160
+        nHeight = 2160
 
         If Not ConnectPrinter(pPrinter) Then
             Return False
@@ -172,7 +172,7 @@ ERR_PRT:
         StartLabel()
         ClearBuffer()
         SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, VAL_0, VAL_1, BLACKMARK, 0, 24)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
 Selcase_L1:
         Select Case Trim(pMethod)
@@ -302,11 +302,11 @@ ERR_PRT:
 
         ChDir(tAPPPATH)
 
-        Dim VAL_0 As Long
-        Dim VAL_1 As Long
+        Dim nWidth As Long
+        Dim nHeight As Long
 
-        VAL_0 = 160
-        VAL_1 = 2160
+        nWidth = 160
+        nHeight = 2160
 
         If Not ConnectPrinter(pPrinter) Then
             Return False
@@ -315,7 +315,7 @@ ERR_PRT:
         StartLabel()
         ClearBuffer()
         SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, VAL_0, VAL_1, BLACKMARK, 0, 24)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
         PrintTrueFont(120, (47 + nLeft) * 8, "견고딕", 11, 1, False, True, False, "이   름: ", False)
         PrintTrueFont(128, (61 + nLeft) * 8, "견고딕", 13, 1, False, True, False, Trim(Suname), False)
