@@ -25,10 +25,10 @@ Partial Public Class clsBarcode
 
         Dim iWrec As Integer
 
-        Dim iSangbyeongGubun As String
+        Dim iYsMyung As String
         Dim iPrintName As String
-        Dim iSangbyeongMyung As String
-        Dim iYmd As String
+        Dim iIlto As String
+        Dim iHaesu As String
 
         Dim iBottom As Integer
         ' The time line costs one item row, so 8 items fit with the time shown and 9 without.
@@ -124,14 +124,14 @@ Partial Public Class clsBarcode
 
                 ' Each record is fixed-width: 200 characters from position 9, 8 from 209 and 3
                 ' from 217. Mid$ returns shorter or empty text for short records.
-                iSangbyeongGubun = Trim(Mid$(codeRecord(j), 9, 200))
-                iSangbyeongMyung = Trim(Mid$(codeRecord(j), 209, 8))
-                iYmd = Trim(Mid$(codeRecord(j), 217, 3))
+                iYsMyung = Trim(Mid$(codeRecord(j), 9, 200))
+                iIlto = Trim(Mid$(codeRecord(j), 209, 8))
+                iHaesu = Trim(Mid$(codeRecord(j), 217, 3))
 
                 '1열
                 Call windowsfont(2, iBottom, 23, 0, 2, 0, "돋움", "===>")
-                Call windowsfont(50, iBottom, 23, 0, 2, 0, "돋움", Left$(iSangbyeongGubun, 15))
-                Call windowsfont(390, iBottom, 23, 0, 2, 0, "돋움", iSangbyeongMyung & "/" & iYmd)
+                Call windowsfont(50, iBottom, 23, 0, 2, 0, "돋움", Left$(iYsMyung, 15))
+                Call windowsfont(390, iBottom, 23, 0, 2, 0, "돋움", iIlto & "/" & iHaesu)
                 Call windowsfont(435, iBottom, 23, 0, 2, 0, "돋움", "MIX")
             Next i
 
@@ -164,10 +164,10 @@ ErrPosition:
 
         Dim iWrec As Integer
 
-        Dim iSangbyeongGubun As String
+        Dim iYsMyung As String
         Dim iPrintName As String
-        Dim iSangbyeongMyung As String
-        Dim iYmd As String
+        Dim iIlto As String
+        Dim iHaesu As String
         Dim iBottom As Integer
         ' 6 items fit with the time line, and 7 without.
         Dim rowsPerPage = If(modCommon.WSREC.DisplayBarcodeTime, 6, 7)
@@ -240,14 +240,14 @@ ErrPosition:
                 If j > Max Then Exit For
                 iBottom = iBottom + 29
 
-                iSangbyeongGubun = Trim(Mid$(codeRecord(j), 9, 200))
-                iSangbyeongMyung = Trim(Mid$(codeRecord(j), 209, 8))
-                iYmd = Trim(Mid$(codeRecord(j), 217, 3))
+                iYsMyung = Trim(Mid$(codeRecord(j), 9, 200))
+                iIlto = Trim(Mid$(codeRecord(j), 209, 8))
+                iHaesu = Trim(Mid$(codeRecord(j), 217, 3))
 
                 '1열
                 Call windowsfont(2, iBottom, 30, 0, 2, 0, "돋움", "==>")
-                Call windowsfont(55, iBottom, 30, 0, 2, 0, "돋움", TruncateString(iSangbyeongGubun, 135))
-                Call windowsfont(370, iBottom, 30, 0, 2, 0, "돋움", iSangbyeongMyung & "/" & iYmd)
+                Call windowsfont(55, iBottom, 30, 0, 2, 0, "돋움", TruncateString(iYsMyung, 135))
+                Call windowsfont(370, iBottom, 30, 0, 2, 0, "돋움", iIlto & "/" & iHaesu)
                 Call windowsfont(428, iBottom, 30, 0, 2, 0, "돋움", "MIX")
 
             Next i
@@ -280,10 +280,10 @@ ErrPosition:
 
         Dim iWrec As Integer
 
-        Dim iSangbyeongGubun As String
+        Dim iYsMyung As String
         Dim iPrintName As String
-        Dim iSangbyeongMyung As String
-        Dim iYmd As String
+        Dim iIlto As String
+        Dim iHaesu As String
 
         Dim rowsPerPage = If(modCommon.WSREC.DisplayBarcodeTime, 7, 8)
 
@@ -373,14 +373,14 @@ ErrPosition:
                 j = j + 1
                 If j > Max Then Exit For
 
-                iSangbyeongGubun = Trim(Mid$(codeRecord(j), 9, 200))
-                iSangbyeongMyung = Trim(Mid$(codeRecord(j), 209, 8))
-                iYmd = Trim(Mid$(codeRecord(j), 217, 3))
+                iYsMyung = Trim(Mid$(codeRecord(j), 9, 200))
+                iIlto = Trim(Mid$(codeRecord(j), 209, 8))
+                iHaesu = Trim(Mid$(codeRecord(j), 217, 3))
 
                 '1열
                 PrintTrueFont(8, (i * 3 + iWrec) * 8, "돋움", 8, 0, False, True, False, "===>", False)
-                PrintTrueFont(64, (i * 3 + iWrec) * 8, "돋움", 8, 0, False, True, False, Left(iSangbyeongGubun, 14), False)
-                PrintTrueFont(392, (i * 3 + iWrec) * 8, "돋움", 8, 0, False, True, False, iSangbyeongMyung & "/" & iYmd, False)
+                PrintTrueFont(64, (i * 3 + iWrec) * 8, "돋움", 8, 0, False, True, False, Left(iYsMyung, 14), False)
+                PrintTrueFont(392, (i * 3 + iWrec) * 8, "돋움", 8, 0, False, True, False, iIlto & "/" & iHaesu, False)
                 PrintTrueFont(440, (i * 3 + iWrec) * 8, "돋움", 8, 0, False, True, False, "MIX", False)
             Next i
 

@@ -416,7 +416,7 @@ Partial Public Class clsBarcode
                                           ByVal flCode As String, ByVal flMyung As String,
                                           codeRecord() As String, Optional Weibgu As String = "", Optional ByVal time As String = Nothing) As Boolean
         Dim LastLine As Integer, WbCount As Integer, Wb As Integer, Bj As Integer, itsz As Integer, rTop As Integer
-        Dim pCode As String, pJinmyung As String, pSuryang As String
+        Dim pYsMyung As String, pIlto As String, pSuryang As String
 
         ' Showing the print time costs one item row, leaving 4 items per page instead of 5.
         Dim printItemCount As Integer = If(pelnodexModCommon.modCommon.WSREC.DisplayBarcodeTime, 4, 5)
@@ -496,12 +496,12 @@ Partial Public Class clsBarcode
                 rTop += 21
                 ' Fixed-width record: code text in characters 9-208, then 8 characters at 209 and
                 ' 3 at 217. Moving a field means changing these offsets together.
-                pCode = Trim(Mid(codeRecord(itsz), 9, 200))
-                pJinmyung = Trim(Mid(codeRecord(itsz), 209, 8))
+                pYsMyung = Trim(Mid(codeRecord(itsz), 9, 200))
+                pIlto = Trim(Mid(codeRecord(itsz), 209, 8))
                 pSuryang = Trim(Mid(codeRecord(itsz), 217, 3))
                 Call windowsfont(2, rTop, 18, 0, 2, 0, "돋움", "===>")
-                Call windowsfont(44, rTop, 18, 0, 2, 0, "돋움", TruncateString(pCode, 200))
-                Call windowsfont(320, rTop, 18, 0, 2, 0, "돋움", pJinmyung & "/" & pSuryang) 'Right
+                Call windowsfont(44, rTop, 18, 0, 2, 0, "돋움", TruncateString(pYsMyung, 200))
+                Call windowsfont(320, rTop, 18, 0, 2, 0, "돋움", pIlto & "/" & pSuryang) 'Right
                 Call windowsfont(360, rTop, 18, 0, 2, 0, "돋움", "MIX")
             Next
 
