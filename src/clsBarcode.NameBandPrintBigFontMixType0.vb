@@ -261,10 +261,10 @@ Partial Public Class clsBarcode
         If (barType = pelnodexModCommon.BarcodeType.Header) Then printItemCount -= 1
         If (pelnodexModCommon.modCommon.WSREC.DisplayBarcodeTime) Then printItemCount -= 1
 
-        Dim startTop As Integer
+        Dim fontSize As Integer
         Dim LastItem As Integer
 
-        startTop = 30
+        fontSize = 30
 
         '------------------------------------------------------------------------------------------------------
         LastItem = UBound(codeRecord)
@@ -287,10 +287,10 @@ Partial Public Class clsBarcode
             ' is a separate print job of pMaesu copies.
             Call TscOpenPort(pPrinter)
 
-            Dim XZero As Integer
+            Dim y As Integer
             Dim rTop As Integer
 
-            XZero = 1
+            y = 1
 
 
             '---------------------------------------------------------------------------
@@ -298,35 +298,35 @@ Partial Public Class clsBarcode
             Call ClearBuffer_tsc()
             '----------------------------------------------------------------------------
 
-            Call WriteTsc(2, XZero, startTop, pelnodexModCommon.modCommon.getDate(Ymd).ToString("MM-dd"))
+            Call WriteTsc(2, y, fontSize, pelnodexModCommon.modCommon.getDate(Ymd).ToString("MM-dd"))
 
             If Trim(Weibgu) = "2" Then
-                Call WriteTsc(110, XZero, startTop, "외래환자")
+                Call WriteTsc(110, y, fontSize, "외래환자")
             Else
                 ' Only the first 7 characters are used, read as a number. For example "0010203"
                 ' becomes 10203 and prints as "001/0203". Non-numeric text prints as "000/0000".
-                If Trim(bsCode) <> "" Then Call WriteTsc(110, XZero, startTop, Format(Val(Left(bsCode, 7)), "000/0000"))
+                If Trim(bsCode) <> "" Then Call WriteTsc(110, y, fontSize, Format(Val(Left(bsCode, 7)), "000/0000"))
             End If
 
-            Call WriteTsc(270, XZero, startTop, Jinchal)
-            Call WriteTsc(330, XZero, startTop, "P:" & Wb)
+            Call WriteTsc(270, y, fontSize, Jinchal)
+            Call WriteTsc(330, y, fontSize, "P:" & Wb)
 
-            XZero += 29
-            Call WriteTsc(3, XZero, startTop, Chart)
-            Call WriteTsc(160, XZero, startTop, $"{rSuname}({Sex}/{Age})") 'right
-            XZero += 29
-            Call WriteTsc(3, XZero, startTop, pelnodexModCommon.modCommon.wjBirthSeek(Chart))
+            y += 29
+            Call WriteTsc(3, y, fontSize, Chart)
+            Call WriteTsc(160, y, fontSize, $"{rSuname}({Sex}/{Age})") 'right
+            y += 29
+            Call WriteTsc(3, y, fontSize, pelnodexModCommon.modCommon.wjBirthSeek(Chart))
 
             If (pelnodexModCommon.modCommon.WSREC.DisplayBarcodeTime) Then
-                Call WriteTsc(230, XZero, startTop, $"시간:{pelnodexModCommon.modCommon.getDate(time):HH:mm}")
+                Call WriteTsc(230, y, fontSize, $"시간:{pelnodexModCommon.modCommon.getDate(time):HH:mm}")
             End If
 
-            XZero += 18
-            Call WriteTsc(3, XZero, startTop, "--------------------------------------------")
+            y += 18
+            Call WriteTsc(3, y, fontSize, "--------------------------------------------")
 
-            XZero += 15
+            y += 15
 
-            rTop = XZero
+            rTop = y
             Dim tPlus As Integer = 26
 
             Dim itsz As Integer
@@ -339,15 +339,15 @@ Partial Public Class clsBarcode
                         If itsz > LastItem Then Exit For
 
                         With GetVTupleByValue(codeRecord(itsz), If(pMethodsub = "Y", 88, 100))
-                            Call WriteTsc(2, rTop, startTop, .Item1)
+                            Call WriteTsc(2, rTop, fontSize, .Item1)
 
                             If pMethodsub = "Y" Then
-                                Call WriteTsc(200, rTop, startTop, Format(.Item6, "#,##0.00"))
-                                Call WriteTsc(280, rTop, startTop, .Item4)
-                                Call WriteTsc(330, rTop, startTop, .Item5)
+                                Call WriteTsc(200, rTop, fontSize, Format(.Item6, "#,##0.00"))
+                                Call WriteTsc(280, rTop, fontSize, .Item4)
+                                Call WriteTsc(330, rTop, fontSize, .Item5)
                             Else
-                                Call WriteTsc(230, rTop, startTop, $"{ .Item2}/{ .Item3}")
-                                Call WriteTsc(340, rTop, startTop, .Item4)
+                                Call WriteTsc(230, rTop, fontSize, $"{ .Item2}/{ .Item3}")
+                                Call WriteTsc(340, rTop, fontSize, .Item4)
                             End If
 
                         End With
@@ -371,9 +371,9 @@ Partial Public Class clsBarcode
                             ' in the right column in place of Item4.
                             Dim cdDetail As String = Trim(Mid(rJincode, 220, 10))
 
-                            Call WriteTsc(2, rTop, startTop, .Item1)
-                            Call WriteTsc(230, rTop, startTop, $"{ .Item2}/{ .Item3}")
-                            Call WriteTsc(340, rTop, startTop, cdDetail)
+                            Call WriteTsc(2, rTop, fontSize, .Item1)
+                            Call WriteTsc(230, rTop, fontSize, $"{ .Item2}/{ .Item3}")
+                            Call WriteTsc(340, rTop, fontSize, cdDetail)
 
                         End With
 
@@ -382,7 +382,7 @@ Partial Public Class clsBarcode
 
                 Case pelnodexModCommon.BarcodeType.Header
 
-                    Call WriteTsc(2, rTop, startTop, flMyung) '제목
+                    Call WriteTsc(2, rTop, fontSize, flMyung) '제목
 
                     For Bj = 1 To printItemCount
                         itsz = (Wb - 1) * printItemCount + Bj
@@ -394,8 +394,8 @@ Partial Public Class clsBarcode
                         rTop += tPlus
                         With GetVTupleByValue(codeRecord(itsz), 110)
 
-                            Call WriteTsc(2, rTop, startTop, "===>" & .Item1)
-                            Call WriteTsc(320, rTop, startTop, $"{ .Item2}/{ .Item3}") 'Right
+                            Call WriteTsc(2, rTop, fontSize, "===>" & .Item1)
+                            Call WriteTsc(320, rTop, fontSize, $"{ .Item2}/{ .Item3}") 'Right
 
                         End With
 
@@ -438,7 +438,7 @@ Partial Public Class clsBarcode
 
             Call TscOpenPort(pPrinter)
 
-            Dim XZero As Integer
+            Dim y As Integer
 
             ' Method "3" uses a 25-high label. Every other method uses 22, which is why this
             ' layout has tighter 21-dot row steps.
@@ -451,44 +451,44 @@ Partial Public Class clsBarcode
 
             Call ClearBuffer_tsc()
 
-            XZero = 3
-            Call windowsfont(2, XZero, 18, 0, 2, 0, "돋움", "일자:")
+            y = 3
+            Call windowsfont(2, y, 18, 0, 2, 0, "돋움", "일자:")
             ' Characters 3-8 of the yyyyMMdd text drop the century, and the six digits print as
             ' yy-MM-dd.
-            Call windowsfont(50, XZero, 18, 0, 2, 0, "돋움", Format(Val(Mid(Ymd, 3, 6)), "00-00-00"))
+            Call windowsfont(50, y, 18, 0, 2, 0, "돋움", Format(Val(Mid(Ymd, 3, 6)), "00-00-00"))
 
             If Trim(Weibgu) = "2" Then
-                Call windowsfont(143, XZero, 18, 0, 2, 0, "돋움", "외래환자")
+                Call windowsfont(143, y, 18, 0, 2, 0, "돋움", "외래환자")
             Else
-                Call windowsfont(143, XZero, 18, 0, 2, 0, "돋움", "병실:")
+                Call windowsfont(143, y, 18, 0, 2, 0, "돋움", "병실:")
                 If Trim(bsCode) <> "" Then Call windowsfont(188, 3, 18, 0, 2, 0, "돋움", Format(Val(Left(bsCode, 7)), "000/0000"))
             End If
 
-            Call windowsfont(278, XZero, 18, 0, 2, 0, "돋움", "진찰:")
-            Call windowsfont(324, XZero, 18, 0, 2, 0, "돋움", Jinchal)
-            Call windowsfont(362, XZero, 18, 0, 2, 0, "돋움", "P:" & Wb)
+            Call windowsfont(278, y, 18, 0, 2, 0, "돋움", "진찰:")
+            Call windowsfont(324, y, 18, 0, 2, 0, "돋움", Jinchal)
+            Call windowsfont(362, y, 18, 0, 2, 0, "돋움", "P:" & Wb)
 
-            XZero += 21 : Call windowsfont(2, XZero, 18, 0, 2, 0, "돋움", "차트:")
-            Call windowsfont(50, XZero, 18, 0, 2, 0, "돋움", Chart)
+            y += 21 : Call windowsfont(2, y, 18, 0, 2, 0, "돋움", "차트:")
+            Call windowsfont(50, y, 18, 0, 2, 0, "돋움", Chart)
 
-            Call windowsfont(143, XZero, 18, 0, 2, 0, "돋움", "성명:")
-            Call windowsfont(188, XZero, 18, 0, 2, 0, "돋움", rSuname)
+            Call windowsfont(143, y, 18, 0, 2, 0, "돋움", "성명:")
+            Call windowsfont(188, y, 18, 0, 2, 0, "돋움", rSuname)
 
-            Call windowsfont(278, XZero, 18, 0, 2, 0, "돋움", "성/나이:")
-            Call windowsfont(350, XZero, 18, 0, 2, 0, "돋움", Sex & "/" & Age)
+            Call windowsfont(278, y, 18, 0, 2, 0, "돋움", "성/나이:")
+            Call windowsfont(350, y, 18, 0, 2, 0, "돋움", Sex & "/" & Age)
 
-            XZero += 21 : Call windowsfont(2, XZero, 18, 0, 2, 0, "돋움", "생년월일:" & pelnodexModCommon.modCommon.wjBirthSeek(Chart))
+            y += 21 : Call windowsfont(2, y, 18, 0, 2, 0, "돋움", "생년월일:" & pelnodexModCommon.modCommon.wjBirthSeek(Chart))
 
             If (pelnodexModCommon.modCommon.WSREC.DisplayBarcodeTime) Then
-                Call windowsfont(300, XZero, 18, 0, 2, 0, "돋움", $"시간:{pelnodexModCommon.modCommon.getDate(time):HH:mm}")
+                Call windowsfont(300, y, 18, 0, 2, 0, "돋움", $"시간:{pelnodexModCommon.modCommon.getDate(time):HH:mm}")
             End If
 
-            XZero += 12 : Call windowsfont(2, XZero, 18, 0, 2, 0, "돋움", "-------------------------------------------------")
-            XZero += 13
-            Call windowsfont(2, XZero, 18, 0, 2, 0, "돋움", TruncateString(flMyung, 240))
-            Call windowsfont(360, XZero, 18, 0, 2, 0, "돋움", "IV")
+            y += 12 : Call windowsfont(2, y, 18, 0, 2, 0, "돋움", "-------------------------------------------------")
+            y += 13
+            Call windowsfont(2, y, 18, 0, 2, 0, "돋움", TruncateString(flMyung, 240))
+            Call windowsfont(360, y, 18, 0, 2, 0, "돋움", "IV")
 
-            rTop = XZero
+            rTop = y
 
             For Bj = 1 To printItemCount
                 itsz = (Wb - 1) * printItemCount + Bj
