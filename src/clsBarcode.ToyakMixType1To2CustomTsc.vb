@@ -11,9 +11,9 @@ Partial Public Class clsBarcode
         Dim i As Integer, j As Integer
 
         Dim s_ListArray_idx As Integer
-        Dim s_Msg As String
+        Dim birthDay As String
 
-        Dim iPermonth As Integer
+        Dim nPage As Integer
 
         Dim strBrCd As String
         Dim strSu As String
@@ -31,16 +31,16 @@ Partial Public Class clsBarcode
         ' UBound is the item count because items are read from index 1 and slot 0 is never
         ' printed. Without the birth-date line, one more item fits on each label (10 instead of
         ' 9).
-        iPermonth = s_ListArray_idx \ PerCnt
+        nPage = s_ListArray_idx \ PerCnt
 
         ' Round up to whole pages, for example UBound 19 with 9 per page gives 19\9 = 2 plus a
         ' remainder, so 3 labels.
-        If s_ListArray_idx Mod PerCnt <> 0 Then iPermonth = iPermonth + 1   '2017-07-26
+        If s_ListArray_idx Mod PerCnt <> 0 Then nPage = nPage + 1   '2017-07-26
 
         ' An array holding only slot 0 still prints one label with the header and no items.
-        If iPermonth = 0 Then iPermonth = 1
+        If nPage = 0 Then nPage = 1
 
-        For j = 1 To iPermonth
+        For j = 1 To nPage
             Dim patientName As String = Suname
 
             ' The port is opened and closed for every page, so each page is its own print job.
@@ -93,9 +93,9 @@ Partial Public Class clsBarcode
                 ' The birth lookup takes the first 8 characters of the chart number.
                 Dim birth As String = Left$(Chart, 8)
                 '2009-04-21 생년월일 절삭(dicom id참조)
-                s_Msg = pelnodexModCommon.modCommon.wjBirthSeek(birth, "", "")            '주민번호 -> 여권번호 -> 생년월일
+                birthDay = pelnodexModCommon.modCommon.wjBirthSeek(birth, "", "")            '주민번호 -> 여권번호 -> 생년월일
                 '2017-08-24 출력포맷 변경
-                windowsfont(3, 51, 23, 0, 2, 0, "돋움", "생년월일:" & s_Msg)
+                windowsfont(3, 51, 23, 0, 2, 0, "돋움", "생년월일:" & birthDay)
                 windowsfont(2, 66, 23, 0, 2, 0, "돋움", "-------------------------------------------------")
                 m_YSpace = 81 + 3
             End If
@@ -329,9 +329,9 @@ ErrHandle:
         Dim i As Integer, j As Integer
 
         Dim s_ListArray_idx As Integer
-        Dim s_Msg As String
+        Dim birthDay As String
 
-        Dim iPermonth As Integer
+        Dim nPage As Integer
 
         Dim strBrCd As String
         Dim strSu As String
@@ -347,13 +347,13 @@ ErrHandle:
         s_ListArray_idx = UBound(codeRecord)
         ' Type2 prints at font size 30, so two fewer items fit on each page than in Type1.
         PerCnt = If(pelnodexModCommon.BaseListData.병동.투약바코드생년월일제외, 8, 7)
-        iPermonth = s_ListArray_idx \ PerCnt
+        nPage = s_ListArray_idx \ PerCnt
 
-        If s_ListArray_idx Mod PerCnt <> 0 Then iPermonth = iPermonth + 1
+        If s_ListArray_idx Mod PerCnt <> 0 Then nPage = nPage + 1
 
-        If iPermonth = 0 Then iPermonth = 1
+        If nPage = 0 Then nPage = 1
 
-        For j = 1 To iPermonth
+        For j = 1 To nPage
             Dim patientName As String = Suname
 
             TscOpenPort(pPrinter)
@@ -393,9 +393,9 @@ ErrHandle:
             Else
                 Dim birth As String = Left$(Chart, 8)
                 '2009-04-21 생년월일 절삭(dicom id참조)
-                s_Msg = pelnodexModCommon.modCommon.wjBirthSeek(birth, "", "")            '주민번호 -> 여권번호 -> 생년월일
+                birthDay = pelnodexModCommon.modCommon.wjBirthSeek(birth, "", "")            '주민번호 -> 여권번호 -> 생년월일
                 '2017-08-24 출력포맷 변경
-                windowsfont(3, 57, 30, 0, 2, 0, "돋움", "생년월일:" & s_Msg)
+                windowsfont(3, 57, 30, 0, 2, 0, "돋움", "생년월일:" & birthDay)
                 windowsfont(2, 73, 30, 0, 2, 0, "돋움", "-------------------------------------------------")
                 m_YSpace = 89 + 3
             End If
