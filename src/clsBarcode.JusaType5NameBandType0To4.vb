@@ -17,8 +17,8 @@ Partial Public Class clsBarcode
         ' Prints a fluid/injection label for every few entries of codeRecord, each page on its own
         ' printer connection. Entries are read from index 1 to UBound, so index 0 is never
         ' printed.
-        Dim COL As Integer
-        Dim ROW As Integer
+        Dim y As Integer
+        Dim page As Integer
         Dim MAX As Integer
         Dim IDX As Integer
         Dim MaxLine As Integer
@@ -51,7 +51,7 @@ Partial Public Class clsBarcode
         ' With no entries to print there is still one page, carrying only the header.
         If MaxLine = 0 Then MaxLine = 1
 
-        For ROW = 1 To MaxLine
+        For page = 1 To MaxLine
 
             If Not ConnectPrinter(pPrinter) Then
                 Return False
@@ -59,50 +59,50 @@ Partial Public Class clsBarcode
             StartLabel()
             ClearBuffer()
             SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
-            ' Rows are spaced 8 dots apart, and COL counts rows, so each step of 3 moves down 24
+            ' Rows are spaced 8 dots apart, and y counts rows, so each step of 3 moves down 24
             ' dots.
             SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 16)
 
-            COL = 0
+            y = 0
 
             '첫번째 줄
-            PrintTrueFont(8, COL * 8, "돋움", 7, 0, False, True, False, "일자:", False)
+            PrintTrueFont(8, y * 8, "돋움", 7, 0, False, True, False, "일자:", False)
             ' Takes characters 3 to 8 of Ymd, so an eight-digit yyyymmdd date prints as yy-mm-dd.
-            PrintTrueFont(56, COL * 8, "돋움", 7, 0, False, True, False, Format(myVal(Mid(Ymd, 3, 6)), "00-00-00"), False)
+            PrintTrueFont(56, y * 8, "돋움", 7, 0, False, True, False, Format(myVal(Mid(Ymd, 3, 6)), "00-00-00"), False)
 
             ' Outpatients get no room field at all.
             If Trim(Weibgu) = "2" Then
-                PrintTrueFont(160, COL * 8, "돋움", 7, 0, False, True, False, "외래환자", False)
+                PrintTrueFont(160, y * 8, "돋움", 7, 0, False, True, False, "외래환자", False)
             Else
-                PrintTrueFont(160, COL * 8, "돋움", 7, 0, False, True, False, "병실:", False)
+                PrintTrueFont(160, y * 8, "돋움", 7, 0, False, True, False, "병실:", False)
                 ' Characters 4 to 7 of bsCode hold the room, and Val drops the leading zeros:
                 ' "0305" prints as "305호".
-                If Trim(bsCode) <> "" Then PrintTrueFont(208, COL * 8, "돋움", 7, 0, False, True, False, Val(Mid(bsCode, 4, 4)) & "호", False)
+                If Trim(bsCode) <> "" Then PrintTrueFont(208, y * 8, "돋움", 7, 0, False, True, False, Val(Mid(bsCode, 4, 4)) & "호", False)
             End If
 
-            PrintTrueFont(272, COL * 8, "돋움", 7, 0, False, True, False, "진찰:", False)
-            PrintTrueFont(320, COL * 8, "돋움", 7, 0, False, True, False, Jinchal, False)
-            PrintTrueFont(352, COL * 8, "돋움", 7, 0, False, True, False, "P:" & ROW, False)
+            PrintTrueFont(272, y * 8, "돋움", 7, 0, False, True, False, "진찰:", False)
+            PrintTrueFont(320, y * 8, "돋움", 7, 0, False, True, False, Jinchal, False)
+            PrintTrueFont(352, y * 8, "돋움", 7, 0, False, True, False, "P:" & page, False)
 
-            COL = COL + 3
+            y = y + 3
 
-            PrintTrueFont(8, COL * 8, "돋움", 7, 0, False, True, False, "차트:", False)
-            PrintTrueFont(56, COL * 8, "돋움", 7, 0, False, True, False, Chart, False)
+            PrintTrueFont(8, y * 8, "돋움", 7, 0, False, True, False, "차트:", False)
+            PrintTrueFont(56, y * 8, "돋움", 7, 0, False, True, False, Chart, False)
 
-            PrintTrueFont(160, COL * 8, "돋움", 7, 0, False, True, False, "성명:", False)
-            PrintTrueFont(208, COL * 8, "돋움", 7, 0, False, True, False, Suname & " (" & Sex & "/" & Age & ")", False)
+            PrintTrueFont(160, y * 8, "돋움", 7, 0, False, True, False, "성명:", False)
+            PrintTrueFont(208, y * 8, "돋움", 7, 0, False, True, False, Suname & " (" & Sex & "/" & Age & ")", False)
 
             If WSREC.DisplayBarcodeTime Then
-                COL = COL + 3
-                PrintTrueFont(280, COL * 8, "돋움", 7, 0, False, True, False, String.Format("시간:{0:HH:mm}", getDate(time, Date.MinValue)), False)
+                y = y + 3
+                PrintTrueFont(280, y * 8, "돋움", 7, 0, False, True, False, String.Format("시간:{0:HH:mm}", getDate(time, Date.MinValue)), False)
             End If
 
-            COL = COL + 3
+            y = y + 3
 
-            PrintTrueFont(0, COL * 8, "돋움", 7, 0, False, True, False, "-------------------------------------------------", False)
+            PrintTrueFont(0, y * 8, "돋움", 7, 0, False, True, False, "-------------------------------------------------", False)
             ' Index of the first entry on this page, minus one. Page 2 at 5 per page starts at
             ' entry 6.
-            itemIndex = (ROW - 1) * nPrnMode
+            itemIndex = (page - 1) * nPrnMode
 
             For IDX = 1 To nPrnMode
                 itemIndex = itemIndex + 1
@@ -117,9 +117,9 @@ Partial Public Class clsBarcode
                 mQ_DIV = Trim(Mid(codeRecord(itemIndex), 220, 10)) '용법
 
                 ' The item is cut to 12 characters so it stays clear of the dose column at x=280.
-                PrintTrueFont(8, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, Left(mcode, 12), False)
-                PrintTrueFont(280, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, mqty & "/" & mQ_GB, False)
-                PrintTrueFont(360, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, mQ_DIV, False)
+                PrintTrueFont(8, (IDX * 3 + y) * 8, "돋움", 7, 0, False, True, False, Left(mcode, 12), False)
+                PrintTrueFont(280, (IDX * 3 + y) * 8, "돋움", 7, 0, False, True, False, mqty & "/" & mQ_GB, False)
+                PrintTrueFont(360, (IDX * 3 + y) * 8, "돋움", 7, 0, False, True, False, mQ_DIV, False)
 
             Next
 
