@@ -7,7 +7,7 @@ Partial Public Class clsBarcode
 
     Private Function JusaPrintBarcodeType1(pMethod As String, pMaesu As String, pPrinter As String, Chart As String, Suname As String, Ymd As String, Sex As String, Age As String, bsCode As String, Jinchal As String, flCode As String, flMyung As String, codeRecord() As String, Optional Weibgu As String = "", Optional time As String = Nothing) As Boolean
         Dim i As Integer, k As Integer, j As Integer, porCnt As Integer, j2 As Integer
-        Dim codeChk1 As String, codeChk2 As String, codeChk3 As String, codeChk4 As String
+        Dim ysMyung As String, ilto As String, haesu As String, yongbup As String
         ' The time row takes up one item line. One fewer item per label keeps the last item row at
         ' y = 276 either way: 60 + 9*24 without the time, 84 + 8*24 with it.
         Dim nSetNo As Integer = If(WSREC.DisplayBarcodeTime, 9, 10)
@@ -93,15 +93,15 @@ Partial Public Class clsBarcode
 
                 ' Fixed-width record: the name is in characters 9-208, then an 8-character, a
                 ' 3-character and a 10-character field. Characters 1-8 are not printed.
-                codeChk1 = Trim(Mid(codeRecord(porCnt), 9, 200))
-                codeChk2 = Trim(Mid(codeRecord(porCnt), 209, 8))
-                codeChk3 = Trim(Mid(codeRecord(porCnt), 217, 3))
-                codeChk4 = Trim(Mid(codeRecord(porCnt), 220, 10))
+                ysMyung = Trim(Mid(codeRecord(porCnt), 9, 200))
+                ilto = Trim(Mid(codeRecord(porCnt), 209, 8))
+                haesu = Trim(Mid(codeRecord(porCnt), 217, 3))
+                yongbup = Trim(Mid(codeRecord(porCnt), 220, 10))
 
                 ' The name is cut to 12 characters so it stays clear of the column at x = 310.
-                Call windowsfont(2, j2, 23, 0, 2, 0, "돋움", Left(codeChk1, 12))
-                Call windowsfont(310, j2, 23, 0, 2, 0, "돋움", codeChk2 & "/" & codeChk3)
-                Call windowsfont(370, j2, 23, 0, 2, 0, "돋움", codeChk4)
+                Call windowsfont(2, j2, 23, 0, 2, 0, "돋움", Left(ysMyung, 12))
+                Call windowsfont(310, j2, 23, 0, 2, 0, "돋움", ilto & "/" & haesu)
+                Call windowsfont(370, j2, 23, 0, 2, 0, "돋움", yongbup)
                 j2 = j2 + 24
             Next j
             ' Each label is printed pMaesu times before the next label is built.
@@ -123,7 +123,7 @@ PrintError:
 
     Private Function JusaPrintBarcodeType2(pMethod As String, pMaesu As String, pPrinter As String, Chart As String, Suname As String, Ymd As String, Sex As String, Age As String, bsCode As String, Jinchal As String, flCode As String, flMyung As String, codeRecord() As String, Optional Weibgu As String = "", Optional time As String = Nothing) As Boolean
         Dim i As Integer, k As Integer, j As Integer, porCnt As Integer, j2 As Integer
-        Dim codeChk1 As String, codeChk2 As String, codeChk3 As String, codeChk4 As String
+        Dim ysMyung As String, ilto As String, haesu As String, yongbup As String
         ' The same one-row trade-off at 29 dots per item row: 65 + 7*29 = 268 without the time, 92
         ' + 6*29 = 266 with it.
         Dim nSetNo As Integer = If(WSREC.DisplayBarcodeTime, 7, 8)
@@ -183,16 +183,16 @@ PrintError:
                 porCnt = (i - 1) * nSetNo + j
                 If porCnt > UBound(codeRecord, 1) Then Exit For
 
-                codeChk1 = Trim(Mid(codeRecord(porCnt), 9, 200))
-                codeChk2 = Trim(Mid(codeRecord(porCnt), 209, 8))
-                codeChk3 = Trim(Mid(codeRecord(porCnt), 217, 3))
-                codeChk4 = Trim(Mid(codeRecord(porCnt), 220, 10))
+                ysMyung = Trim(Mid(codeRecord(porCnt), 9, 200))
+                ilto = Trim(Mid(codeRecord(porCnt), 209, 8))
+                haesu = Trim(Mid(codeRecord(porCnt), 217, 3))
+                yongbup = Trim(Mid(codeRecord(porCnt), 220, 10))
 
                 ' The larger 30-point font allows only 8 characters of the name before the column
                 ' at x = 275.
-                Call windowsfont(3, j2, 30, 0, 2, 0, "돋움", Left(codeChk1, 8))
-                Call windowsfont(275, j2, 30, 0, 2, 0, "돋움", codeChk2 & "/" & codeChk3)
-                Call windowsfont(380, j2, 30, 0, 2, 0, "돋움", codeChk4)
+                Call windowsfont(3, j2, 30, 0, 2, 0, "돋움", Left(ysMyung, 8))
+                Call windowsfont(275, j2, 30, 0, 2, 0, "돋움", ilto & "/" & haesu)
+                Call windowsfont(380, j2, 30, 0, 2, 0, "돋움", yongbup)
 
                 j2 = j2 + 29
             Next j
@@ -212,7 +212,7 @@ PrintError:
 
     Private Function JusaPrintBarcodeType4(pMethod As String, pMaesu As String, pPrinter As String, Chart As String, Suname As String, Ymd As String, Sex As String, Age As String, bsCode As String, Jinchal As String, flCode As String, flMyung As String, codeRecord() As String, Optional Weibgu As String = "", Optional appPath As String = "", Optional time As String = Nothing) As Boolean
         Dim i As Integer, k As Integer, j As Integer, porCnt As Integer
-        Dim codeChk1 As String, codeChk2 As String, codeChk3 As String, codeChk4 As String
+        Dim ysMyung As String, ilto As String, haesu As String, yongbup As String
         Dim i2 As Integer
         Dim nSetNo As Integer = If(WSREC.DisplayBarcodeTime, 8, 9)
         Dim dWidth As Long, dHeight As Long
@@ -296,16 +296,16 @@ PrintError:
                 i2 = i2 + 1
                 If i2 > UBound(codeRecord, 1) Then Exit For
 
-                codeChk1 = Trim(Mid(codeRecord(i2), 9, 200))
-                codeChk2 = Trim(Mid(codeRecord(i2), 209, 8))
-                codeChk3 = Trim(Mid(codeRecord(i2), 217, 3))
-                codeChk4 = Trim(Mid(codeRecord(i2), 220, 10))
+                ysMyung = Trim(Mid(codeRecord(i2), 9, 200))
+                ilto = Trim(Mid(codeRecord(i2), 209, 8))
+                haesu = Trim(Mid(codeRecord(i2), 217, 3))
+                yongbup = Trim(Mid(codeRecord(i2), 220, 10))
 
                 ' Item row j sits j rows below the separator. The lowest row, j = 9 with the time
                 ' shown, is at (27 + 9) * 8 = 288 dots, inside the 320-dot height.
-                PrintTrueFont(8, (j * 3 + y) * 8, "돋움", 8, 0, False, True, False, Left(codeChk1, 12))
-                PrintTrueFont(280, (j * 3 + y) * 8, "돋움", 8, 0, False, True, False, codeChk2 & "/" & codeChk3)
-                PrintTrueFont(360, (j * 3 + y) * 8, "돋움", 8, 0, False, True, False, codeChk4)
+                PrintTrueFont(8, (j * 3 + y) * 8, "돋움", 8, 0, False, True, False, Left(ysMyung, 12))
+                PrintTrueFont(280, (j * 3 + y) * 8, "돋움", 8, 0, False, True, False, ilto & "/" & haesu)
+                PrintTrueFont(360, (j * 3 + y) * 8, "돋움", 8, 0, False, True, False, yongbup)
 
             Next j
 
