@@ -51,8 +51,8 @@ Partial Public Class clsBarcode
             End If
             StartLabel()
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
-            SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 16)
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
+            SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 16)
             Dim sRow As Integer = 0
             Dim rRow As Integer = 8      '한줄에 8도트
 
@@ -142,9 +142,9 @@ Partial Public Class clsBarcode
                                      ByVal Age As String, ByVal bsCode As String, ByVal Jinchal As String,
                                      ByVal codeRecord() As String, Optional ByVal Weibgu As String = "", Optional ByVal pMethodsub As String = "") As Boolean
 
-        ' Any runtime error jumps to err_Renamed and returns False, even if some labels have
+        ' Any runtime error jumps to ErrHandle and returns False, even if some labels have
         ' already printed.
-        On Error GoTo err_Renamed
+        On Error GoTo ErrHandle
         Dim i, ii, j, jj, maxno, nowrec As Integer
         Dim mdCode, mdCode2, mdML, mdCount, mdSom As String
         Dim wSuname, wkSom As String
@@ -205,7 +205,7 @@ Partial Public Class clsBarcode
                 mdML = Trim(Mid(codeRecord(i), 217, 3))
                 mdCount = Trim(Mid(codeRecord(i), 220, 6))
                 mdSom = Trim(Mid(codeRecord(i), 226))
-                windowsfont(2, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", Left(mdCode, 8))
+                windowsfont(2, nowrec, 18, 0, 2, 0, "돋움", Left(mdCode, 8))
                 If pMethodsub = "Y" Then
                     ' With Option Strict Off, the string fields are coerced to numbers. The mdML >
                     ' 0 check avoids dividing by zero, and 500 / 100 prints as "5.00".
@@ -213,12 +213,12 @@ Partial Public Class clsBarcode
                     If mdML > 0 Then
                         wkSom = mdCode2 / mdML
                     End If
-                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", Format(Val(wkSom), "###,##0.00"))
-                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCount)
-                    windowsfont(295, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdSom)
+                    windowsfont(160, nowrec, 18, 0, 2, 0, "돋움", Format(Val(wkSom), "###,##0.00"))
+                    windowsfont(233, nowrec, 18, 0, 2, 0, "돋움", mdCount)
+                    windowsfont(295, nowrec, 18, 0, 2, 0, "돋움", mdSom)
                 Else
-                    windowsfont(160, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCode2 & "/" & mdML)
-                    windowsfont(233, CInt(CStr(nowrec)), 18, 0, 2, 0, "돋움", mdCount)
+                    windowsfont(160, nowrec, 18, 0, 2, 0, "돋움", mdCode2 & "/" & mdML)
+                    windowsfont(233, nowrec, 18, 0, 2, 0, "돋움", mdCount)
                 End If
 
                 nowrec = nowrec + 21
@@ -230,7 +230,7 @@ Partial Public Class clsBarcode
         ToyakMixPrintBarcodeType0 = True
         On Error GoTo 0
         Exit Function
-err_Renamed:
+ErrHandle:
         closeport()
         ToyakMixPrintBarcodeType0 = False
         On Error GoTo 0

@@ -60,8 +60,8 @@ Partial Public Class clsBarcode
 
             Call StartLabel()
             Call ClearBuffer()
-            Call SetConfigOfPrinter(3, 20, 2, True, 0, True) ' 길이
-            Call SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 4 * 4)
+            Call SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True) ' 길이
+            Call SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 4 * 4)
 
             Call PrintTrueFont(8, 0, "돋움", 8, 0, False, True, False, "일자:", False)
             ' Same six characters of Ymd as three two-digit groups; the format restores any
@@ -199,8 +199,8 @@ ErrorHandler:
 
             Call StartLabel()
             Call ClearBuffer()
-            Call SetConfigOfPrinter(3, 20, 2, True, 0, True) ' 길이
-            Call SetPaper(0, 1, LabelWidth, LabelHeight, 0, 0, 4 * 4)
+            Call SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True) ' 길이
+            Call SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 4 * 4)
 
 
             Call PrintTrueFont(8, 0, "돋움", 7, 0, False, True, False, "일자:", False)
@@ -334,19 +334,12 @@ ErrorHandler:
             ' job.
             TscOpenPort(pPrinter)
 
-            Dim am As Integer, v1 As String, v2 As String, v3 As String, v4 As String, v5 As String, v6 As String, v7 As String
-            v1 = Trim(pMethod)
+            Dim am As Integer
 
-            If v1 = "3" Then  ' 진단파트
-                v2 = "50" : v3 = "25" : v4 = "3" : v5 = "13" : v6 = "0" : v7 = "3" : v1 = "-2"
-                Call setup(v2, v3, v4, v5, v6, v7, v1)
+            If Trim(pMethod) = "3" Then  ' 진단파트
+                Call setup("50", "25", "3", "13", "0", "3", "-2")
             Else
-                ' Both branches pass the same TSCLIB setup arguments except the height: this
-                ' branch fills v7 to v1 in reverse so setup gets width 50, height 22, speed 3,
-                ' density 13, sensor 0, gap 3, offset -2, while the "3" branch differs only by
-                ' height 25.
-                v7 = "50" : v6 = "22" : v5 = "3" : v4 = "13" : v3 = "0" : v2 = "3" : v1 = "-2"
-                Call setup(v7, v6, v5, v4, v3, v2, v1)
+                Call setup("50", "22", "3", "13", "0", "3", "-2")
             End If
 
             Call ClearBuffer_tsc()
@@ -402,9 +395,9 @@ ErrorHandler:
                 vQty = Trim(Mid(codeRecord(RecIndex), 220, 10))
 
                 ' Names are cut to 12 characters here, against 8 on the Toyak labels.
-                Call windowsfont(2, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", Microsoft.VisualBasic.Left(vName, 12))
-                Call windowsfont(250, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", vOrde & "/" & vUnit)
-                Call windowsfont(340, CInt(CStr(mycntProcess)), 18, 0, 2, 0, "돋움", vQty)
+                Call windowsfont(2, mycntProcess, 18, 0, 2, 0, "돋움", Microsoft.VisualBasic.Left(vName, 12))
+                Call windowsfont(250, mycntProcess, 18, 0, 2, 0, "돋움", vOrde & "/" & vUnit)
+                Call windowsfont(340, mycntProcess, 18, 0, 2, 0, "돋움", vQty)
 
                 mycntProcess = mycntProcess + 21
 

@@ -16,8 +16,8 @@ Partial Public Class clsBarcode
     Public Function NameBandPrintType5(pPrinter As String, Chart As String, Yuhyung As String, Suname As String, bsCode As String, Sex As String, Age As String, tAPPPATH As String, _
                                        pMethod As String, Optional nLeft As Integer = 0, Optional birthDay As String = "", Optional ByVal Ibymd As String = "") As Boolean
 
-        ' Any runtime error after this point jumps to L0 and the function returns False.
-        On Error GoTo L0
+        ' Any runtime error after this point jumps to ErrHandle and the function returns False.
+        On Error GoTo ErrHandle
 
         Dim nWidth As Long = 1510 / 10
         Dim nHeight As Long = 9080 / 10
@@ -37,8 +37,8 @@ Partial Public Class clsBarcode
         StartLabel()
         ClearBuffer()
 
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
         ' Every coordinate is multiplied by 8, and nLeft is added to the second coordinate before
         ' scaling. For example, with nLeft 2, (52 + 2) × 8 = 432.
@@ -67,7 +67,7 @@ Partial Public Class clsBarcode
 
         On Error GoTo 0
         Return True
-L0:
+ErrHandle:
         On Error GoTo 0
         Return False
 
@@ -76,7 +76,7 @@ L0:
     Public Function NameBandPrintType9(pPrinter As String, Chart As String, Yuhyung As String, Suname As String, bsCode As String, Sex As String, Age As String, tAPPPATH As String, _
                                     pMethod As String, Optional nLeft As Integer = 0, Optional birthDay As String = "", Optional ByVal Ibymd As String = "") As Boolean
 
-        On Error GoTo L3
+        On Error GoTo ErrHandle
 
         Dim nWidth As Long = 1510 / 10
         Dim nHeight As Long = 9080 / 10
@@ -95,10 +95,10 @@ L0:
         StartLabel()
         ClearBuffer()
 
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
-        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, 1, 4, 8, 64, 1, True, Chart)
+        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, CODE128, 4, 8, 64, ROTATE_90, True, Chart)
 
         Call PrintTrueFont(17 * 8, (90 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "이   름: ", False)
         ' Only an exact "I" appends "(Sex/Age)" after the name.
@@ -131,14 +131,14 @@ L0:
         On Error GoTo 0
         Return True
 
-L3:
+ErrHandle:
         On Error GoTo 0
         Return False
 
     End Function
 
     Public Function NameBandPrintTypeF(pPrinter As String, Chart As String, Yuhyung As String, Suname As String, bsCode As String, Sex As String, Age As String, tAPPPATH As String, pMethod As String, Optional nLeft As Integer = 0, Optional birthDay As String = "", Optional ByVal Ibymd As String = "") As Boolean
-        On Error GoTo L0
+        On Error GoTo ErrHandle
 
         Dim nWidth As Long = 1510 / 10
         Dim nHeight As Long = 9080 / 10
@@ -157,12 +157,12 @@ L3:
         StartLabel()
         ClearBuffer()
 
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
         ' Same layout as type 9, except the chart number is printed where the room would be, and
         ' the birth line never depends on pMethod.
-        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, 1, 4, 8, 64, 1, True, Chart)
+        Call Print1DBarcode(15 * 8, (45 + nLeft) * 8, CODE128, 4, 8, 64, ROTATE_90, True, Chart)
 
         Call PrintTrueFont(17 * 8, (90 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "이   름: ", False)
         Call PrintTrueFont(18 * 8, (106 + nLeft) * 8, "견고딕", 14, 1, False, True, False, Trim(Suname), False)
@@ -178,7 +178,7 @@ L3:
 
         On Error GoTo 0
         Return True
-L0:
+ErrHandle:
         On Error GoTo 0
         Return False
     End Function
@@ -219,8 +219,8 @@ L0:
             StartLabel()
             ClearBuffer()
 
-            SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-            SetPaper(0, 0, nWidth, nHeight, 2, 0, 24)
+            SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+            SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
             ' CInt(Age) throws on non-numeric text. Any exception goes to the message box below,
             ' which ends the label, disconnects the printer and returns False.
@@ -240,7 +240,7 @@ L0:
                 ' Barcode items always encode Chart, whatever their text, at height 48 instead of
                 ' the 64 used in the fixed layouts.
                 If item.barCode Then
-                    Print1DBarcode(fun_y(item.yValue), fun_x(item.xValue), 1, 4, 8, 48, 1, True, Chart)
+                    Print1DBarcode(fun_y(item.yValue), fun_x(item.xValue), CODE128, 4, 8, 48, ROTATE_90, True, Chart)
                 Else
                     Dim txt As String = print.GetText(item.text)
                     PrintTrueFont(fun_y(item.yValue), fun_x(item.xValue), "견고딕", item.fontSize, 1, False, True, False, txt, False)
@@ -383,8 +383,7 @@ L0:
     ''' </summary>
     Private Shared ReadOnly Property DefaultPrtName As String
         Get
-            Dim list As New PrinterSettings
-            Return list.PrinterName
+            Return New PrinterSettings().PrinterName
         End Get
     End Property
 
@@ -493,34 +492,16 @@ L0:
             For Each item In objList
 
                 If item.barCode Then
-                    Dim x As String = CStr(item.xValue)
-                    Dim y As String = CStr(item.yValue)
-                    Dim w As String = "128"
-                    Dim h As String = "63"
-                    Dim type As String = "2"
-                    Dim loc As String = "0"
-                    Dim width2 As String = "2"
-                    Dim height2 As String = "5"
                     ' The barcode always encodes the chart number, whatever the item's text.
-                    Call barcode(x, y, w, h, type, loc, width2, height2, chart)
+                    Call barcode(CStr(item.xValue), CStr(item.yValue), "128", "63", "2", "0", "2", "5", chart)
                 Else
-                    Dim txt As String = print.GetText(item.text)
-                    Dim x As Integer = item.xValue
-                    Dim y As Integer = item.yValue
-                    Dim fontSize As Integer = item.fontSize
-                    Dim bt As Integer = 0
-                    Dim fontType As Integer = 2
-                    Dim bt2 As Integer = 0
-                    Dim font = "돋움"
-                    Call windowsfont(x, y, fontSize, bt, fontType, bt2, font, txt)
+                    Call windowsfont(item.xValue, item.yValue, item.fontSize, 0, 2, 0, "돋움", print.GetText(item.text))
 
                 End If
 
             Next
 
-            Dim q2 As String = "1"
-            Dim q3 As String = "1"
-            Call printlabel(q2, q3)
+            Call printlabel("1", "1")
 
             Call closeport()
         Next

@@ -17,19 +17,19 @@ Partial Public Class clsBarcode
         ' Prints a fluid/injection label for every few entries of codeRecord, each page on its own
         ' printer connection. Entries are read from index 1 to UBound, so index 0 is never
         ' printed.
-        Dim COL As Integer
-        Dim ROW As Integer
+        Dim y As Integer
+        Dim page As Integer
         Dim MAX As Integer
         Dim IDX As Integer
         Dim MaxLine As Integer
 
-        Dim v1nurabn As Integer
+        Dim itemIndex As Integer
         Dim mcode As String
         Dim mqty As String
         Dim mQ_GB As String
         Dim mQ_DIV As String
-        Dim VAL_0 As Long
-        Dim VAL_1 As Long
+        Dim LabelWidth As Long
+        Dim LabelHeight As Long
 
         Dim nPrnMode As Integer
 
@@ -39,8 +39,8 @@ Partial Public Class clsBarcode
 
         On Error GoTo ERR_PRT
 
-        VAL_0 = 400
-        VAL_1 = 200
+        LabelWidth = 400
+        LabelHeight = 200
 
         MAX = UBound(codeRecord)
 
@@ -51,75 +51,75 @@ Partial Public Class clsBarcode
         ' With no entries to print there is still one page, carrying only the header.
         If MaxLine = 0 Then MaxLine = 1
 
-        For ROW = 1 To MaxLine
+        For page = 1 To MaxLine
 
             If Not ConnectPrinter(pPrinter) Then
                 Return False
             End If
             StartLabel()
             ClearBuffer()
-            SetConfigOfPrinter(3, 20, 2, True, 0, True)
-            ' Rows are spaced 8 dots apart, and COL counts rows, so each step of 3 moves down 24
+            SetConfigOfPrinter(SPEED_50, 20, 2, True, 0, True)
+            ' Rows are spaced 8 dots apart, and y counts rows, so each step of 3 moves down 24
             ' dots.
-            SetPaper(0, 1, VAL_0, VAL_1, 0, 0, 16)
+            SetPaper(0, 1, LabelWidth, LabelHeight, GAP, 0, 16)
 
-            COL = 0
+            y = 0
 
             '첫번째 줄
-            PrintTrueFont(8, COL * 8, "돋움", 7, 0, False, True, False, "일자:", False)
+            PrintTrueFont(8, y * 8, "돋움", 7, 0, False, True, False, "일자:", False)
             ' Takes characters 3 to 8 of Ymd, so an eight-digit yyyymmdd date prints as yy-mm-dd.
-            PrintTrueFont(56, COL * 8, "돋움", 7, 0, False, True, False, Format(myVal(Mid(Ymd, 3, 6)), "00-00-00"), False)
+            PrintTrueFont(56, y * 8, "돋움", 7, 0, False, True, False, Format(myVal(Mid(Ymd, 3, 6)), "00-00-00"), False)
 
             ' Outpatients get no room field at all.
             If Trim(Weibgu) = "2" Then
-                PrintTrueFont(160, COL * 8, "돋움", 7, 0, False, True, False, "외래환자", False)
+                PrintTrueFont(160, y * 8, "돋움", 7, 0, False, True, False, "외래환자", False)
             Else
-                PrintTrueFont(160, COL * 8, "돋움", 7, 0, False, True, False, "병실:", False)
+                PrintTrueFont(160, y * 8, "돋움", 7, 0, False, True, False, "병실:", False)
                 ' Characters 4 to 7 of bsCode hold the room, and Val drops the leading zeros:
                 ' "0305" prints as "305호".
-                If Trim(bsCode) <> "" Then PrintTrueFont(208, COL * 8, "돋움", 7, 0, False, True, False, Val(Mid(bsCode, 4, 4)) & "호", False)
+                If Trim(bsCode) <> "" Then PrintTrueFont(208, y * 8, "돋움", 7, 0, False, True, False, Val(Mid(bsCode, 4, 4)) & "호", False)
             End If
 
-            PrintTrueFont(272, COL * 8, "돋움", 7, 0, False, True, False, "진찰:", False)
-            PrintTrueFont(320, COL * 8, "돋움", 7, 0, False, True, False, Jinchal, False)
-            PrintTrueFont(352, COL * 8, "돋움", 7, 0, False, True, False, "P:" & ROW, False)
+            PrintTrueFont(272, y * 8, "돋움", 7, 0, False, True, False, "진찰:", False)
+            PrintTrueFont(320, y * 8, "돋움", 7, 0, False, True, False, Jinchal, False)
+            PrintTrueFont(352, y * 8, "돋움", 7, 0, False, True, False, "P:" & page, False)
 
-            COL = COL + 3
+            y = y + 3
 
-            PrintTrueFont(8, COL * 8, "돋움", 7, 0, False, True, False, "차트:", False)
-            PrintTrueFont(56, COL * 8, "돋움", 7, 0, False, True, False, Chart, False)
+            PrintTrueFont(8, y * 8, "돋움", 7, 0, False, True, False, "차트:", False)
+            PrintTrueFont(56, y * 8, "돋움", 7, 0, False, True, False, Chart, False)
 
-            PrintTrueFont(160, COL * 8, "돋움", 7, 0, False, True, False, "성명:", False)
-            PrintTrueFont(208, COL * 8, "돋움", 7, 0, False, True, False, Suname & " (" & Sex & "/" & Age & ")", False)
+            PrintTrueFont(160, y * 8, "돋움", 7, 0, False, True, False, "성명:", False)
+            PrintTrueFont(208, y * 8, "돋움", 7, 0, False, True, False, Suname & " (" & Sex & "/" & Age & ")", False)
 
             If WSREC.DisplayBarcodeTime Then
-                COL = COL + 3
-                PrintTrueFont(280, COL * 8, "돋움", 7, 0, False, True, False, String.Format("시간:{0:HH:mm}", getDate(time, Date.MinValue)), False)
+                y = y + 3
+                PrintTrueFont(280, y * 8, "돋움", 7, 0, False, True, False, String.Format("시간:{0:HH:mm}", getDate(time, Date.MinValue)), False)
             End If
 
-            COL = COL + 3
+            y = y + 3
 
-            PrintTrueFont(0, COL * 8, "돋움", 7, 0, False, True, False, "-------------------------------------------------", False)
+            PrintTrueFont(0, y * 8, "돋움", 7, 0, False, True, False, "-------------------------------------------------", False)
             ' Index of the first entry on this page, minus one. Page 2 at 5 per page starts at
             ' entry 6.
-            v1nurabn = (ROW - 1) * nPrnMode
+            itemIndex = (page - 1) * nPrnMode
 
             For IDX = 1 To nPrnMode
-                v1nurabn = v1nurabn + 1
+                itemIndex = itemIndex + 1
                 ' The last page may hold fewer lines than nPrnMode.
-                If v1nurabn > MAX Then Exit For
+                If itemIndex > MAX Then Exit For
 
                 ' Each entry is fixed-width: item at 9–208, dose at 209–216, unit at 217–219,
                 ' usage at 220–229.
-                mcode = Trim(Mid(codeRecord(v1nurabn), 9, 200)) '항목
-                mqty = Trim(Mid(codeRecord(v1nurabn), 209, 8)) '용량
-                mQ_GB = Trim(Mid(codeRecord(v1nurabn), 217, 3)) '단위
-                mQ_DIV = Trim(Mid(codeRecord(v1nurabn), 220, 10)) '용법
+                mcode = Trim(Mid(codeRecord(itemIndex), 9, 200)) '항목
+                mqty = Trim(Mid(codeRecord(itemIndex), 209, 8)) '용량
+                mQ_GB = Trim(Mid(codeRecord(itemIndex), 217, 3)) '단위
+                mQ_DIV = Trim(Mid(codeRecord(itemIndex), 220, 10)) '용법
 
                 ' The item is cut to 12 characters so it stays clear of the dose column at x=280.
-                PrintTrueFont(8, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, Left(mcode, 12), False)
-                PrintTrueFont(280, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, mqty & "/" & mQ_GB, False)
-                PrintTrueFont(360, (IDX * 3 + COL) * 8, "돋움", 7, 0, False, True, False, mQ_DIV, False)
+                PrintTrueFont(8, (IDX * 3 + y) * 8, "돋움", 7, 0, False, True, False, Left(mcode, 12), False)
+                PrintTrueFont(280, (IDX * 3 + y) * 8, "돋움", 7, 0, False, True, False, mqty & "/" & mQ_GB, False)
+                PrintTrueFont(360, (IDX * 3 + y) * 8, "돋움", 7, 0, False, True, False, mQ_DIV, False)
 
             Next
 
@@ -159,11 +159,11 @@ ERR_PRT:
         ' Changes the current directory of the whole process and does not restore it.
         ChDir(tAPPPATH)
 
-        Dim VAL_0 As Long
-        Dim VAL_1 As Long
+        Dim nWidth As Long
+        Dim nHeight As Long
 
-        VAL_0 = 160
-        VAL_1 = 2160
+        nWidth = 160
+        nHeight = 2160
 
         If Not ConnectPrinter(pPrinter) Then
             Return False
@@ -171,8 +171,8 @@ ERR_PRT:
 
         StartLabel()
         ClearBuffer()
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, VAL_0, VAL_1, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
 Selcase_L1:
         Select Case Trim(pMethod)
@@ -185,7 +185,7 @@ Selcase_L1:
         Select Case Trim(pMethod)
             Case "B"
                 If barPrint Then
-                    Print1DBarcode(120, (47 + nLeft) * 8, 1, 4, 8, 48, 1, True, Chart)            '등록번호
+                    Print1DBarcode(120, (47 + nLeft) * 8, CODE128, 4, 8, 48, ROTATE_90, True, Chart)            '등록번호
                 Else
                     PrintTrueFont(120, (47 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "등록번호: ", False)
                     ' Val drops leading zeros, so chart "0001234" prints as 1234.
@@ -195,7 +195,7 @@ Selcase_L1:
                 PrintTrueFont(120, (87 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "이   름: ", False)
             Case Else
                 If barPrint Then
-                    Print1DBarcode(120, (42 + nLeft) * 8, 1, 4, 4, 32, 1, True, Chart)            '등록번호
+                    Print1DBarcode(120, (42 + nLeft) * 8, CODE128, 4, 4, 32, ROTATE_90, True, Chart)            '등록번호
                 Else
                     PrintTrueFont(120, (45 + nLeft) * 8, "견고딕", 12, 1, False, True, False, "등록번호: ", False)
                     PrintTrueFont(128, (65 + nLeft) * 8, "견고딕", 15, 1, False, True, False, Val(Chart), False)
@@ -302,11 +302,11 @@ ERR_PRT:
 
         ChDir(tAPPPATH)
 
-        Dim VAL_0 As Long
-        Dim VAL_1 As Long
+        Dim nWidth As Long
+        Dim nHeight As Long
 
-        VAL_0 = 160
-        VAL_1 = 2160
+        nWidth = 160
+        nHeight = 2160
 
         If Not ConnectPrinter(pPrinter) Then
             Return False
@@ -314,8 +314,8 @@ ERR_PRT:
 
         StartLabel()
         ClearBuffer()
-        SetConfigOfPrinter(3, 20, 0, AutoCut, 0, False)
-        SetPaper(0, 0, VAL_0, VAL_1, 2, 0, 24)
+        SetConfigOfPrinter(SPEED_50, 20, 0, AutoCut, 0, False)
+        SetPaper(0, 0, nWidth, nHeight, BLACKMARK, 0, 24)
 
         PrintTrueFont(120, (47 + nLeft) * 8, "견고딕", 11, 1, False, True, False, "이   름: ", False)
         PrintTrueFont(128, (61 + nLeft) * 8, "견고딕", 13, 1, False, True, False, Trim(Suname), False)
