@@ -11,7 +11,7 @@ Imports FarPoint.Win.Spread
 Partial Public Class frmChPrint
     Inherits DevComponents.DotNetBar.OfficeForm
 
-    Private Structure EDBMasgerData
+    Private Structure EDBMasterData
         Dim Version As String
         Dim PrinterInfo As String   'L:비금연\D:금연용지 비금연
         Dim PGubun As String        '#A 
@@ -58,7 +58,7 @@ Partial Public Class frmChPrint
         Dim Haesu As String
         Dim Chongto As String
         Dim YongbupCode As String
-        Dim Yongup As String
+        Dim Yongbup As String
     End Structure
 
     ''' <summary>
@@ -67,7 +67,7 @@ Partial Public Class frmChPrint
     ''' must not be reordered or resized.
     ''' </summary>
     Private Sub EDB2DBarcode(ByRef cbR As CherbangRecord)
-        Dim EDBMaster As EDBMasgerData
+        Dim EDBMaster As EDBMasterData
         Dim EdbYak() As EdbYakData
         Dim EdbJusa() As EdbJusaData
         Dim Ecode As Integer
@@ -317,7 +317,7 @@ Partial Public Class frmChPrint
                     .Haesu = Format(cbR.jusaR(CNT).Haesu, "000")
                     .Chongto = Format(cbR.jusaR(CNT).Chongto, "000")
                     .YongbupCode = modCommon.GetStr(cbR.jusaR(CNT).Yongbup)
-                    .Yongup = "|" & Replace(Format(CDbl(cbR.jusaR(CNT).hToyak), "####0.0000"), ".", "")
+                    .Yongbup = "|" & Replace(Format(CDbl(cbR.jusaR(CNT).hToyak), "####0.0000"), ".", "")
 
                     Mystr = Mystr & modCommon.HLeft(.JusaGubun, 2, False)
                     Mystr = Mystr & modCommon.HLeft(.Gupyeo, 1, False)
@@ -327,7 +327,7 @@ Partial Public Class frmChPrint
                     Mystr = Mystr & modCommon.HLeft(.Haesu, 3, False)
                     Mystr = Mystr & modCommon.HLeft(.Chongto, 3, False)
                     Mystr = Mystr & modCommon.HLeft(.YongbupCode, 6, False)
-                    Mystr = Mystr & modCommon.HLeft(.Yongup, 100, False)
+                    Mystr = Mystr & modCommon.HLeft(.Yongbup, 100, False)
                 End With
             End If
         Next
@@ -376,35 +376,35 @@ Partial Public Class frmChPrint
 
     Private Sub btnSignSetup_Click(sender As Object, e As EventArgs) Handles btnSignSetup.Click
         Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
-        Dim LeftMargine As Integer
-        Dim TopMargine As Integer
+        Dim LeftMargin As Integer
+        Dim TopMargin As Integer
 
         ' Setup kind "1" is the signature position, and the stored margins are handed to the setup
         ' dialog as its starting values.
-        Call PageSetupRead("1", LeftMargine, TopMargine, 0, 0)
-        Call commonDLL.PrintPageSetup("처방전사인", "1", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), "", "", , , BasePath)
+        Call PageSetupRead("1", LeftMargin, TopMargin, 0, 0)
+        Call commonDLL.PrintPageSetup("처방전사인", "1", CurrentRecord.prForm, CStr(LeftMargin), CStr(TopMargin), "", "", , , BasePath)
     End Sub
 
     Private Sub btnPage_Click(sender As Object, e As EventArgs) Handles btnPage.Click
         Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
-        Dim LeftMargine As Integer
-        Dim TopMargine As Integer
+        Dim LeftMargin As Integer
+        Dim TopMargin As Integer
 
         ' Setup kind "3" is the page position.
-        Call PageSetupRead("3", LeftMargine, TopMargine, 0, 0)
-        Call commonDLL.PrintPageSetup("처방전페이지", "3", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), "", "", , , BasePath)
+        Call PageSetupRead("3", LeftMargin, TopMargin, 0, 0)
+        Call commonDLL.PrintPageSetup("처방전페이지", "3", CurrentRecord.prForm, CStr(LeftMargin), CStr(TopMargin), "", "", , , BasePath)
     End Sub
 
     Private Sub btnBarcode_Click(sender As Object, e As EventArgs) Handles btnBarcode.Click
         Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
-        Dim LeftMargine As Integer
-        Dim TopMargine As Integer
-        Dim HeightMargine As Integer
-        Dim WidthMargine As Integer
+        Dim LeftMargin As Integer
+        Dim TopMargin As Integer
+        Dim HeightMargin As Integer
+        Dim WidthMargin As Integer
 
         ' Setup kind "2" is the barcode position and size.
-        Call PageSetupRead("2", LeftMargine, TopMargine, HeightMargine, WidthMargine)
-        Call commonDLL.PrintPageSetup("처방전바코드", "2", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), CStr(HeightMargine), CStr(WidthMargine), , , BasePath)
+        Call PageSetupRead("2", LeftMargin, TopMargin, HeightMargin, WidthMargin)
+        Call commonDLL.PrintPageSetup("처방전바코드", "2", CurrentRecord.prForm, CStr(LeftMargin), CStr(TopMargin), CStr(HeightMargin), CStr(WidthMargin), , , BasePath)
     End Sub
 
     Private Sub btnPageSetup_Click(sender As Object, e As EventArgs) Handles btnPageSetup.Click
