@@ -73,7 +73,7 @@ Partial Public Class frmChPrint
         Dim Ecode As Integer
         Dim CNT As Integer
         Dim Mystr As String
-        Dim Aunit As String
+        Dim gu As String
         Dim LR As Integer
         Dim ResultEDB As String
         Dim ResultStr As String
@@ -177,17 +177,17 @@ Partial Public Class frmChPrint
         EDBMaster.Yongbup = "" '전체용법(200)
         EDBMaster.Jojechamgo = ""
 
-        Dim SkCNT As String
-        SkCNT = ""
+        Dim skCodes As String
+        skCodes = ""
         If cbR.skR IsNot Nothing AndAlso Trim(cbR.skR(1).skCode) <> "" Then
-            SkCNT = cbR.skR(1).skCode
-            If Trim(cbR.skR(2).skCode) <> "" Then SkCNT = SkCNT & "!" & cbR.skR(2).skCode
+            skCodes = cbR.skR(1).skCode
+            If Trim(cbR.skR(2).skCode) <> "" Then skCodes = skCodes & "!" & cbR.skR(2).skCode
         End If
 
         ' The layout is "05", eight empty slots, the powder flag ("1" or "0"), then up to two
         ' disease codes joined by "!". For example, Pulv "1" with J00 and K21 gives
         ' "05||||||||1|J00!K21|".
-        EDBMaster.Jojechamgo = "05" & "||||||||" & If(cbR.Pulv <> "1", "0", cbR.Pulv) & "|" & SkCNT & "|"
+        EDBMaster.Jojechamgo = "05" & "||||||||" & If(cbR.Pulv <> "1", "0", cbR.Pulv) & "|" & skCodes & "|"
 
 
         Mystr = modCommon.HLeft(EDBMaster.Version, 7, False)
@@ -236,8 +236,8 @@ Partial Public Class frmChPrint
                 ReDim Preserve EdbYak(CNT)
                 With EdbYak(CNT)
                     .YakGubun = "#B"
-                    Aunit = UCase(cbR.toyakR(CNT).Gu)
-                    Select Case Aunit
+                    gu = UCase(cbR.toyakR(CNT).Gu)
+                    Select Case gu
                         Case "0", "6", "8", "9"
                             .Category = "1"
                         Case "1"
@@ -287,8 +287,8 @@ Partial Public Class frmChPrint
                 ReDim Preserve EdbJusa(CNT)
                 With EdbJusa(CNT)
                     .JusaGubun = "#C"
-                    Aunit = UCase(cbR.jusaR(CNT).Gu)
-                    Select Case Aunit
+                    gu = UCase(cbR.jusaR(CNT).Gu)
+                    Select Case gu
                         Case "0"
                             .Gupyeo = "1"
                         Case "2"
@@ -317,7 +317,7 @@ Partial Public Class frmChPrint
                     .Haesu = Format(cbR.jusaR(CNT).Haesu, "000")
                     .Chongto = Format(cbR.jusaR(CNT).Chongto, "000")
                     .YongbupCode = modCommon.GetStr(cbR.jusaR(CNT).Yongbup)
-                    .Yongbup = "|" & Replace(Format(CDbl(cbR.jusaR(CNT).hToyak), "####0.0000"), ".", "")
+                    .Yongbup = "|" & Replace(Format(cbR.jusaR(CNT).hToyak, "####0.0000"), ".", "")
 
                     Mystr = Mystr & modCommon.HLeft(.JusaGubun, 2, False)
                     Mystr = Mystr & modCommon.HLeft(.Gupyeo, 1, False)
