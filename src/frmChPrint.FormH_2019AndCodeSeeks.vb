@@ -19,12 +19,12 @@ Partial Public Class frmChPrint
         Dim n As Long
         Dim signLeft As Integer
         Dim signTop As Integer
-        Dim bM As Single, bT As Single, bW As Single, bL As Single
-        Dim sgKiho As String
+        Dim barLeft As Single, barTop As Single, barWidth As Single, barHeight As Single
+        Dim yoPrint As String
 
         With CurrentRecord
 
-            _drawPrinter.Set_Position(e, sheet_Column, sheet_Row, CType(.dX, Single), CType(.dY, Single))
+            _drawPrinter.Set_Position(e, sheet_Column, sheet_Row, .dX, .dY)
 
             ' nPages counts pages within the current copy, and BoCnt rises only on a copy's first
             ' page. Every page of one copy therefore shows the same boMessage entry.
@@ -67,7 +67,7 @@ Partial Public Class frmChPrint
                 _drawPrinter.myCelText_ForVB("연락처 : ", 2, 4, 12, 16, "R", , , , -1)
                 ' If only one number is present, that number prints. If both are present, it
                 ' prints as Tel(hpTel).
-                _drawPrinter.myCelText_ForVB(IIf(Trim(CurrentRecord.Tel) = "", CurrentRecord.hpTel, IIf(Trim(CurrentRecord.hpTel) = "", CurrentRecord.Tel, CurrentRecord.Tel & "(" & CurrentRecord.hpTel & ")")), 2, 4, 16, 29, "L", , , , CType("0", Integer))
+                _drawPrinter.myCelText_ForVB(IIf(Trim(CurrentRecord.Tel) = "", CurrentRecord.hpTel, IIf(Trim(CurrentRecord.hpTel) = "", CurrentRecord.Tel, CurrentRecord.Tel & "(" & CurrentRecord.hpTel & ")")), 2, 4, 16, 29, "L", , , , 0)
             End If
             '-----------------------------------------------------------------------------------------------------
 
@@ -115,11 +115,11 @@ Partial Public Class frmChPrint
             End If
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
-            sgKiho = UCase(.prYoPrint)
+            yoPrint = UCase(.prYoPrint)
             ' prYoPrint "Y" skips this whole block. "M" prints only the doctor's name and licence
             ' lines. Any other value also prints the clinic code, name, phone and fax.
-            If sgKiho <> "Y" Then
-                If sgKiho = "M" Then '원장님명의 예외처리
+            If yoPrint <> "Y" Then
+                If yoPrint = "M" Then '원장님명의 예외처리
                     _drawPrinter.Font("돋움", 12, FontStyle.Regular, GraphicsUnit.Point, 1)
                     _drawPrinter.myText_ForVB(.DoctorName, 19, 21, 24, 32, "C") '-원장님명 인쇄 위치수정 - 2021.03.18
                     _drawPrinter.Font("돋움", 10, FontStyle.Regular, GraphicsUnit.Point, 1)
@@ -241,18 +241,18 @@ Partial Public Class frmChPrint
                 ' and a size of 80 x 80, and any positive barcode setting replaces the matching
                 ' default.
                 If UCase(.prBarPrint) = "Y" Then
-                    bM = 620
-                    bT = 900
-                    bW = 80
-                    If .barcodeW > 0 Then bW = .barcodeW
+                    barLeft = 620
+                    barTop = 900
+                    barWidth = 80
+                    If .barcodeW > 0 Then barWidth = .barcodeW
 
-                    bL = 80
-                    If .barcodeH > 0 Then bL = .barcodeH
+                    barHeight = 80
+                    If .barcodeH > 0 Then barHeight = .barcodeH
 
-                    If .barcodeL > 0 Then bM = .barcodeL
-                    If .barcodeT > 0 Then bT = .barcodeT
+                    If .barcodeL > 0 Then barLeft = .barcodeL
+                    If .barcodeT > 0 Then barTop = .barcodeT
                     If Not CurrentRecord.barCodeImg Is Nothing Then
-                        e.Graphics.DrawImage(CurrentRecord.barCodeImg, bM, bT, bW, bL)
+                        e.Graphics.DrawImage(CurrentRecord.barCodeImg, barLeft, barTop, barWidth, barHeight)
                     End If
 
 
