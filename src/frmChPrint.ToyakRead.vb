@@ -22,7 +22,7 @@ Partial Public Class frmChPrint
                           Optional ByRef injOut As Boolean = False,
                           Optional ByRef DrugExist As Boolean = False,
                           Optional ByRef otherOrder As Boolean = False)
-        Dim sqlerr As String = String.Format(" 
+        Dim jyQuery As String = String.Format(" 
 SELECT jy_yscode, jy_gu, jy_wecode, jy_haesu, jy_chongto, 
     jy_htoyak, jy_yongbup, jy_chamgo, jy_dup, jy_ilto, jy_giwang,
     jy_etc4, jy_etc25, ys_hmcode, jy_notpulv, ys_etc2,
@@ -41,15 +41,15 @@ AND jy_dc <> '1' ", CurrentRecord.jrTable, CurrentRecord.jyTable, SqlLiteral(Cur
                                                     SqlLiteral(CurrentRecord.Yuhyung), SqlLiteral(CurrentRecord.Jinchal), SqlLiteral(CurrentRecord.Ymd), SqlLiteral(hCode))
 
         If Trim(hCode) = "03" Or Trim(hCode) = "04" And UCase(CurrentRecord.prInJusa) <> "Y" Then
-            sqlerr += String.Format(ControlChars.NewLine & "AND jy_wecode = '' " & ControlChars.NewLine & "AND jy_gyobu = {0} ", CurrentRecord.Gyobu)
+            jyQuery += String.Format(ControlChars.NewLine & "AND jy_wecode = '' " & ControlChars.NewLine & "AND jy_gyobu = {0} ", CurrentRecord.Gyobu)
             If Trim(hCode) = "04" Then
-                sqlerr += ControlChars.NewLine & "AND jy_mcode < '60' "
+                jyQuery += ControlChars.NewLine & "AND jy_mcode < '60' "
             End If
         End If
         ' jy_dup ordering fixes the order of the entries in yakR.
-        sqlerr += " " & ControlChars.NewLine & "ORDER BY jy_dup ASC "
+        jyQuery += " " & ControlChars.NewLine & "ORDER BY jy_dup ASC "
 
-        Dim dt0 As DataTable = My_SELECT(myCon, sqlerr, WSREC.DBDir)
+        Dim dt0 As DataTable = My_SELECT(myCon, jyQuery, WSREC.DBDir)
         ' With no rows, yakR, jojeR and every flag stay as the caller passed them.
         If dt0.Rows.Count = 0 Then
             dt0 = Nothing
