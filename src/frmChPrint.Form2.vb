@@ -40,11 +40,11 @@ Partial Public Class frmChPrint
         ' The signature is printed only when the first character of Setup29 is "Y" and the file
         ' exists, because Dir returns an empty string for a missing file.
         If Mid(WSREC.Setup29, 1, 1) = "Y" And Dir(CurrentRecord.signFile) <> "" Then
-            Dim BlankImage As Image = Image.FromFile(CurrentRecord.signFile)
+            Dim signFileImage As Image = Image.FromFile(CurrentRecord.signFile)
             ' The image is copied into a new Bitmap before the source is disposed. Image.FromFile
             ' keeps the file locked until the image is disposed.
-            Using BlankImage
-                Using sign As New Bitmap(BlankImage)
+            Using signFileImage
+                Using sign As New Bitmap(signFileImage)
                     _drawPrinter.myDrawPic(sign, 29, 21, 34, 24)
                 End Using
             End Using

@@ -130,7 +130,7 @@ Partial Public Class frmChPrint
             _drawPrinter.Font("바탕", 10, FontStyle.Regular)
             ' This stays False unless this page prints at least one jusaR line, so the iIn and
             ' iOut marks appear only on pages that carry such lines.
-            Dim PrintBaLineCnt As Boolean : PrintBaLineCnt = False
+            Dim jusaPrinted As Boolean : jusaPrinted = False
             ss = (.nPages - 1) * .LinePerPage04 + 1
             LineCnt = 1
             ' This uses the same paging as the drug lines, but with LinePerPage04 and jCnt. Its
@@ -138,7 +138,7 @@ Partial Public Class frmChPrint
             For X = ss To ss + .LinePerPage04 - 1
                 If X > .jCnt Then Exit For
                 If .jusaR(X).pyCode <> "" Then
-                    PrintBaLineCnt = True
+                    jusaPrinted = True
                     _drawPrinter.myCelText(.jusaR(X).pyCode, 2, 47 + (LineCnt - 1), 8, 47 + LineCnt, , 5, , , , IIf(IsNumeric(.jusaR(X).pyCode), CurrentRecord.sDistance, False))
                     _drawPrinter.myCelText(.jusaR(X).ysMyung, 7, 47 + (LineCnt - 1), 23, 47 + LineCnt, , , , , 1)
                     _drawPrinter.myCelText(Format(.jusaR(X).hToyak, "#,##0.00##"), 23, 47 + (LineCnt - 1), 29, 47 + LineCnt, "R", -3)
@@ -148,7 +148,7 @@ Partial Public Class frmChPrint
                 End If
             Next
 
-            If PrintBaLineCnt Then
+            If jusaPrinted Then
                 _drawPrinter.Font("바탕", 17, FontStyle.Bold)
                 If Trim(.iIn) <> "" Then
                     _drawPrinter.myCelText(.iIn, 21, 44, 22, 46, "C")
