@@ -46,7 +46,7 @@ Partial Public Class frmChPrint
         Dim strTemp As String
         Dim tmpPr As String
         Dim funRtn As Integer
-        Dim isKiosk As Integer
+        Dim maesu As Integer
         Dim SQL As String
 
         With CurrentRecord
@@ -368,7 +368,7 @@ CODE3000:
             End Select
         End With
 
-        CherbangPrint(isKiosk, strTemp, tmpPr, prtImg, printerName)
+        CherbangPrint(maesu, strTemp, tmpPr, prtImg, printerName)
 
         ' Preview never marks the prescription as printed.
         If inPreview = False Then
@@ -392,14 +392,14 @@ CODE3000:
     End Sub
 
     Private Function GetDefaultPrinter() As String
-        Dim PRTSET As New Printing.PrinterSettings
-        Dim pssINTALLEDPRT As Printing.PrinterSettings.StringCollection = Printing.PrinterSettings.InstalledPrinters
-        For Each PssCHPRTSET As String In pssINTALLEDPRT
-            PRTSET.PrinterName = PssCHPRTSET
-            If PRTSET.IsDefaultPrinter Then
-                Return PssCHPRTSET
+        Dim settings As New Printing.PrinterSettings
+        Dim installedPrinters As Printing.PrinterSettings.StringCollection = Printing.PrinterSettings.InstalledPrinters
+        For Each printerName As String In installedPrinters
+            settings.PrinterName = printerName
+            If settings.IsDefaultPrinter Then
+                Return printerName
             End If
-        Next PssCHPRTSET
+        Next printerName
         ' Returns Nothing when no installed printer is the default.
         Return vbNullString
     End Function
