@@ -7,7 +7,7 @@ Partial Public Class frmChPrint
         Dim myRec As System.Data.DataTable
         Dim mySelect As String
 
-        Dim strSKCODE As String = ""
+        Dim strSpecialCode As String = ""
         Dim strJUSA As String = ""
         Dim ix As Long
 
@@ -124,20 +124,20 @@ Partial Public Class frmChPrint
         End If
 
         ' 산정특례
-        If SpecialCodeSeek(strSKCODE, strSuinGubun) Then      ' 약품코드에 산정특례
+        If SpecialCodeSeek(strSpecialCode, strSuinGubun) Then      ' 약품코드에 산정특례
             ' A separate order adds the notice only when strSuinGubun is set. A regular order adds
             ' it only when strSuinGubun is empty.
             If CurrentRecord.otherOrder Then
                 If Trim(strSuinGubun) <> "" Then
                     ix += 1
                     ReDim Preserve jojeR(ix)
-                    jojeR(ix) = strSKCODE & " (산정특례)"
+                    jojeR(ix) = strSpecialCode & " (산정특례)"
                 End If
             Else
                 If Trim(strSuinGubun) = "" Then       ' 조제코드에 산정특례
                     ix += 1
                     ReDim Preserve jojeR(ix)
-                    jojeR(ix) = strSKCODE & " (산정특례)"
+                    jojeR(ix) = strSpecialCode & " (산정특례)"
                 End If
             End If
         End If
@@ -222,7 +222,7 @@ Partial Public Class frmChPrint
 
         Dim strSKCODE As String
         Dim strYMD As String
-        Dim strJUSA As String
+        Dim strSpecialCode As String
         Dim strSANGCODE As String
 
         Dim vx As Integer = 0
@@ -249,7 +249,7 @@ Partial Public Class frmChPrint
 
         ' 2023.12 월별 테이블 분리
         Dim firstDay As DateTime = getDate(startYMD, DateTime.MinValue)
-        Dim firstDayTableName As String
+        Dim monthTableName As String
         Dim currentDay As DateTime = firstDay
         Dim endDay As DateTime = getDate(endYMD, DateTime.MinValue)
 
@@ -257,14 +257,14 @@ Partial Public Class frmChPrint
         ' existing monthly table with UNION ALL. Example: 20240120 to 20240305 reads js202401,
         ' js202402 and js202403, skipping any that do not exist.
         While True
-            firstDayTableName = $"js{currentDay:yyyyMM}"
-            If TableExists(jinryoDir, firstDayTableName) Then
+            monthTableName = $"js{currentDay:yyyyMM}"
+            If TableExists(jinryoDir, monthTableName) Then
                 If newQuery <> "" Then
                     newQuery &= " UNION ALL "
                 End If
 
                 SQL = $"
-                    SELECT js_skcode, js_ymd, js_dup, js_specialcode, js_sanghae FROM {firstDayTableName} 
+                    SELECT js_skcode, js_ymd, js_dup, js_specialcode, js_sanghae FROM {monthTableName} 
                     WHERE js_saup = '{SqlEscape(CurrentRecord.Saup)}' 
                     AND js_weibgu = '{SqlEscape(CurrentRecord.Weibgu)}'  
                     AND js_chart= '{SqlEscape(CurrentRecord.Chart)}' 
@@ -309,16 +309,16 @@ Partial Public Class frmChPrint
                 ' Dots are removed from disease codes before printing.
                 strSKCODE = Replace(Trim(dr("js_skcode") & ""), ".", "")
                 strYMD = Trim(dr("js_ymd") & "")
-                strJUSA = Trim(dr("js_specialcode") & "")
+                strSpecialCode = Trim(dr("js_specialcode") & "")
                 strSANGCODE = Trim(dr("js_sanghae") & "")
 
                 ' A row after the prescription day can only appear when no date filter was
                 ' applied. Its special code is dropped.
-                If Trim(strYMD) > Trim(CurrentRecord.Ymd) Then strJUSA = ""
+                If Trim(strYMD) > Trim(CurrentRecord.Ymd) Then strSpecialCode = ""
 
                 ' Slots 1 and 2 are used; index 0 stays empty. "Y" and "F" take every disease
                 ' code, otherwise only rows with a special code. "F" fills slot 1 only.
-                If prSkPrinting = "Y" Or prSkPrinting = "F" Or Trim(strJUSA) <> "" Then     ' 산정특례 코드만 정규표시
+                If prSkPrinting = "Y" Or prSkPrinting = "F" Or Trim(strSpecialCode) <> "" Then     ' 산정특례 코드만 정규표시
                     If Trim(skR(1).skCode) = "" Then
                         skR(1).skCode = Trim(strSKCODE)
                     ElseIf Trim(skR(2).skCode) = "" AndAlso prSkPrinting <> "F" Then
@@ -327,11 +327,11 @@ Partial Public Class frmChPrint
                 End If
 
                 ' Special codes come only from rows dated on the prescription day itself.
-                If Trim(strYMD) = Trim(CurrentRecord.Ymd) And Trim(strJUSA) <> "" Then
+                If Trim(strYMD) = Trim(CurrentRecord.Ymd) And Trim(strSpecialCode) <> "" Then
                     If Trim(skR(1).SpecialCode) = "" Then
-                        skR(1).SpecialCode = Trim(strJUSA)
+                        skR(1).SpecialCode = Trim(strSpecialCode)
                     ElseIf Trim(skR(2).SpecialCode) = "" Then
-                        skR(2).SpecialCode = Trim(strJUSA)
+                        skR(2).SpecialCode = Trim(strSpecialCode)
                     End If
                 End If
 
@@ -339,19 +339,19 @@ Partial Public Class frmChPrint
                 ' left out. Both lists then hold disjoint sets.
                 If otherOrder Then      ' 별도처방 코드만
                     If Trim(strSANGCODE) = "" Then
-                        strJUSA = ""
+                        strSpecialCode = ""
                     End If
                 Else
                     If Trim(strSANGCODE) <> "" Then         ' 별도처방코드 제외 
-                        strJUSA = ""
+                        strSpecialCode = ""
                     End If
                 End If
 
-                If Trim(strJUSA) <> "" Then
+                If Trim(strSpecialCode) <> "" Then
                     ' vx starts at 0, so vcodeR is filled from index 1 and index 0 is never set.
                     vx += 1
                     ReDim Preserve vcodeR(vx)
-                    vcodeR(vx) = strJUSA
+                    vcodeR(vx) = strSpecialCode
                 End If
             Next
         End If
