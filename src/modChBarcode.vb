@@ -197,7 +197,7 @@ Module modChBarcode
 
     ' （６）처방전 정보
     Public Const ID_RX_ISSUE_NUMBER = 6000  '처방전 고유번호
-    Public Const ID_RX_DIASTER_DATE = 6001  '재해관련 처방전 발행일
+    Public Const ID_RX_DISASTER_DATE = 6001  '재해관련 처방전 발행일
     Public Const ID_RX_DEPARTMENT = 6002    '진료과목코드
     Public Const ID_RX_SPECIAL_CODE = 6003    '특수기호
     Public Const ID_RX_VALID_DATE = 6004    '처방전 유효기간
