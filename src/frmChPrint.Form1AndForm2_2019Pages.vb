@@ -84,7 +84,7 @@ Partial Public Class frmChPrint
                     _drawPrinter.myCelText(.doctorLicense, 41, 24, 49, 26, "C", , 2)
 
                     If UCase(.prYoPrint) = "M" Then
-                        GoTo AAA
+                        GoTo AfterClinic
                     End If
 
                     '요양기관기호 및 병원명
@@ -100,7 +100,7 @@ Partial Public Class frmChPrint
                     _drawPrinter.myCelText(.hosFax, 36, 17, 52, 19, , , -2)
                     _drawPrinter.myCelText(.hosEmail, 36, 19, 52, 21, , , 3)
             End Select
-AAA:
+AfterClinic:
 
 
             Call _drawPrinter.Font("돋움", 10)
