@@ -15,9 +15,9 @@ Partial Public Class frmChPrint
     ''' the current copy, and BoCnt picks which boMessage entry labels that copy.
     ''' </summary>
     Private Sub CherbangPrint_Form3(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim HUI, HUb, sHUb, sHUI As Integer, iSaved As Integer, MM As Integer, sStartRow As Integer, sEndRow As Integer, EndY As Integer
-        Dim boSanPy, pyDist As Boolean
-        boSanPy = False
+        Dim HUI, HUb, sHUb, sHUI As Integer, iSaved As Integer, MM As Integer, jusaRow As Integer, yakRow As Integer, EndY As Integer
+        Dim jusaPrinted, pyDist As Boolean
+        jusaPrinted = False
 
         With CurrentRecord
             ' The page counter is advanced before anything is drawn. BoCnt moves on only at a
@@ -107,7 +107,7 @@ Partial Public Class frmChPrint
 
                             ' The image is placed by page coordinates at a fixed 75 x 45 size, not
                             ' through the myCelText grid.
-                            e.Graphics.DrawImage(CurrentRecord.signImage, CInt(sHUI), CInt(iSaved), 75, 45)
+                            e.Graphics.DrawImage(CurrentRecord.signImage, sHUI, iSaved, 75, 45)
                         End If
                     End If
             End Select
@@ -121,17 +121,17 @@ Partial Public Class frmChPrint
             ' prints rows 11 to 20.
             MM = (.nPages - 1) * .LinePerPage03 + 1
 
-            For sEndRow = MM To MM + .LinePerPage03 - 1
+            For yakRow = MM To MM + .LinePerPage03 - 1
                 ' The rows are 1-based and end at yCnt, so a short last page just stops early.
-                If sEndRow > .yCnt Then Exit For
+                If yakRow > .yCnt Then Exit For
                 ' Each row moves down two grid rows, and the seventh argument drops by 6 per row:
                 ' 2, -4, -10 and so on. pyDist applies only to numeric codes.
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).pyCode, 0, 50 + sHUb, 9, 52 + sHUb, , , -sHUb * 3 + 2, , , IIf(IsNumeric(.toyakR(sEndRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).ysMyung, 9, 50 + sHUb, 32, 52 + sHUb, , , -sHUb * 3 + 2, , 1)
-                Call _drawPrinter.myCelText(Format(.toyakR(sEndRow).hToyak, "#,##0.00##"), 33, 50 + sHUb, 39, 52 + sHUb, "r", , -sHUb * 3 + 2)
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).Haesu, 40, 50 + sHUb, 46, 52 + sHUb, "c", , -sHUb * 3 + 2)
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).Chongto, 47, 50 + sHUb, 50, 52 + sHUb, "c", 2, -sHUb * 3 + 2)
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).yongbupName, 51, 50 + sHUb, 75, 52 + sHUb, , , -sHUb * 3 + 2, , 1)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).pyCode, 0, 50 + sHUb, 9, 52 + sHUb, , , -sHUb * 3 + 2, , , IIf(IsNumeric(.toyakR(yakRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.toyakR(yakRow).ysMyung, 9, 50 + sHUb, 32, 52 + sHUb, , , -sHUb * 3 + 2, , 1)
+                Call _drawPrinter.myCelText(Format(.toyakR(yakRow).hToyak, "#,##0.00##"), 33, 50 + sHUb, 39, 52 + sHUb, "r", , -sHUb * 3 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Haesu, 40, 50 + sHUb, 46, 52 + sHUb, "c", , -sHUb * 3 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Chongto, 47, 50 + sHUb, 50, 52 + sHUb, "c", 2, -sHUb * 3 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).yongbupName, 51, 50 + sHUb, 75, 52 + sHUb, , , -sHUb * 3 + 2, , 1)
                 sHUb = sHUb + 2
             Next
 
@@ -143,20 +143,20 @@ Partial Public Class frmChPrint
 
             ' Injection rows are paged the same way as drug rows, using LinePerPage04 and jCnt.
             MM = (.nPages - 1) * .LinePerPage04 + 1
-            For sStartRow = MM To MM + .LinePerPage04 - 1
-                If sStartRow > .jCnt Then Exit For
+            For jusaRow = MM To MM + .LinePerPage04 - 1
+                If jusaRow > .jCnt Then Exit For
                 ' This is set only when this page holds at least one injection row, so iIn and
                 ' iOut print only on such pages.
-                boSanPy = True
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).pyCode, 0, 77 + EndY, 9, 79 + EndY, , , -EndY * 3, , , IIf(IsNumeric(.jusaR(sStartRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).ysMyung, 9, 77 + EndY, 32, 79 + EndY, , , -EndY * 3, , 1)
-                Call _drawPrinter.myCelText(Format(.jusaR(sStartRow).hToyak, "#,##0.00##"), 33, 77 + EndY, 39, 79 + EndY, "r", , -EndY * 3)
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).Haesu, 40, 77 + EndY, 46, 79 + EndY, "c", , -EndY * 3)
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).Chongto, 47, 77 + EndY, 50, 79 + EndY, "c", 2, -EndY * 3)
+                jusaPrinted = True
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).pyCode, 0, 77 + EndY, 9, 79 + EndY, , , -EndY * 3, , , IIf(IsNumeric(.jusaR(jusaRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).ysMyung, 9, 77 + EndY, 32, 79 + EndY, , , -EndY * 3, , 1)
+                Call _drawPrinter.myCelText(Format(.jusaR(jusaRow).hToyak, "#,##0.00##"), 33, 77 + EndY, 39, 79 + EndY, "r", , -EndY * 3)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Haesu, 40, 77 + EndY, 46, 79 + EndY, "c", , -EndY * 3)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Chongto, 47, 77 + EndY, 50, 79 + EndY, "c", 2, -EndY * 3)
                 EndY = EndY + 2
             Next
 
-            If boSanPy = True Then
+            If jusaPrinted = True Then
                 Call _drawPrinter.Font(, 15, FontStyle.Bold)
                 Call _drawPrinter.myCelText(.iIn, 28, 73, 30, 75, "c", 3)
                 Call _drawPrinter.myCelText(.iOut, 39, 73, 41, 75, "c", 3)
@@ -184,9 +184,9 @@ Partial Public Class frmChPrint
     ''' It adds vCodeR and BonGubun columns and prints no e-mail address and no signature image.
     ''' </summary>
     Private Sub CherbangPrint_FormJ_2019(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim HUI, HUb, iSaved As Integer, MM As Integer, sStartRow As Integer, sEndRow As Integer, EndY As Integer
-        Dim boSanPy, pyDist As Boolean
-        boSanPy = False
+        Dim HUI, HUb, iSaved As Integer, MM As Integer, jusaRow As Integer, yakRow As Integer, EndY As Integer
+        Dim jusaPrinted, pyDist As Boolean
+        jusaPrinted = False
 
         With CurrentRecord
             .nPages += 1
@@ -255,18 +255,18 @@ Partial Public Class frmChPrint
 
             MM = (.nPages - 1) * .LinePerPage03 + 1
 
-            For sEndRow = MM To MM + .LinePerPage03 - 1
-                If sEndRow > .yCnt Then Exit For
+            For yakRow = MM To MM + .LinePerPage03 - 1
+                If yakRow > .yCnt Then Exit For
                 ' Each drug row moves down two grid rows, and the seventh argument drops by 4 per
                 ' row: 2, -2, -6 and so on.
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).pyCode, 0, 39 + HUb, 9, 42 + HUb, , , -HUb * 2 + 2, , , IIf(IsNumeric(.toyakR(sEndRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).ysMyung, 9, 39 + HUb, 32, 42 + HUb, , , -HUb * 2 + 2, , 1)
-                Call _drawPrinter.myCelText(Format(.toyakR(sEndRow).hToyak, "#,##0.00##"), 33, 39 + HUb, 38, 42 + HUb, "r", , -HUb * 2 + 2)
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).Haesu, 40, 39 + HUb, 43, 42 + HUb, "c", 3, -HUb * 2 + 2)
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).Chongto, 43, 39 + HUb, 47, 42 + HUb, "c", 5, -HUb * 2 + 2)
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).BonGubun, 47, 39 + HUb, 51, 42 + HUb, "c", , -HUb * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).pyCode, 0, 39 + HUb, 9, 42 + HUb, , , -HUb * 2 + 2, , , IIf(IsNumeric(.toyakR(yakRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.toyakR(yakRow).ysMyung, 9, 39 + HUb, 32, 42 + HUb, , , -HUb * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(Format(.toyakR(yakRow).hToyak, "#,##0.00##"), 33, 39 + HUb, 38, 42 + HUb, "r", , -HUb * 2 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Haesu, 40, 39 + HUb, 43, 42 + HUb, "c", 3, -HUb * 2 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Chongto, 43, 39 + HUb, 47, 42 + HUb, "c", 5, -HUb * 2 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).BonGubun, 47, 39 + HUb, 51, 42 + HUb, "c", , -HUb * 2 + 2, , 1)
 
-                Call _drawPrinter.myCelText(.toyakR(sEndRow).yongbupName, 51, 39 + HUb, 75, 42 + HUb, , , -HUb * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).yongbupName, 51, 39 + HUb, 75, 42 + HUb, , , -HUb * 2 + 2, , 1)
                 HUb = HUb + 2
             Next
 
@@ -279,20 +279,20 @@ Partial Public Class frmChPrint
             Next
 
             MM = (.nPages - 1) * .LinePerPage04 + 1
-            For sStartRow = MM To MM + .LinePerPage04 - 1
-                If sStartRow > .jCnt Then Exit For
-                boSanPy = True
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).pyCode, 0, 65 + EndY, 9, 67 + EndY, , , -EndY * 2 + 2, , , IIf(IsNumeric(.jusaR(sStartRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).ysMyung, 9, 65 + EndY, 32, 67 + EndY, , , -EndY * 2 + 2, , 1)
-                Call _drawPrinter.myCelText(Format(.jusaR(sStartRow).hToyak, "#,##0.00##"), 33, 65 + EndY, 38, 67 + EndY, "r", , -EndY * 2 + 2)
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).Haesu, 40, 65 + EndY, 43, 67 + EndY, "c", 3, -EndY * 2 + 2)
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).Chongto, 43, 65 + EndY, 47, 67 + EndY, "c", 5, -EndY * 2 + 2)
-                Call _drawPrinter.myCelText(.jusaR(sStartRow).BonGubun, 47, 65 + EndY, 51, 67 + EndY, "c", 2, -EndY * 2 + 2)
+            For jusaRow = MM To MM + .LinePerPage04 - 1
+                If jusaRow > .jCnt Then Exit For
+                jusaPrinted = True
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).pyCode, 0, 65 + EndY, 9, 67 + EndY, , , -EndY * 2 + 2, , , IIf(IsNumeric(.jusaR(jusaRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).ysMyung, 9, 65 + EndY, 32, 67 + EndY, , , -EndY * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(Format(.jusaR(jusaRow).hToyak, "#,##0.00##"), 33, 65 + EndY, 38, 67 + EndY, "r", , -EndY * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Haesu, 40, 65 + EndY, 43, 67 + EndY, "c", 3, -EndY * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Chongto, 43, 65 + EndY, 47, 67 + EndY, "c", 5, -EndY * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).BonGubun, 47, 65 + EndY, 51, 67 + EndY, "c", 2, -EndY * 2 + 2)
                 ' Injection rows move down by three grid rows, not two as drug rows do.
                 EndY = EndY + 3
             Next
 
-            If boSanPy = True Then
+            If jusaPrinted = True Then
                 Call _drawPrinter.Font("바탕체", 15, FontStyle.Bold)
                 Call _drawPrinter.myCelText(.iIn, 28, 60, 30, 65, "c", 3)
                 Call _drawPrinter.myCelText(.iOut, 39, 60, 41, 65, "c", 3)
