@@ -67,44 +67,42 @@ Partial Public Class frmChPrint
     ''' are missing give Val 0.
     ''' </summary>
     Sub PageSetupRead(Gubun As String, ByRef pLeft As Integer, ByRef pTop As Integer, Optional ByRef pHeight As Integer = 0, Optional ByRef pWidth As Integer = 0)
-        Dim pPrtName As String
-        Dim vTitle As String
+        Dim section As String
 
-        pPrtName = ""
+        section = ""
 
         Dim vRate As Single = 1
         Dim vFileName = BasePath & "\SuClient.ini" 'UserInfo파일명
 
-        vTitle = Gubun
-        Select Case vTitle
+        Select Case Gubun
             Case "1"
-                pPrtName = "처방전사인" & CurrentRecord.prForm
+                section = "처방전사인" & CurrentRecord.prForm
             Case "2"
-                pPrtName = "처방전바코드"
+                section = "처방전바코드"
             Case "3"
-                pPrtName = "처방전페이지" & CurrentRecord.prForm
+                section = "처방전페이지" & CurrentRecord.prForm
         End Select
 
         ' If the unit is anything other than "1/100 inch", the values are divided by 14.4. For
         ' example, 144 becomes 10. The result is rounded when it is stored in the Integer
         ' argument.
-        If Trim(IniFile_Read(vFileName, pPrtName, "단위")) <> "1/100 inch" Then vRate = 14.4
+        If Trim(IniFile_Read(vFileName, section, "단위")) <> "1/100 inch" Then vRate = 14.4
 
         Select Case Gubun
             Case "2"
-                pHeight = Val(IniFile_Read(vFileName, pPrtName, "높이")) / vRate
-                pWidth = Val(IniFile_Read(vFileName, pPrtName, "넓이")) / vRate
+                pHeight = Val(IniFile_Read(vFileName, section, "높이")) / vRate
+                pWidth = Val(IniFile_Read(vFileName, section, "넓이")) / vRate
         End Select
 
         ' Gubun "3" reads margin keys and never applies vRate. All other Gubun values read 위/왼쪽
         ' scaled by vRate.
         Select Case Gubun
             Case "3"
-                pTop = Val(IniFile_Read(vFileName, pPrtName, "위여백"))
-                pLeft = Val(IniFile_Read(vFileName, pPrtName, "왼쪽여백"))
+                pTop = Val(IniFile_Read(vFileName, section, "위여백"))
+                pLeft = Val(IniFile_Read(vFileName, section, "왼쪽여백"))
             Case Else
-                pTop = Val(IniFile_Read(vFileName, pPrtName, "위")) / vRate
-                pLeft = Val(IniFile_Read(vFileName, pPrtName, "왼쪽")) / vRate
+                pTop = Val(IniFile_Read(vFileName, section, "위")) / vRate
+                pLeft = Val(IniFile_Read(vFileName, section, "왼쪽")) / vRate
         End Select
     End Sub
 
