@@ -47,8 +47,8 @@ Partial Public Class frmChPrint
                     CurrentRecord.boMessage(1) = "[ 환자보관용 ]"
 
                     If UCase(CurrentRecord.prBoPrint) <> "Y" Then
-                        For lw_ As Integer = 0 To UBound(CurrentRecord.boMessage)
-                            CurrentRecord.boMessage(lw_) = "         "
+                        For i As Integer = 0 To UBound(CurrentRecord.boMessage)
+                            CurrentRecord.boMessage(i) = "         "
                         Next
                     End If
                     AddHandler pDoc.PrintPage, AddressOf CherbangPrint_Form2_2019
@@ -124,8 +124,8 @@ Partial Public Class frmChPrint
         ' Labels are blanked with spaces, not removed, so the array keeps one entry per copy and
         ' only the text disappears.
         If UCase(CurrentRecord.prBoPrint) <> "Y" Then
-            For lw_ As Integer = 0 To UBound(CurrentRecord.boMessage)
-                CurrentRecord.boMessage(lw_) = "         "
+            For i As Integer = 0 To UBound(CurrentRecord.boMessage)
+                CurrentRecord.boMessage(i) = "         "
             Next
         End If
 
