@@ -97,9 +97,9 @@ Partial Public Class frmChPrint
                 EDBMaster.Yuhyung = "5"
         End Select
         If Trim(cbR.Weibgu) = "2" Then
-            Dim Tmp As String
-            Tmp = UCase(cbR.Chojae)
-            If Tmp = "8" OrElse Tmp = "I" Then EDBMaster.Yuhyung = "5"
+            Dim chojae As String
+            chojae = UCase(cbR.Chojae)
+            If chojae = "8" OrElse chojae = "I" Then EDBMaster.Yuhyung = "5"
         End If
         '#A
         EDBMaster.Gongsang = ""
