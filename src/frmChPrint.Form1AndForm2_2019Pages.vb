@@ -6,7 +6,7 @@ Partial Public Class frmChPrint
 
     Private Sub CherbangPrint_Form1(Sender As Object, e As Printing.PrintPageEventArgs)
         Dim k As Integer, l As Integer, nTo As Integer
-        Dim nowX As Long
+        Dim nowRow As Long
         Dim signX As Integer, signY As Integer
         Dim L1 As Single, T1 As Single, W1 As Single, H1 As Single
         Dim ky As Integer
@@ -134,7 +134,7 @@ AfterClinic:
             '처방제 시작
             Call _drawPrinter.Font("돋움", 10)
             ky = (CurrentRecord.nPages - 1) * .LinePerPage03 + 1
-            nowX = 1
+            nowRow = 1
             l = ky
             nTo = ky + .LinePerPage03 - 1
 
@@ -143,16 +143,16 @@ AfterClinic:
                 If k > .yCnt Then Exit For
 
                 ' A line with an empty code is skipped without using up a printed row, because
-                ' nowX only moves on after a line is drawn.
+                ' nowRow only moves on after a line is drawn.
                 If .toyakR(k).pyCode <> "" Then
                     ' Only numeric codes get the sDistance character spacing.
-                    _drawPrinter.myCelText(.toyakR(k).pyCode, 3, 31 + nowX - 1, 7, 31 + nowX, "L", -3, , , , IIf(IsNumeric(.toyakR(k).pyCode), CurrentRecord.sDistance, False))
-                    _drawPrinter.myCelText(.toyakR(k).ysMyung, 7, 31 + nowX - 1, 24, 31 + nowX, "L", , , , 1)
-                    _drawPrinter.myCelText(Format(.toyakR(k).hToyak, "#,##0.00##"), 24, 31 + nowX - 1, 29, 31 + nowX, "R")
-                    _drawPrinter.myCelText(.toyakR(k).Haesu, 30, 31 + nowX - 1, 32, 31 + nowX, "C")
-                    _drawPrinter.myCelText(.toyakR(k).Chongto, 32, 31 + nowX - 1, 36, 31 + nowX, "C")
-                    _drawPrinter.myCelText(.toyakR(k).yongbupName, 36, 31 + nowX - 1, 52, 31 + nowX, "L", , , , 1)
-                    nowX = nowX + 1
+                    _drawPrinter.myCelText(.toyakR(k).pyCode, 3, 31 + nowRow - 1, 7, 31 + nowRow, "L", -3, , , , IIf(IsNumeric(.toyakR(k).pyCode), CurrentRecord.sDistance, False))
+                    _drawPrinter.myCelText(.toyakR(k).ysMyung, 7, 31 + nowRow - 1, 24, 31 + nowRow, "L", , , , 1)
+                    _drawPrinter.myCelText(Format(.toyakR(k).hToyak, "#,##0.00##"), 24, 31 + nowRow - 1, 29, 31 + nowRow, "R")
+                    _drawPrinter.myCelText(.toyakR(k).Haesu, 30, 31 + nowRow - 1, 32, 31 + nowRow, "C")
+                    _drawPrinter.myCelText(.toyakR(k).Chongto, 32, 31 + nowRow - 1, 36, 31 + nowRow, "C")
+                    _drawPrinter.myCelText(.toyakR(k).yongbupName, 36, 31 + nowRow - 1, 52, 31 + nowRow, "L", , , , 1)
+                    nowRow = nowRow + 1
                 End If
             Next
 
@@ -161,7 +161,7 @@ AfterClinic:
             bJusa = False
             ' Injection lines are paged the same way, with their own LinePerPage04 and jCnt.
             ky = (CurrentRecord.nPages - 1) * .LinePerPage04 + 1
-            nowX = 1
+            nowRow = 1
             l = ky
             nTo = ky + .LinePerPage04 - 1
 
@@ -170,13 +170,13 @@ AfterClinic:
 
                 If .jusaR(k).pyCode <> "" Then
                     bJusa = True
-                    _drawPrinter.myCelText(.jusaR(k).pyCode, 3, 50 + nowX - 1, 8, 50 + nowX, "L", -3, , , , IIf(IsNumeric(.jusaR(k).pyCode), CurrentRecord.sDistance, False))
+                    _drawPrinter.myCelText(.jusaR(k).pyCode, 3, 50 + nowRow - 1, 8, 50 + nowRow, "L", -3, , , , IIf(IsNumeric(.jusaR(k).pyCode), CurrentRecord.sDistance, False))
                     ' Injection names are cut to their first 16 characters.
-                    _drawPrinter.myCelText(Mid(.jusaR(k).ysMyung, 1, 16), 7, 50 + nowX - 1, 24, 50 + nowX)
-                    _drawPrinter.myCelText(Format(.jusaR(k).hToyak, "#,##0.00##"), 24, 50 + nowX - 1, 29, 50 + nowX, "R")
-                    _drawPrinter.myCelText(.jusaR(k).Haesu, 30, 50 + nowX - 1, 32, 50 + nowX, "C")
-                    _drawPrinter.myCelText(.jusaR(k).Chongto, 32, 50 + nowX - 1, 36, 50 + nowX, "C")
-                    nowX = nowX + 1
+                    _drawPrinter.myCelText(Mid(.jusaR(k).ysMyung, 1, 16), 7, 50 + nowRow - 1, 24, 50 + nowRow)
+                    _drawPrinter.myCelText(Format(.jusaR(k).hToyak, "#,##0.00##"), 24, 50 + nowRow - 1, 29, 50 + nowRow, "R")
+                    _drawPrinter.myCelText(.jusaR(k).Haesu, 30, 50 + nowRow - 1, 32, 50 + nowRow, "C")
+                    _drawPrinter.myCelText(.jusaR(k).Chongto, 32, 50 + nowRow - 1, 36, 50 + nowRow, "C")
+                    nowRow = nowRow + 1
                 End If
             Next
             ' Admission and discharge counts are printed only when this page drew at least one
@@ -191,14 +191,14 @@ AfterClinic:
             Call _drawPrinter.Font("돋움", 8)
             ' Dispensing notes print only on the first page of each copy, and at most 9 of them.
             If CurrentRecord.nPages = 1 Then
-                nowX = 1
+                nowRow = 1
 
                 For k = 1 To If(.jojeR Is Nothing, 0, UBound(.jojeR))
                     If k > 9 Then Exit For
 
                     If Not .jojeR Is Nothing Then
-                        _drawPrinter.myCelText(Trim(.jojeR(k)), 36, 47 + nowX - 1, 52, 47 + nowX, "L", , 3, , 1)
-                        nowX = nowX + 1
+                        _drawPrinter.myCelText(Trim(.jojeR(k)), 36, 47 + nowRow - 1, 52, 47 + nowRow, "L", , 3, , 1)
+                        nowRow = nowRow + 1
                     End If
                 Next
 
