@@ -22,7 +22,7 @@ Partial Public Class frmChPrint
         pBtn = sender
 
         ' Dispatch is by control name in upper case, so renaming a button breaks its action.
-        Select Case UCase(pBtn.Name.ToString)
+        Select Case UCase(pBtn.Name)
             Case "BTNPREVIEW"
                 PrescriptionPrint(True, False, "")
             Case "BTNPRINT"
