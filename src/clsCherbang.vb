@@ -119,7 +119,7 @@ Public Class clsChPrint
             .prElecSite = Mid(WSREC.ChurbangPrtProg, 21, 1)
             ' This follows the same rule as prBarSite: anything sorting below "2" becomes "1".
             If Trim(.prElecSite) < "2" Then .prElecSite = "1"
-            .prAdressPrint = Mid(WSREC.ChurbangPrtProg, 23, 1)
+            .prAddressPrint = Mid(WSREC.ChurbangPrtProg, 23, 1)
 
             ' Table names are the directory, the business code, a type suffix and the first
             ' six characters of Ymd, so visits sharing that prefix share tables.

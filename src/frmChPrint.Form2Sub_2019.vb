@@ -47,8 +47,8 @@ Partial Public Class frmChPrint
             End If
 
             _drawPrinter.Font("돋움체", 10)
-            ' The clinic address prints when a drug exists or prAdressPrint is "Y" in either case.
-            If .DrugExist = True Or UCase(.prAdressPrint) = "Y" Then Call _drawPrinter.myText_ForVB("병원소재지:" & Trim(.hosJuso), 3, 5, 29, 52, "L", )
+            ' The clinic address prints when a drug exists or prAddressPrint is "Y" in either case.
+            If .DrugExist = True Or UCase(.prAddressPrint) = "Y" Then Call _drawPrinter.myText_ForVB("병원소재지:" & Trim(.hosJuso), 3, 5, 29, 52, "L", )
 
             _drawPrinter.Font("돋움체", 15, FontStyle.Bold)
 

@@ -42,7 +42,7 @@ Partial Public Class frmChPrint
             Call _drawPrinter.Font(, 12, FontStyle.Regular)
             Call _drawPrinter.myCelText(.boMessage(.BoCnt) & Space(3) & .Chart, 0, 8, 22, 10)
 
-            If .DrugExist Or UCase(.prAdressPrint) = "Y" Then
+            If .DrugExist Or UCase(.prAddressPrint) = "Y" Then
                 Call _drawPrinter.myCelText("병원소재지 : " & .hosJuso, 24, 8, 74, 10)
             End If
 
@@ -206,7 +206,7 @@ Partial Public Class frmChPrint
             Call _drawPrinter.myCelText(.boMessage(.BoCnt) & Space(3) & .Chart, 1, 4, 23, 6)
 
             Call _drawPrinter.Font("바탕체", 11, FontStyle.Regular)
-            If .DrugExist Or UCase(.prAdressPrint) = "Y" Then
+            If .DrugExist Or UCase(.prAddressPrint) = "Y" Then
                 Call _drawPrinter.myCelText("병원소재지:" & Trim(.hosJuso), 10, 7, 74, 9)
             End If
 

@@ -75,9 +75,9 @@ Partial Public Class frmChPrint
             '보건소행
             '-----------------------------------------------------------------------------------------------------
             _drawPrinter.Font("돋움", 10, FontStyle.Regular, GraphicsUnit.Point, 1)
-            ' The clinic address prints when drugs exist or prAdressPrint is "Y", in any letter
+            ' The clinic address prints when drugs exist or prAddressPrint is "Y", in any letter
             ' case.
-            If .DrugExist = True Or UCase(.prAdressPrint) = "Y" Then
+            If .DrugExist = True Or UCase(.prAddressPrint) = "Y" Then
                 _drawPrinter.myText_ForVB("병원소재지:" & Trim(.hosJuso), 2, 4, 29, 52, "L")
             End If
 

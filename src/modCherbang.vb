@@ -226,7 +226,7 @@ Module modCherbang
 		Public prBarSite  As String '처방전 바코드 출력 위치
 		Public prElecPrint As String '처방전 전자처방번호 출력
 		Public prElecSite As String '처방전 전자처방전 출력 위치
-		Public prAdressPrint As String
+		Public prAddressPrint As String
 		Public jrTable As String
 		Public jcTable As String
 		Public jsTable As String
