@@ -15,7 +15,7 @@ Partial Public Class frmChPrint
     ''' the current copy, and BoCnt picks which boMessage entry labels that copy.
     ''' </summary>
     Private Sub CherbangPrint_Form3(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim HUI, HUb, sHUb, sHUI As Integer, iSaved As Integer, MM As Integer, jusaRow As Integer, yakRow As Integer, EndY As Integer
+        Dim yuIndex, HUb, yakOffset, signX As Integer, iSaved As Integer, firstRow As Integer, jusaRow As Integer, yakRow As Integer, jusaOffset As Integer
         Dim jusaPrinted, pyDist As Boolean
         jusaPrinted = False
 
@@ -49,13 +49,13 @@ Partial Public Class frmChPrint
             Call _drawPrinter.Font(, 15, FontStyle.Bold)
 
             ' The two inline arrays give the left and right column of each check box, and index 0
-            ' is never used. For example, HUI = 3 prints between columns 14 and 17.
-            For HUI = 1 To 5
-                If .Yu(HUI) = "√" Then
-                    Call _drawPrinter.myCelText(.Yu(HUI), (New Integer() {0, 0, 7, 14, 22, 29})(HUI), _
-                                    18, (New Integer() {0, 3, 10, 17, 24, 31})(HUI), 20, "c")
+            ' is never used. For example, yuIndex = 3 prints between columns 14 and 17.
+            For yuIndex = 1 To 5
+                If .Yu(yuIndex) = "√" Then
+                    Call _drawPrinter.myCelText(.Yu(yuIndex), (New Integer() {0, 0, 7, 14, 22, 29})(yuIndex), _
+                                    18, (New Integer() {0, 3, 10, 17, 24, 31})(yuIndex), 20, "c")
                     ' The fifth box also prints the name in yuMyung next to it.
-                    If HUI = 5 Then
+                    If yuIndex = 5 Then
                         Call _drawPrinter.Font(, 11)
                         Call _drawPrinter.myCelText(.yuMyung, 34, 18, 45, 20, , , 2)
                     End If
@@ -99,15 +99,15 @@ Partial Public Class frmChPrint
                     If Mid$(WSREC.Setup29, 1, 1) = "Y" Then
                         If Not CurrentRecord.signImage Is Nothing Then
                             '인지위치 가져온다.
-                            Call PageSetupRead(1, sHUI, iSaved, 0, 0)
+                            Call PageSetupRead(1, signX, iSaved, 0, 0)
 
                             '자료가 없으면 값을 설정
-                            If Val(sHUI) = 0 Then sHUI = 425
+                            If Val(signX) = 0 Then signX = 425
                             If Val(iSaved) = 0 Then iSaved = 375
 
                             ' The image is placed by page coordinates at a fixed 75 x 45 size, not
                             ' through the myCelText grid.
-                            e.Graphics.DrawImage(CurrentRecord.signImage, sHUI, iSaved, 75, 45)
+                            e.Graphics.DrawImage(CurrentRecord.signImage, signX, iSaved, 75, 45)
                         End If
                     End If
             End Select
@@ -117,22 +117,22 @@ Partial Public Class frmChPrint
 
             Call _drawPrinter.Font(, 10)
 
-            ' MM is the first drug row for this page. For example, with LinePerPage03 = 10, page 2
+            ' firstRow is the first drug row for this page. For example, with LinePerPage03 = 10, page 2
             ' prints rows 11 to 20.
-            MM = (.nPages - 1) * .LinePerPage03 + 1
+            firstRow = (.nPages - 1) * .LinePerPage03 + 1
 
-            For yakRow = MM To MM + .LinePerPage03 - 1
+            For yakRow = firstRow To firstRow + .LinePerPage03 - 1
                 ' The rows are 1-based and end at yCnt, so a short last page just stops early.
                 If yakRow > .yCnt Then Exit For
                 ' Each row moves down two grid rows, and the seventh argument drops by 6 per row:
                 ' 2, -4, -10 and so on. pyDist applies only to numeric codes.
-                Call _drawPrinter.myCelText(.toyakR(yakRow).pyCode, 0, 50 + sHUb, 9, 52 + sHUb, , , -sHUb * 3 + 2, , , IIf(IsNumeric(.toyakR(yakRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.toyakR(yakRow).ysMyung, 9, 50 + sHUb, 32, 52 + sHUb, , , -sHUb * 3 + 2, , 1)
-                Call _drawPrinter.myCelText(Format(.toyakR(yakRow).hToyak, "#,##0.00##"), 33, 50 + sHUb, 39, 52 + sHUb, "r", , -sHUb * 3 + 2)
-                Call _drawPrinter.myCelText(.toyakR(yakRow).Haesu, 40, 50 + sHUb, 46, 52 + sHUb, "c", , -sHUb * 3 + 2)
-                Call _drawPrinter.myCelText(.toyakR(yakRow).Chongto, 47, 50 + sHUb, 50, 52 + sHUb, "c", 2, -sHUb * 3 + 2)
-                Call _drawPrinter.myCelText(.toyakR(yakRow).yongbupName, 51, 50 + sHUb, 75, 52 + sHUb, , , -sHUb * 3 + 2, , 1)
-                sHUb = sHUb + 2
+                Call _drawPrinter.myCelText(.toyakR(yakRow).pyCode, 0, 50 + yakOffset, 9, 52 + yakOffset, , , -yakOffset * 3 + 2, , , IIf(IsNumeric(.toyakR(yakRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.toyakR(yakRow).ysMyung, 9, 50 + yakOffset, 32, 52 + yakOffset, , , -yakOffset * 3 + 2, , 1)
+                Call _drawPrinter.myCelText(Format(.toyakR(yakRow).hToyak, "#,##0.00##"), 33, 50 + yakOffset, 39, 52 + yakOffset, "r", , -yakOffset * 3 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Haesu, 40, 50 + yakOffset, 46, 52 + yakOffset, "c", , -yakOffset * 3 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Chongto, 47, 50 + yakOffset, 50, 52 + yakOffset, "c", 2, -yakOffset * 3 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).yongbupName, 51, 50 + yakOffset, 75, 52 + yakOffset, , , -yakOffset * 3 + 2, , 1)
+                yakOffset = yakOffset + 2
             Next
 
             Call _drawPrinter.Font(, 10)
@@ -142,18 +142,18 @@ Partial Public Class frmChPrint
             Next
 
             ' Injection rows are paged the same way as drug rows, using LinePerPage04 and jCnt.
-            MM = (.nPages - 1) * .LinePerPage04 + 1
-            For jusaRow = MM To MM + .LinePerPage04 - 1
+            firstRow = (.nPages - 1) * .LinePerPage04 + 1
+            For jusaRow = firstRow To firstRow + .LinePerPage04 - 1
                 If jusaRow > .jCnt Then Exit For
                 ' This is set only when this page holds at least one injection row, so iIn and
                 ' iOut print only on such pages.
                 jusaPrinted = True
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).pyCode, 0, 77 + EndY, 9, 79 + EndY, , , -EndY * 3, , , IIf(IsNumeric(.jusaR(jusaRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).ysMyung, 9, 77 + EndY, 32, 79 + EndY, , , -EndY * 3, , 1)
-                Call _drawPrinter.myCelText(Format(.jusaR(jusaRow).hToyak, "#,##0.00##"), 33, 77 + EndY, 39, 79 + EndY, "r", , -EndY * 3)
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).Haesu, 40, 77 + EndY, 46, 79 + EndY, "c", , -EndY * 3)
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).Chongto, 47, 77 + EndY, 50, 79 + EndY, "c", 2, -EndY * 3)
-                EndY = EndY + 2
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).pyCode, 0, 77 + jusaOffset, 9, 79 + jusaOffset, , , -jusaOffset * 3, , , IIf(IsNumeric(.jusaR(jusaRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).ysMyung, 9, 77 + jusaOffset, 32, 79 + jusaOffset, , , -jusaOffset * 3, , 1)
+                Call _drawPrinter.myCelText(Format(.jusaR(jusaRow).hToyak, "#,##0.00##"), 33, 77 + jusaOffset, 39, 79 + jusaOffset, "r", , -jusaOffset * 3)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Haesu, 40, 77 + jusaOffset, 46, 79 + jusaOffset, "c", , -jusaOffset * 3)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Chongto, 47, 77 + jusaOffset, 50, 79 + jusaOffset, "c", 2, -jusaOffset * 3)
+                jusaOffset = jusaOffset + 2
             Next
 
             If jusaPrinted = True Then
@@ -184,7 +184,7 @@ Partial Public Class frmChPrint
     ''' It adds vCodeR and BonGubun columns and prints no e-mail address and no signature image.
     ''' </summary>
     Private Sub CherbangPrint_FormJ_2019(ByVal Sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim HUI, HUb, iSaved As Integer, MM As Integer, jusaRow As Integer, yakRow As Integer, EndY As Integer
+        Dim yuIndex, yakOffset, iSaved As Integer, firstRow As Integer, jusaRow As Integer, yakRow As Integer, jusaOffset As Integer
         Dim jusaPrinted, pyDist As Boolean
         jusaPrinted = False
 
@@ -212,11 +212,11 @@ Partial Public Class frmChPrint
 
             Call _drawPrinter.Font("바탕체", 15, FontStyle.Bold)
 
-            For HUI = 1 To 5
-                If .Yu(HUI) = "√" Then
-                    Call _drawPrinter.myCelText(.Yu(HUI), (New Integer() {0, 0, 7, 14, 22, 29})(HUI), _
-                                    12, (New Integer() {0, 3, 10, 17, 24, 31})(HUI), 14, "c")
-                    If HUI = 5 Then
+            For yuIndex = 1 To 5
+                If .Yu(yuIndex) = "√" Then
+                    Call _drawPrinter.myCelText(.Yu(yuIndex), (New Integer() {0, 0, 7, 14, 22, 29})(yuIndex), _
+                                    12, (New Integer() {0, 3, 10, 17, 24, 31})(yuIndex), 14, "c")
+                    If yuIndex = 5 Then
                         Call _drawPrinter.Font("바탕체", 11)
                         Call _drawPrinter.myCelText(.yuMyung, 34, 12, 45, 14)
                     End If
@@ -253,21 +253,21 @@ Partial Public Class frmChPrint
 
             Call _drawPrinter.Font("바탕체", 11)
 
-            MM = (.nPages - 1) * .LinePerPage03 + 1
+            firstRow = (.nPages - 1) * .LinePerPage03 + 1
 
-            For yakRow = MM To MM + .LinePerPage03 - 1
+            For yakRow = firstRow To firstRow + .LinePerPage03 - 1
                 If yakRow > .yCnt Then Exit For
                 ' Each drug row moves down two grid rows, and the seventh argument drops by 4 per
                 ' row: 2, -2, -6 and so on.
-                Call _drawPrinter.myCelText(.toyakR(yakRow).pyCode, 0, 39 + HUb, 9, 42 + HUb, , , -HUb * 2 + 2, , , IIf(IsNumeric(.toyakR(yakRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.toyakR(yakRow).ysMyung, 9, 39 + HUb, 32, 42 + HUb, , , -HUb * 2 + 2, , 1)
-                Call _drawPrinter.myCelText(Format(.toyakR(yakRow).hToyak, "#,##0.00##"), 33, 39 + HUb, 38, 42 + HUb, "r", , -HUb * 2 + 2)
-                Call _drawPrinter.myCelText(.toyakR(yakRow).Haesu, 40, 39 + HUb, 43, 42 + HUb, "c", 3, -HUb * 2 + 2)
-                Call _drawPrinter.myCelText(.toyakR(yakRow).Chongto, 43, 39 + HUb, 47, 42 + HUb, "c", 5, -HUb * 2 + 2)
-                Call _drawPrinter.myCelText(.toyakR(yakRow).BonGubun, 47, 39 + HUb, 51, 42 + HUb, "c", , -HUb * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).pyCode, 0, 39 + yakOffset, 9, 42 + yakOffset, , , -yakOffset * 2 + 2, , , IIf(IsNumeric(.toyakR(yakRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.toyakR(yakRow).ysMyung, 9, 39 + yakOffset, 32, 42 + yakOffset, , , -yakOffset * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(Format(.toyakR(yakRow).hToyak, "#,##0.00##"), 33, 39 + yakOffset, 38, 42 + yakOffset, "r", , -yakOffset * 2 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Haesu, 40, 39 + yakOffset, 43, 42 + yakOffset, "c", 3, -yakOffset * 2 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).Chongto, 43, 39 + yakOffset, 47, 42 + yakOffset, "c", 5, -yakOffset * 2 + 2)
+                Call _drawPrinter.myCelText(.toyakR(yakRow).BonGubun, 47, 39 + yakOffset, 51, 42 + yakOffset, "c", , -yakOffset * 2 + 2, , 1)
 
-                Call _drawPrinter.myCelText(.toyakR(yakRow).yongbupName, 51, 39 + HUb, 75, 42 + HUb, , , -HUb * 2 + 2, , 1)
-                HUb = HUb + 2
+                Call _drawPrinter.myCelText(.toyakR(yakRow).yongbupName, 51, 39 + yakOffset, 75, 42 + yakOffset, , , -yakOffset * 2 + 2, , 1)
+                yakOffset = yakOffset + 2
             Next
 
             Call _drawPrinter.Font("바탕체", 11)
@@ -278,18 +278,18 @@ Partial Public Class frmChPrint
                 Call _drawPrinter.myCelText(.vCodeR(iSaved), 70, 63 + 2 * iSaved, 75, 65 + 2 * iSaved, , , -iSaved * 2)
             Next
 
-            MM = (.nPages - 1) * .LinePerPage04 + 1
-            For jusaRow = MM To MM + .LinePerPage04 - 1
+            firstRow = (.nPages - 1) * .LinePerPage04 + 1
+            For jusaRow = firstRow To firstRow + .LinePerPage04 - 1
                 If jusaRow > .jCnt Then Exit For
                 jusaPrinted = True
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).pyCode, 0, 65 + EndY, 9, 67 + EndY, , , -EndY * 2 + 2, , , IIf(IsNumeric(.jusaR(jusaRow).pyCode), pyDist, False))
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).ysMyung, 9, 65 + EndY, 32, 67 + EndY, , , -EndY * 2 + 2, , 1)
-                Call _drawPrinter.myCelText(Format(.jusaR(jusaRow).hToyak, "#,##0.00##"), 33, 65 + EndY, 38, 67 + EndY, "r", , -EndY * 2 + 2)
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).Haesu, 40, 65 + EndY, 43, 67 + EndY, "c", 3, -EndY * 2 + 2)
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).Chongto, 43, 65 + EndY, 47, 67 + EndY, "c", 5, -EndY * 2 + 2)
-                Call _drawPrinter.myCelText(.jusaR(jusaRow).BonGubun, 47, 65 + EndY, 51, 67 + EndY, "c", 2, -EndY * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).pyCode, 0, 65 + jusaOffset, 9, 67 + jusaOffset, , , -jusaOffset * 2 + 2, , , IIf(IsNumeric(.jusaR(jusaRow).pyCode), pyDist, False))
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).ysMyung, 9, 65 + jusaOffset, 32, 67 + jusaOffset, , , -jusaOffset * 2 + 2, , 1)
+                Call _drawPrinter.myCelText(Format(.jusaR(jusaRow).hToyak, "#,##0.00##"), 33, 65 + jusaOffset, 38, 67 + jusaOffset, "r", , -jusaOffset * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Haesu, 40, 65 + jusaOffset, 43, 67 + jusaOffset, "c", 3, -jusaOffset * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).Chongto, 43, 65 + jusaOffset, 47, 67 + jusaOffset, "c", 5, -jusaOffset * 2 + 2)
+                Call _drawPrinter.myCelText(.jusaR(jusaRow).BonGubun, 47, 65 + jusaOffset, 51, 67 + jusaOffset, "c", 2, -jusaOffset * 2 + 2)
                 ' Injection rows move down by three grid rows, not two as drug rows do.
-                EndY = EndY + 3
+                jusaOffset = jusaOffset + 3
             Next
 
             If jusaPrinted = True Then
