@@ -101,14 +101,14 @@ Partial Public Class frmChPrint
             ' *****************************************************************************
             ' 요양급여
             ' *****************************************************************************
-            Dim ss As Long, LineCnt As Integer
+            Dim firstRow As Long, LineCnt As Integer
 
             ' Rows for this page start after those of earlier pages, e.g. LinePerPage03 = 15 and
-            ' nPages = 2 give ss = 16 and rows 16 to 30. The loop stops early at yCnt.
-            ss = (.nPages - 1) * .LinePerPage03 + 1
+            ' nPages = 2 give firstRow = 16 and rows 16 to 30. The loop stops early at yCnt.
+            firstRow = (.nPages - 1) * .LinePerPage03 + 1
             LineCnt = 1
 
-            For X = ss To ss + .LinePerPage03 - 1
+            For X = firstRow To firstRow + .LinePerPage03 - 1
                 If X > .yCnt Then Exit For
                 ' Records with an empty pyCode are skipped without using up a line, so printed
                 ' rows stay packed from row 29 downward with no gaps.
@@ -131,11 +131,11 @@ Partial Public Class frmChPrint
             ' This stays False unless this page prints at least one jusaR line, so the iIn and
             ' iOut marks appear only on pages that carry such lines.
             Dim jusaPrinted As Boolean : jusaPrinted = False
-            ss = (.nPages - 1) * .LinePerPage04 + 1
+            firstRow = (.nPages - 1) * .LinePerPage04 + 1
             LineCnt = 1
             ' This uses the same paging as the drug lines, but with LinePerPage04 and jCnt. Its
             ' rows start at 47.
-            For X = ss To ss + .LinePerPage04 - 1
+            For X = firstRow To firstRow + .LinePerPage04 - 1
                 If X > .jCnt Then Exit For
                 If .jusaR(X).pyCode <> "" Then
                     jusaPrinted = True

@@ -12,7 +12,7 @@ Partial Public Class frmChPrint
     ''' to every call after it until the next one.
     ''' </summary>
     Private Sub CherbangPrint_Form2Sub_2019(graphic As Drawing.Graphics)
-        Dim i, g, cnt As Integer
+        Dim i, g, firstRow As Integer
 
         With CurrentRecord
             _drawPrinter.Font("돋움체", 11, FontStyle.Bold)
@@ -92,11 +92,11 @@ Partial Public Class frmChPrint
 
             ' This is the first medication index for this page. For example, page 2 with 5 lines
             ' per page starts at 6 and covers 6 to 10.
-            cnt = (.nPages - 1) * CurrentRecord.LinePerPage03 + 1
+            firstRow = (.nPages - 1) * CurrentRecord.LinePerPage03 + 1
             g = 1
-            For i = cnt To cnt + (CurrentRecord.LinePerPage03 - 1)
+            For i = firstRow To firstRow + (CurrentRecord.LinePerPage03 - 1)
                 ' The last page stops at yCnt and may print fewer rows. It prints none when yCnt
-                ' is below cnt.
+                ' is below firstRow.
                 If i > .yCnt Then Exit For
                 Call _drawPrinter.myText_ForVB(.toyakR(i).pyCode, 26 + (g - 1), 26 + g, 2, 9, "L", IIf(CurrentRecord.sDistance = True, -1, 0), )
                 ' The name is cut to 16 characters.
@@ -121,9 +121,9 @@ Partial Public Class frmChPrint
             '주사
             _drawPrinter.Font("돋움체", 11)
             ' Injections page the same way, using LinePerPage04 and jCnt.
-            cnt = (.nPages - 1) * CurrentRecord.LinePerPage04 + 1
+            firstRow = (.nPages - 1) * CurrentRecord.LinePerPage04 + 1
             g = 1
-            For i = cnt To cnt + (CurrentRecord.LinePerPage04 - 1)
+            For i = firstRow To firstRow + (CurrentRecord.LinePerPage04 - 1)
                 If i > .jCnt Then Exit For
                 Call _drawPrinter.myText_ForVB(.jusaR(i).pyCode, 42 + (g - 1), 42 + g, 2, 9, "L", IIf(CurrentRecord.sDistance = True, -1, 0), )
                 Call _drawPrinter.myText_ForVB(Strings.Left(.jusaR(i).ysMyung, 16), 42 + (g - 1), 42 + g, 7, 23, "L", )

@@ -12,9 +12,9 @@ Partial Public Class frmChPrint
         Const sheet_Column = 53 '컬럼수
         Const sheet_Row = 74 '줄수
 
-        Dim narr As Integer
+        Dim firstRow As Integer
         Dim i As Integer = 0
-        Dim nVal As Integer
+        Dim lastRow As Integer
         Dim j As Integer
         Dim n As Long
         Dim signLeft As Integer
@@ -165,10 +165,10 @@ Partial Public Class frmChPrint
             n = 1
             ' This picks the slice of toyakR for this page. With LinePerPage03 = 10, page 2 covers
             ' i = 11 to 20. The loop stops early at yCnt.
-            narr = (CurrentRecord.nPages - 1) * CurrentRecord.LinePerPage03 + 1
-            j = narr
-            nVal = (narr + CurrentRecord.LinePerPage03) - 1
-            For i = j To nVal
+            firstRow = (CurrentRecord.nPages - 1) * CurrentRecord.LinePerPage03 + 1
+            j = firstRow
+            lastRow = (firstRow + CurrentRecord.LinePerPage03) - 1
+            For i = j To lastRow
                 If i > .yCnt Then Exit For
                 If .toyakR(i).pyCode <> "" Then
                     _drawPrinter.myText_ForVB(.toyakR(i).pyCode, (28 + (n - 1)), 28 + n, 2, 8, "L", IIf(CurrentRecord.sDistance = True, -1, 0))
@@ -192,11 +192,11 @@ Partial Public Class frmChPrint
             _drawPrinter.myText_ForVB(.iOut, 40, 42, 28.5, 30, "L")
 
             _drawPrinter.Font("돋움", 10, FontStyle.Regular, GraphicsUnit.Point, 1)
-            narr = (CurrentRecord.nPages - 1) * CurrentRecord.LinePerPage04 + 1
+            firstRow = (CurrentRecord.nPages - 1) * CurrentRecord.LinePerPage04 + 1
             n = 1
-            j = narr
-            nVal = (narr + CurrentRecord.LinePerPage04) - 1
-            For i = j To nVal
+            j = firstRow
+            lastRow = (firstRow + CurrentRecord.LinePerPage04) - 1
+            For i = j To lastRow
                 If i > .jCnt Then Exit For
                 ' Same paging and row stepping as the drug lines, starting at row 43 and sliced by
                 ' LinePerPage04 and jCnt.
