@@ -11,7 +11,7 @@ Imports FarPoint.Win.Spread
 Partial Public Class frmChPrint
     Inherits DevComponents.DotNetBar.OfficeForm
 
-    Private Structure EDBMasgerData
+    Private Structure EDBMasterData
         Dim Version As String
         Dim PrinterInfo As String   'L:비금연\D:금연용지 비금연
         Dim PGubun As String        '#A 
@@ -58,7 +58,7 @@ Partial Public Class frmChPrint
         Dim Haesu As String
         Dim Chongto As String
         Dim YongbupCode As String
-        Dim Yongup As String
+        Dim Yongbup As String
     End Structure
 
     ''' <summary>
@@ -67,13 +67,13 @@ Partial Public Class frmChPrint
     ''' must not be reordered or resized.
     ''' </summary>
     Private Sub EDB2DBarcode(ByRef cbR As CherbangRecord)
-        Dim EDBMaster As EDBMasgerData
+        Dim EDBMaster As EDBMasterData
         Dim EdbYak() As EdbYakData
         Dim EdbJusa() As EdbJusaData
         Dim Ecode As Integer
         Dim CNT As Integer
         Dim Mystr As String
-        Dim Aunit As String
+        Dim gu As String
         Dim LR As Integer
         Dim ResultEDB As String
         Dim ResultStr As String
@@ -97,9 +97,9 @@ Partial Public Class frmChPrint
                 EDBMaster.Yuhyung = "5"
         End Select
         If Trim(cbR.Weibgu) = "2" Then
-            Dim Tmp As String
-            Tmp = UCase(cbR.Chojae)
-            If Tmp = "8" OrElse Tmp = "I" Then EDBMaster.Yuhyung = "5"
+            Dim chojae As String
+            chojae = UCase(cbR.Chojae)
+            If chojae = "8" OrElse chojae = "I" Then EDBMaster.Yuhyung = "5"
         End If
         '#A
         EDBMaster.Gongsang = ""
@@ -177,17 +177,17 @@ Partial Public Class frmChPrint
         EDBMaster.Yongbup = "" '전체용법(200)
         EDBMaster.Jojechamgo = ""
 
-        Dim SkCNT As String
-        SkCNT = ""
+        Dim skCodes As String
+        skCodes = ""
         If cbR.skR IsNot Nothing AndAlso Trim(cbR.skR(1).skCode) <> "" Then
-            SkCNT = cbR.skR(1).skCode
-            If Trim(cbR.skR(2).skCode) <> "" Then SkCNT = SkCNT & "!" & cbR.skR(2).skCode
+            skCodes = cbR.skR(1).skCode
+            If Trim(cbR.skR(2).skCode) <> "" Then skCodes = skCodes & "!" & cbR.skR(2).skCode
         End If
 
         ' The layout is "05", eight empty slots, the powder flag ("1" or "0"), then up to two
         ' disease codes joined by "!". For example, Pulv "1" with J00 and K21 gives
         ' "05||||||||1|J00!K21|".
-        EDBMaster.Jojechamgo = "05" & "||||||||" & If(cbR.Pulv <> "1", "0", cbR.Pulv) & "|" & SkCNT & "|"
+        EDBMaster.Jojechamgo = "05" & "||||||||" & If(cbR.Pulv <> "1", "0", cbR.Pulv) & "|" & skCodes & "|"
 
 
         Mystr = modCommon.HLeft(EDBMaster.Version, 7, False)
@@ -236,8 +236,8 @@ Partial Public Class frmChPrint
                 ReDim Preserve EdbYak(CNT)
                 With EdbYak(CNT)
                     .YakGubun = "#B"
-                    Aunit = UCase(cbR.toyakR(CNT).Gu)
-                    Select Case Aunit
+                    gu = UCase(cbR.toyakR(CNT).Gu)
+                    Select Case gu
                         Case "0", "6", "8", "9"
                             .Category = "1"
                         Case "1"
@@ -287,8 +287,8 @@ Partial Public Class frmChPrint
                 ReDim Preserve EdbJusa(CNT)
                 With EdbJusa(CNT)
                     .JusaGubun = "#C"
-                    Aunit = UCase(cbR.jusaR(CNT).Gu)
-                    Select Case Aunit
+                    gu = UCase(cbR.jusaR(CNT).Gu)
+                    Select Case gu
                         Case "0"
                             .Gupyeo = "1"
                         Case "2"
@@ -317,7 +317,7 @@ Partial Public Class frmChPrint
                     .Haesu = Format(cbR.jusaR(CNT).Haesu, "000")
                     .Chongto = Format(cbR.jusaR(CNT).Chongto, "000")
                     .YongbupCode = modCommon.GetStr(cbR.jusaR(CNT).Yongbup)
-                    .Yongup = "|" & Replace(Format(CDbl(cbR.jusaR(CNT).hToyak), "####0.0000"), ".", "")
+                    .Yongbup = "|" & Replace(Format(cbR.jusaR(CNT).hToyak, "####0.0000"), ".", "")
 
                     Mystr = Mystr & modCommon.HLeft(.JusaGubun, 2, False)
                     Mystr = Mystr & modCommon.HLeft(.Gupyeo, 1, False)
@@ -327,7 +327,7 @@ Partial Public Class frmChPrint
                     Mystr = Mystr & modCommon.HLeft(.Haesu, 3, False)
                     Mystr = Mystr & modCommon.HLeft(.Chongto, 3, False)
                     Mystr = Mystr & modCommon.HLeft(.YongbupCode, 6, False)
-                    Mystr = Mystr & modCommon.HLeft(.Yongup, 100, False)
+                    Mystr = Mystr & modCommon.HLeft(.Yongbup, 100, False)
                 End With
             End If
         Next
@@ -376,35 +376,35 @@ Partial Public Class frmChPrint
 
     Private Sub btnSignSetup_Click(sender As Object, e As EventArgs) Handles btnSignSetup.Click
         Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
-        Dim LeftMargine As Integer
-        Dim TopMargine As Integer
+        Dim LeftMargin As Integer
+        Dim TopMargin As Integer
 
         ' Setup kind "1" is the signature position, and the stored margins are handed to the setup
         ' dialog as its starting values.
-        Call PageSetupRead("1", LeftMargine, TopMargine, 0, 0)
-        Call commonDLL.PrintPageSetup("처방전사인", "1", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), "", "", , , BasePath)
+        Call PageSetupRead("1", LeftMargin, TopMargin, 0, 0)
+        Call commonDLL.PrintPageSetup("처방전사인", "1", CurrentRecord.prForm, CStr(LeftMargin), CStr(TopMargin), "", "", , , BasePath)
     End Sub
 
     Private Sub btnPage_Click(sender As Object, e As EventArgs) Handles btnPage.Click
         Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
-        Dim LeftMargine As Integer
-        Dim TopMargine As Integer
+        Dim LeftMargin As Integer
+        Dim TopMargin As Integer
 
         ' Setup kind "3" is the page position.
-        Call PageSetupRead("3", LeftMargine, TopMargine, 0, 0)
-        Call commonDLL.PrintPageSetup("처방전페이지", "3", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), "", "", , , BasePath)
+        Call PageSetupRead("3", LeftMargin, TopMargin, 0, 0)
+        Call commonDLL.PrintPageSetup("처방전페이지", "3", CurrentRecord.prForm, CStr(LeftMargin), CStr(TopMargin), "", "", , , BasePath)
     End Sub
 
     Private Sub btnBarcode_Click(sender As Object, e As EventArgs) Handles btnBarcode.Click
         Dim commonDLL = modCommon.DllReflection("pelnodexCommon.dll", "clsCommon")
-        Dim LeftMargine As Integer
-        Dim TopMargine As Integer
-        Dim HeightMargine As Integer
-        Dim WidthMargine As Integer
+        Dim LeftMargin As Integer
+        Dim TopMargin As Integer
+        Dim HeightMargin As Integer
+        Dim WidthMargin As Integer
 
         ' Setup kind "2" is the barcode position and size.
-        Call PageSetupRead("2", LeftMargine, TopMargine, HeightMargine, WidthMargine)
-        Call commonDLL.PrintPageSetup("처방전바코드", "2", CurrentRecord.prForm, CStr(LeftMargine), CStr(TopMargine), CStr(HeightMargine), CStr(WidthMargine), , , BasePath)
+        Call PageSetupRead("2", LeftMargin, TopMargin, HeightMargin, WidthMargin)
+        Call commonDLL.PrintPageSetup("처방전바코드", "2", CurrentRecord.prForm, CStr(LeftMargin), CStr(TopMargin), CStr(HeightMargin), CStr(WidthMargin), , , BasePath)
     End Sub
 
     Private Sub btnPageSetup_Click(sender As Object, e As EventArgs) Handles btnPageSetup.Click
